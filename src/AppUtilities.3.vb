@@ -3,11 +3,6 @@ Option Explicit On
 
 Partial Module AppUtilities
 
-    ''' <summary>
-    ''' Concatenating vbNullString leaves just CR+LF. b_FilTxtI appends this after every line.
-    ''' </summary>
-    Public Const CrLf As String = vbNullString & vbCrLf
-
     '+********************************************************+
     '| Name  : ファイル一覧取得                               |
     '| Prm   : I/ パス Or パス＆ファイル名                    |

@@ -47,7 +47,7 @@ Partial Friend Module DataLoader
             cmMdb = New OleDbCommand
 
 
-            If Not MdbHelper.bMdb_Open(cnMdb, AppData.q1FilA(SheetHelpers.o1App.nGrpNow), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not MdbHelper.bMdb_Open(cnMdb, AppData.q1FilA(SheetHelpers.o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
 
                 GoTo Z16LstSve2_Err
             End If

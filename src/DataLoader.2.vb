@@ -352,7 +352,7 @@ Partial Module DataLoader
         Dim qSql As String = ""
         Dim oCnn As New System.Data.OleDb.OleDbConnection
 
-        bRet = bMdb_Open(oCnn, q1FilA(nGrp), "DB_PASSWORD_PLACEHOLDER", nRetErr, qRetErr)
+        bRet = bMdb_Open(oCnn, q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
         If bRet = False Then GoTo CloseDb
 
         qSql = qZzf_Sql("aax")
@@ -388,7 +388,7 @@ CloseDb:
             Dim oCnn As New System.Data.OleDb.OleDbConnection
             Dim oCmd As New System.Data.OleDb.OleDbCommand
 
-            If bMdb_Open(oCnn, q1FilA(nGrp), "DB_PASSWORD_PLACEHOLDER", nRetErr, qRetErr) = False Then Exit Function
+            If bMdb_Open(oCnn, q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
             With oCmd
                 .Connection = oCnn
                 .CommandText = qSql
@@ -435,7 +435,7 @@ CloseDb:
             ' One connection object is reused for every group. It is closed at the end of each
             ' pass so the next group's file can be opened on it.
             For ii = 1 To o1Max.nGrpS
-                If bMdb_Open(oCnn, q1FilA(ii), "DB_PASSWORD_PLACEHOLDER", nRetErr, qRetErr) = False Then Exit Function
+                If bMdb_Open(oCnn, q1FilA(ii), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
                 With oCmd
                     .Connection = oCnn
                     .CommandText = qSql

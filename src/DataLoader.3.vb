@@ -30,7 +30,7 @@ Partial Module DataLoader
         Dim cmd As New OleDbCommand
 
         Try
-            If MdbHelper.bMdb_Open(cdb, AppData.q1FilA(nGrp), "YOUR_DB_PASSWORD", nRetErr, qRetErr) = False Then
+            If MdbHelper.bMdb_Open(cdb, AppData.q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then
                 Exit Function
             End If
 
@@ -193,7 +193,7 @@ Partial Module DataLoader
         Dim cmd As New OleDbCommand
         Dim sqlTran As OleDbTransaction = Nothing
         Try
-            If MdbHelper.bMdb_Open(c_db, AppData.q1FilA(nGrp), "YOUR_DB_PASSWORD", nRetErr, qRetErr) = False Then
+            If MdbHelper.bMdb_Open(c_db, AppData.q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then
                 GoTo EXT
             End If
 
@@ -387,7 +387,7 @@ EXT:
         Dim cdb As New OleDbConnection
         Dim cmd As New OleDbCommand
         Try
-            If MdbHelper.bMdb_Open(cdb, AppData.q1FilA(nGrp), "YOUR_DB_PASSWORD", nRetErr, qRetErr) = False Then
+            If MdbHelper.bMdb_Open(cdb, AppData.q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then
                 Exit Function
             End If
 

@@ -33,7 +33,7 @@ Partial Module DataLoader
         Try
             cnn = New OleDbConnection
             cmd = New OleDbCommand
-            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), "DB_PASSWORD", nRetErr, qRetErr) = False Then GoTo Lbl_Ret
+            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then GoTo Lbl_Ret
             ' One ID is fetched for the whole batch, not one per row.
             If GenerateUniqueId(cnn, "TblAax", "[qIdz]", qIdz, nRetErr, qRetErr) = False Then GoTo Lbl_Ret
             nIdzNew = ParseDecimal(qIdz)
@@ -379,7 +379,7 @@ Lbl_Ret:
         Try
             cnn = New OleDbConnection
             cmd = New OleDbCommand
-            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), "DB_PASSWORD", nRetErr, qRetErr) = False Then GoTo Lbl_Ret
+            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then GoTo Lbl_Ret
             With cmd
                 .Connection = cnn
                 .CommandText = qSql
@@ -447,7 +447,7 @@ Lbl_Ret:
                 & " AND [qIdz]='" & Replace(qIdzSme, "'", "''") & "';"
             cnn = New OleDbConnection
             cmd = New OleDbCommand
-            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), "DB_PASSWORD", nRetErr, qRetErr) = False Then GoTo Lbl_Ret
+            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then GoTo Lbl_Ret
             With cmd
                 .Connection = cnn
                 .CommandText = qSql
@@ -500,7 +500,7 @@ Lbl_Ret:
                 & " ORDER BY [qIdz];"
             cnn = New OleDbConnection
             cmd = New OleDbCommand
-            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), "DB_PASSWORD", nRetErr, qRetErr) = False Then GoTo Lbl_Ret
+            If bMdb_Open(cnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then GoTo Lbl_Ret
             With cmd
                 .Connection = cnn
                 .CommandText = qSql

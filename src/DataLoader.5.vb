@@ -44,7 +44,7 @@ Partial Module DataLoader
             If MdbHelper.bMdb_Open(
                 o1Cnn,
                 AppData.q1FilA(SheetHelpers.o1App.nGrpNow),
-                "MDB_PASSWORD_PLACEHOLDER",
+                MdbHelper.z2PwdKob5,
                 nRetErr,
                 qRetErr) = C_bRet Then GoTo LodAas_Exit
 
@@ -391,7 +391,7 @@ LodAas_Exit:
             If MdbHelper.bMdb_Open(
                 o1Cnn,
                 AppData.q1FilA(SheetHelpers.o1App.nGrpNow),
-                "MDB_PASSWORD_PLACEHOLDER",
+                MdbHelper.z2PwdKob5,
                 nRetErr,
                 qRetErr) = C_bRet Then GoTo LodAax_Exit
 

@@ -19,7 +19,7 @@ Partial Module DataLoader
 
             ' If the database cannot be opened, the function returns False, and the error slots
             ' are passed on to bMdb_Open.
-            If MdbHelper.bMdb_Open(oCon, AppData.q1FilA(0), "DB_PASSWORD_PLACEHOLDER", nRetErr, qRetErr) = False Then Exit Function
+            If MdbHelper.bMdb_Open(oCon, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
 
 
             With oCmd
@@ -177,7 +177,7 @@ Partial Module DataLoader
             Dim oCon As New System.Data.OleDb.OleDbConnection
             Dim oCmd As New System.Data.OleDb.OleDbCommand
 
-            If MdbHelper.bMdb_Open(oCon, AppData.q1FilA(0), "DB_PASSWORD_PLACEHOLDER", nRetErr, qRetErr) = False Then Exit Function
+            If MdbHelper.bMdb_Open(oCon, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
 
             With oCmd
                 .Connection = oCon

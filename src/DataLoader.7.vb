@@ -79,7 +79,7 @@ Partial Module DataLoader
             qSql = "SELECT * FROM TblPrs WHERE [qIdz]='" & "1000000000000000" & "';"
             Dim cnTbl As New OleDbConnection
             Dim cmTbl As New OleDbCommand
-            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), "<database-password>", nRetErr, qRetErr) Then Exit Function
+            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
             With cmTbl
                 .Connection = cnTbl
                 .CommandText = qSql
@@ -165,7 +165,7 @@ Partial Module DataLoader
                 & ";"
             Dim cnTbl As New OleDbConnection
             Dim cmTbl As New OleDbCommand
-            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), "<database-password>", nRetErr, qRetErr) Then Exit Function
+            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
             With cmTbl
                 .Connection = cnTbl
                 .CommandText = qSql
@@ -226,7 +226,7 @@ Partial Module DataLoader
             qSql = "SELECT * FROM TblPwg WHERE [nKnd]=0;"
             Dim cnTbl As New OleDbConnection
             Dim cmTbl As New OleDbCommand
-            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(nGrp), "<database-password>", nRetErr, qRetErr) Then Exit Function
+            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
             With cmTbl
                 .Connection = cnTbl
                 .CommandText = qSql
@@ -513,7 +513,7 @@ Partial Module DataLoader
             Dim cm As New OleDbCommand
             ' Exit Try rather than Exit Function, so the cleanup block below still runs with
             ' CreateNewRecord left False.
-            If Not MdbHelper.bMdb_Open(cn, AppData.q1FilA(o1App.nGrpNow), "<database-password>", nRetErr, qRetErr) Then Exit Try
+            If Not MdbHelper.bMdb_Open(cn, AppData.q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Try
             ' The id is generated on the same connection before the insert. It is returned through
             ' qRetIdz even if the insert then fails.
             If Not MdbHelper.GenerateUniqueId(cn, "TblAax", "[qIdz]", qRetIdz, nRetErr, qRetErr) Then Exit Try
@@ -615,7 +615,7 @@ Partial Module DataLoader
             qWhr = "SELECT [qIdz] FROM TblAax WHERE " & qWhr & ";"
             Dim cnFrm As New OleDbConnection
             Dim cmFrm As New OleDbCommand
-            If Not MdbHelper.bMdb_Open(cnFrm, AppData.q1FilA(o1App.nGrpNow), "<database-password>", nRetErr, qRetErr) Then Exit Function
+            If Not MdbHelper.bMdb_Open(cnFrm, AppData.q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
             With cmFrm
                 .Connection = cnFrm
                 .CommandText = qWhr

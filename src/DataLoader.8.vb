@@ -35,7 +35,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(o1App.nGrpNow), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 
@@ -123,7 +123,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(o1App.nGrpNow), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 
@@ -221,7 +221,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(0), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 
@@ -315,7 +315,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(0), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 
@@ -570,7 +570,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(0), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 
@@ -634,7 +634,7 @@ Partial Module DataLoader
             oCnn = New OleDbConnection
 
             oCmd = New OleDbCommand
-            If Not bMdb_Open(oCnn, q1FilA(0), "<MDB_PASSWORD>", nRetErr, qRetErr) Then
+            If Not bMdb_Open(oCnn, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
                 Exit Try
             End If
 

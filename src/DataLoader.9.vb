@@ -18,7 +18,7 @@ Partial Module DataLoader
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(nGrp), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 Trn = Acs.BeginTransaction
@@ -80,7 +80,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 Trn = Acs.BeginTransaction
@@ -197,7 +197,7 @@ EndProc:
             Com = New OleDbCommand
             ' Marks live in the group 0 file for every group, so all groups share one set of
             ' warnings.
-            If Not bMdb_Open(Acs, q1FilA(0), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 Trn = Acs.BeginTransaction
@@ -269,7 +269,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(0), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 .CommandText = qMsg
@@ -353,7 +353,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(0), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 Trn = Acs.BeginTransaction
@@ -421,7 +421,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 .CommandText = qSql
@@ -465,7 +465,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 .CommandText = qSql
@@ -580,7 +580,7 @@ EndProc:
         Try
             Acs = New OleDbConnection
             Com = New OleDbCommand
-            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), "YOUR_DB_PASSWORD", nRetErr, qRetErr) Then GoTo EndProc
+            If Not bMdb_Open(Acs, q1FilA(o1App.nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then GoTo EndProc
             With Com
                 .Connection = Acs
                 .CommandType = CommandType.Text

@@ -689,7 +689,7 @@ Partial Module DataLoader
                         Call SheetHelpers.aZzc_ClpDiv()
                     End If
                 Else
-                    If MdbHelper.CreateDatabase(AppData.q1FilA(nMyn), "<mdb-password>", False, nRetErr, qRetErr) = False Then Exit Function
+                    If MdbHelper.CreateDatabase(AppData.q1FilA(nMyn), MdbHelper.z2PwdKob5, False, nRetErr, qRetErr) = False Then Exit Function
                     Select Case nMyn
                         Case 0
                             If CreateDatabaseTables(nRetErr, qRetErr) = False Then Exit Function
@@ -734,7 +734,7 @@ Partial Module DataLoader
 
         ' If the file cannot be opened, the result stays False with the open error in nRetErr and
         ' qRetErr, and the close below still runs.
-        If MdbHelper.bMdb_Open(cDbx, AppData.q1FilA(0), "<mdb-password>", nRetErr, qRetErr) = False Then
+        If MdbHelper.bMdb_Open(cDbx, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then
         Else
             qSql = qZzf_Sql("hed")
             ' Tables are created in a fixed order, and the first failure jumps to EndRtn. Tables

@@ -78,7 +78,7 @@ Partial Module DataLoader
 
             o1Cnct = New OleDbConnection
             o1Sqlc = New OleDbCommand
-            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrp), "DB_PASSWORD", nRetErr, qRetErr)
+            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrp), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
             With o1Sqlc
                 .Connection = o1Cnct
@@ -285,7 +285,7 @@ Partial Module DataLoader
 
             o1Cnct = New OleDbConnection
             o1Sqlc = New OleDbCommand
-            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrpNow), "DB_PASSWORD", nRetErr, qRetErr)
+            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
             bRetNav = GenerateUniqueId(o1Cnct, "TblAax", "[qIdz]", qIdz1, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
@@ -422,9 +422,9 @@ Partial Module DataLoader
             o1Cnct2 = New OleDbConnection
             o1Sqlc1 = New OleDbCommand
             o1Sqlc2 = New OleDbCommand
-            bRetNav = bMdb_Open(o1Cnct1, q1FilA(nGrpNow), "DB_PASSWORD", nRetErr, qRetErr)
+            bRetNav = bMdb_Open(o1Cnct1, q1FilA(nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
-            bRetNav = bMdb_Open(o1Cnct2, q1FilA(nGrpPrc), "DB_PASSWORD", nRetErr, qRetErr)
+            bRetNav = bMdb_Open(o1Cnct2, q1FilA(nGrpPrc), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
             bRetNav = GenerateUniqueId(o1Cnct2, "TblAax", "[qIdz]", qIdz1, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
@@ -532,7 +532,7 @@ Partial Module DataLoader
 
             o1Cnct = New OleDbConnection
             o1Sqlc = New OleDbCommand
-            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrpNow), "DB_PASSWORD", nRetErr, qRetErr)
+            bRetNav = bMdb_Open(o1Cnct, q1FilA(nGrpNow), MdbHelper.z2PwdKob5, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
             With o1Sqlc
                 .Connection = o1Cnct

@@ -320,7 +320,7 @@ Module LegacyConverter
                 GoTo Exit_
             End If
             ' The target is the current group's database from q1FilA(nGrp), not the old file.
-            If Not bMdb_Open(cOleCnx, q1FilA(nGrp), "YOUR_V5_MDB_PASSWORD", 0, "") Then
+            If Not bMdb_Open(cOleCnx, q1FilA(nGrp), MdbHelper.z2PwdKob5, 0, "") Then
                 GoTo Exit_
             End If
             '── 複合ｷｰ取得 ──────────────────────────────
@@ -1332,7 +1332,7 @@ Exit_:
             If Not bMdb_Open(cOleCnm, qPthFil, z2PwdKob4, 0, "") Then
                 GoTo Exit_
             End If
-            If Not bMdb_Open(cOleCnx, q1FilA(nGrp), "YOUR_V5_MDB_PASSWORD", 0, "") Then
+            If Not bMdb_Open(cOleCnx, q1FilA(nGrp), MdbHelper.z2PwdKob5, 0, "") Then
                 GoTo Exit_
             End If
             '── 複合ｷｰ取得 ──────────────────────────────

@@ -28,6 +28,9 @@ Partial Friend Module AppUtilities
 End Module
 Friend Module MdbHelper
 
+    ' 『顧客番 5.0』のＭＤＢパスワード(全ての接続で共通)
+    Public Const z2PwdKob5 As String = "KOB5_MDB_PASSWORD"
+
     ''' <summary>
     ''' ＭＤＢ切断
     ''' </summary>
