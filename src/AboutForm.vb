@@ -140,7 +140,7 @@ Partial Public Class AboutForm
 
         ' The class row is greyed out at 1 or fewer, not at 0, because a single class is treated
         ' as the feature being absent.
-        If SheetHelpers.o1Max.nClaS <= 1 Then
+        If SheetHelpers.o1Max.MaxClasses <= 1 Then
             Call SheetHelper.ClearColors(InfoSheet, 1, 10, Color.ForestGreen, Color.DarkGreen, False)
             Call SheetHelper.aXta_SetTxt(InfoSheet, 2, 10, "-", 1)
             Call SheetHelper.ClearColors(InfoSheet, 3, 10, Color.Gray, Color.Gainsboro, False)
@@ -158,10 +158,10 @@ Partial Public Class AboutForm
         Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         ' These shared settings are assigned before InitializeSheet is called on InfoSheet below.
         SheetHelper.CurrentSettings.nOprMod = 12
-        SheetHelper.CurrentSettings.bCelEdt = False
+        SheetHelper.CurrentSettings.CellEditEnabled = False
         SheetHelper.CurrentSettings.bResizeCol = False
         SheetHelper.CurrentSettings.nScrBar = 0
-        SheetHelper.CurrentSettings.nBdrSty = 0                         ''枠線設定
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0                         ''枠線設定
         Call SheetHelper.InitializeSheet(Me.InfoSheet)                    ' シート１（バージョン）
         Call SheetHelper.SetCellFont(Me.InfoSheet, 2, -1, 1, 11, "ＭＳ Ｐゴシック")
         Call SheetHelper.SetCellFont(Me.InfoSheet, 2, -1, 1, 11, "ＭＳ Ｐゴシック")
@@ -197,7 +197,7 @@ Partial Public Class AboutForm
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 1, "最大グループ数 ", 1)
             ' The format "###,###,##0" adds thousands separators and still shows a zero as "0":
             ' for example, 1234567 becomes "1,234,567".
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 1, Format(SheetHelpers.o1Max.nGrpS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 1, Format(SheetHelpers.o1Max.MaxGroups, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 1, "（グループを任意に決めて自由に管理できます）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 2, "最大１グループ保存数 ", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 2, Format(SheetHelpers.o1Max.nAasRowS, "###,###,##0").ToString, 1)
@@ -205,13 +205,13 @@ Partial Public Class AboutForm
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 3, "最大保存数 ", 1)
             ' The total is derived, not stored: for example, 100 groups × 5,000 per group shows
             ' "500,000".
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 3, Format(SheetHelpers.o1Max.nGrpS * SheetHelpers.o1Max.nAasRowS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 3, Format(SheetHelpers.o1Max.MaxGroups * SheetHelpers.o1Max.nAasRowS, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 3, "（最大グループ数×その保存数です）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 4, "最大履歴行数", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 4, Format(SheetHelpers.o1Max.nAahRowS, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 4, "（「履歴入力」での入力行数です）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 5, "最大拡張行数", 1)
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 5, Format(SheetHelpers.o1Max.nXpdS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 5, Format(SheetHelpers.o1Max.MaxExports, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 5, "（１顧客あたりの拡張入力行数です）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 6, "最大画像表示数", 1)
             ' The image count is the product of the two dimensions: for example, 3 × 2 shows "6".
@@ -221,13 +221,13 @@ Partial Public Class AboutForm
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 7, Format(SheetHelpers.o1Max.nPdfS, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 7, "（１顧客あたりのＰＤＦの管理数です）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 8, "最大マスタ登録数", 1)
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 8, Format(SheetHelpers.o1Max.nMasS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 8, Format(SheetHelpers.o1Max.MaxMasters, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 8, "（各項目ごとで、各々の登録数まで管理できます）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 9, "最大印刷書式数", 1)
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 9, Format(SheetHelpers.o1Max.nPrfS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 9, Format(SheetHelpers.o1Max.MaxPrefectures, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 9, "（複数の印刷パターンを使用できます）", 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 1, 10, "最大クラス数", 1)
-            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 10, Format(SheetHelpers.o1Max.nClaS, "###,###,##0").ToString, 1)
+            Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 2, 10, Format(SheetHelpers.o1Max.MaxClasses, "###,###,##0").ToString, 1)
             Call SheetHelper.aXta_SetTxt(Me.InfoSheet, 3, 10, "（複数の異なる項目で管理できます）", 1)
 
             ' Redraw must be turned back on here, or the sheet never shows the new text.

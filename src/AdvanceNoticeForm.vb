@@ -152,10 +152,10 @@ Public Class AdvanceNoticeForm
         With CurrentSettings
 
             .nOprMod = 12
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = True
             .nScrBar = 5
-            .nBdrSty = 2
+            .BorderStyleIndex = 2
 
         End With
 
@@ -171,7 +171,7 @@ Public Class AdvanceNoticeForm
 
         With HeaderState
 
-            aXta_FmtNum(CustomerSheet, 80, -1, .bNumZero, .bAahCmaA(8), n1KtaNum, .nAahKtaA(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
+            aXta_FmtNum(CustomerSheet, 80, -1, .bNumZero, .AahCommaEnabled(8), n1KtaNum, .AahKetaCounts(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
 
         End With
 
@@ -184,7 +184,7 @@ Public Class AdvanceNoticeForm
         End With
 
         ' A value of 2 means all groups. Any other value means the current group.
-        Select Case (LocalSettings.nCboSkdGrp)
+        Select Case (LocalSettings.ScheduleGroupComboIndex)
 
             Case 2
 
@@ -252,7 +252,7 @@ Public Class AdvanceNoticeForm
 
         ' The highlighted column is n2Col - 1 in zero-based sheet terms. For example, nCboHedSkd =
         ' 3 gives n2Col = 41, so column index 40 is coloured.
-        n2Col = 38 + LocalSettings.nCboHedSkd
+        n2Col = 38 + LocalSettings.HedScheduleComboIndex
 
         ' b2Suc and n2RowS are read later by LoadTimer_Tick. Both early exits below leave the
         ' sheet untouched and leave the message and close to the tick.
@@ -272,7 +272,7 @@ Public Class AdvanceNoticeForm
 
         End If
 
-        With SplashWindow.XtaAas1
+        With SplashWindow.GridSheet
 
             ' ヘッダーエリア
 

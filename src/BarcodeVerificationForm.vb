@@ -22,7 +22,7 @@ Public Class BarcodeVerificationForm
         ' The position is saved on every close, including cancel. aBcf_FrmDsp uses it the next
         ' time the dialog is shown.
         With Me
-            SheetHelpers.Barcode.nLft = .Left
+            SheetHelpers.Barcode.Left = .Left
             SheetHelpers.Barcode.nTop = .Top
         End With
 
@@ -255,8 +255,8 @@ Public Class BarcodeVerificationForm
         Else
             ' bEnt and qCod are what the caller reads after the dialog closes. Only this path sets
             ' them.
-            SheetHelpers.Barcode.bEnt = True
-            SheetHelpers.Barcode.qCod = qCod
+            SheetHelpers.Barcode.Entered = True
+            SheetHelpers.Barcode.Code = qCod
             ' The three settings are saved only on a successful entry. Cancelling keeps the
             ' previous values.
             DataLoader.LocalSettings.nBcfLenS = SheetHelper.nXta_Get(XtaSet1, 1, 1)
@@ -277,12 +277,12 @@ Public Class BarcodeVerificationForm
 
         ' The first showing centres the form and clears the flag. Later showings return to the
         ' last saved position.
-        If SheetHelpers.Barcode.bFst Then
-            SheetHelpers.Barcode.bFst = False
+        If SheetHelpers.Barcode.IsFirst Then
+            SheetHelpers.Barcode.IsFirst = False
             Call AppUtilities.a_FrmCtr(Me, False)
         Else
             With Me
-                .Left = SheetHelpers.Barcode.nLft
+                .Left = SheetHelpers.Barcode.Left
                 .Top = SheetHelpers.Barcode.nTop
             End With
         End If
@@ -312,10 +312,10 @@ Public Class BarcodeVerificationForm
         '
         With SheetHelper.CurrentSettings
             .nOprMod = 11
-            .bCelEdt = True
+            .CellEditEnabled = True
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 0
+            .BorderStyleIndex = 0
             Call SheetHelper.InitializeSheet(XtaSet1)
         End With
         '

@@ -53,7 +53,7 @@ Public Class ClassSettingsForm
     Private Sub ClassSettingsForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '項目情報一時作成
-        ReDim DataLoader.HeaderTable(SheetHelpers.o1Max.nClaS + 1)
+        ReDim DataLoader.HeaderTable(SheetHelpers.o1Max.MaxClasses + 1)
         DataLoader.HeaderTable = DataLoader.Headers
 
         DataLoader.HeaderWork = New DataLoader.HdaStr
@@ -64,7 +64,7 @@ Public Class ClassSettingsForm
         ExtendedSheet.Visible = False
 
         ' The form opens on the class in use by the current group, not on class 1.
-        n2Cla = SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).nCla    '呼び出し時のクラス
+        n2Cla = SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).ClassNumber    '呼び出し時のクラス
 
         AppUtilities.a_FrmHid(Me)
         aHed_Prp()       'プロパティ 
@@ -304,12 +304,12 @@ Public Class ClassSettingsForm
         Dim nClaNew As Integer = 0          'クラス変更
 
         SheetHelpers.ResetSelectionState()                           'クラス選択初期
-        SheetHelpers.SelectionState.qKnd = "cla"                     'クラス選択
-        SheetHelpers.SelectionState.nSel = n2Cla                   '現在のクラス
+        SheetHelpers.SelectionState.Kind = "cla"                     'クラス選択
+        SheetHelpers.SelectionState.Selected = n2Cla                   '現在のクラス
         DialogLauncher.RunCommand("sel1", "")                    'クラス選択実行
-        If SheetHelpers.SelectionState.bEnt = False Then Return          'クラス選択をキャンセル
+        If SheetHelpers.SelectionState.Entered = False Then Return          'クラス選択をキャンセル
 
-        nClaNew = SheetHelpers.SelectionState.nSel
+        nClaNew = SheetHelpers.SelectionState.Selected
         ' Sheet edits stay on screen, and are stored only by aHed_SetDat below.
         If n2Cla = nClaNew Then Return
 
@@ -375,7 +375,7 @@ Public Class ClassSettingsForm
         ' The pasted values exist only in memory, so the form counts as changed.
         b2Chg = True
 
-        If DataLoader.LocalSettings.bChkDiaFin = True Then
+        If DataLoader.LocalSettings.DiaFinishChecked = True Then
             AppUtilities.q0Msg = "クラス設定値を貼り付けました。"
             AppUtilities.q0Ttl = "■ クラス設定値貼付 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)
@@ -392,29 +392,29 @@ Public Class ClassSettingsForm
     Private Sub aHed_Edi()
 
         'クラスコントロール
-        ClassGroup.Visible = SheetHelpers.o1Max.nClaS > 1
+        ClassGroup.Visible = SheetHelpers.o1Max.MaxClasses > 1
 
         With XtaGen1
 
 
             '一般----------------------------------------------------------------------------------------------
 
-            .Rows(1).Hidden = Not SheetHelpers.Features.bSir        '住所CD1追加CD名称設定
+            .Rows(1).Hidden = Not SheetHelpers.Features.SirEnabled        '住所CD1追加CD名称設定
             .Rows(4).Hidden = Not SheetHelpers.Features.bNot        '項目値が0の時は空欄にする行 追加機能行
-            .Rows(6).Hidden = Not SheetHelpers.Features.bBcdG        'バーコードGSを生成する
+            .Rows(6).Hidden = Not SheetHelpers.Features.BarcodeGenerate        'バーコードGSを生成する
             .Rows(8).Hidden = Not SheetHelpers.Features.bZipAdr        '郵便/住所対応行
             .Rows(9).Hidden = Not SheetHelpers.Features.bZipAdr
-            .Rows(10).Hidden = Not SheetHelpers.Features.bSir
-            .Rows(11).Hidden = Not SheetHelpers.Features.bSir
-            .Rows(12).Hidden = Not SheetHelpers.Features.bSir
-            .Rows(14).Hidden = Not SheetHelpers.Features.bMal        'MAIL
-            .Rows(16).Hidden = Not SheetHelpers.Features.bBrw        'WEB
+            .Rows(10).Hidden = Not SheetHelpers.Features.SirEnabled
+            .Rows(11).Hidden = Not SheetHelpers.Features.SirEnabled
+            .Rows(12).Hidden = Not SheetHelpers.Features.SirEnabled
+            .Rows(14).Hidden = Not SheetHelpers.Features.MailEnabled        'MAIL
+            .Rows(16).Hidden = Not SheetHelpers.Features.Browse        'WEB
             .Rows(17).Hidden = Not SheetHelpers.Features.bMap
             .Rows(18).Hidden = Not SheetHelpers.Features.bMap
             .Rows(19).Hidden = Not SheetHelpers.Features.bMap
             .Rows(20).Hidden = Not SheetHelpers.Features.bAgeYearS
             .Rows(21).Hidden = Not SheetHelpers.Features.bAgeYearS
-            .Rows(22).Hidden = Not SheetHelpers.Features.bSkd        'スケジュール
+            .Rows(22).Hidden = Not SheetHelpers.Features.SkdEnabled        'スケジュール
 
         End With
 
@@ -433,10 +433,10 @@ Public Class ClassSettingsForm
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))     '初期スタイル定義
 
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 5
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
 
         SheetHelper.InitializeSheet(BasicSheet)                        '初期化
 
@@ -466,10 +466,10 @@ Public Class ClassSettingsForm
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))     '初期スタイル定義
 
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 5
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
 
         SheetHelper.InitializeSheet(HistorySheet)                        '初期化
         SheetHelper.aXta_RowClr(HistorySheet, AppData.o1ClrEdt1, AppData.o1ClrEdt2)     'アクティブ非アクティブ色
@@ -482,10 +482,10 @@ Public Class ClassSettingsForm
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
 
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 5
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
 
         SheetHelper.InitializeSheet(ExtendedSheet)                         '初期化
         SheetHelper.aXta_RowClr(ExtendedSheet, AppData.o1ClrEdt1, AppData.o1ClrEdt2)        'アクティブ非アクティブ色
@@ -499,10 +499,10 @@ Public Class ClassSettingsForm
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
 
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 5
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
 
         SheetHelper.InitializeSheet(XtaGen1)                        '初期化
 
@@ -691,7 +691,7 @@ Public Class ClassSettingsForm
 
         b2Chg = False
 
-        If DataLoader.LocalSettings.bChkDiaFin = True Then
+        If DataLoader.LocalSettings.DiaFinishChecked = True Then
             AppUtilities.q0Msg = "保存しました。"
             AppUtilities.q0Ttl = "■ ファイル保存 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)

@@ -114,13 +114,13 @@ Public Class ConditionListForm
 
         SheetHelper.aXta_DoEvents(DataSheet)
 
-        DataLoader.MasterData.nPrc = 1
+        DataLoader.MasterData.MasterPrice = 1
 
         SheetHelpers.aZzc_Mas("scc", nXX, nYY, SheetHelper.qXta_Get(DataSheet, nXX, nYY, 1, False))
 
         ' The cell is written and marked changed only when a master value was actually chosen.
-        If DataLoader.MasterData.bEnt Then
-            SheetHelper.aXta_SetTxt(DataSheet, nXX, nYY, DataLoader.MasterData.qSel, 1)
+        If DataLoader.MasterData.MasterEntry Then
+            SheetHelper.aXta_SetTxt(DataSheet, nXX, nYY, DataLoader.MasterData.MasterSelection, 1)
             b2Chg = True
         End If
     End Sub
@@ -138,18 +138,18 @@ Public Class ConditionListForm
 
         SheetHelper.CurrentSettings.nOprMod = 11
 
-        SheetHelper.CurrentSettings.bCelEdt = False
+        SheetHelper.CurrentSettings.CellEditEnabled = False
 
         SheetHelper.CurrentSettings.bResizeCol = True
 
         SheetHelper.CurrentSettings.nScrBar = 5
 
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
 
         ' Number of rows in the range. For example, 5 to 7 gives 3.
         SheetHelper.CurrentSettings.nRowS = (SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt) + 1
 
-        SheetHelper.CurrentSettings.nCelBakClr = -1
+        SheetHelper.CurrentSettings.CellBackColorMode = -1
 
         SheetHelper.InitializeSheet(DataSheet)
 
@@ -161,7 +161,7 @@ Public Class ConditionListForm
 
             For nX = 1 To 36
                 nRowMax += 1
-                SheetHelper.aXta_FmtTxt(DataSheet, nRowMax, -1, SheetHelpers.HeaderState.bImeA(nX), 60, False)
+                SheetHelper.aXta_FmtTxt(DataSheet, nRowMax, -1, SheetHelpers.HeaderState.ImeEnabled(nX), 60, False)
             Next
 
             For nX = 1 To 12
@@ -214,12 +214,12 @@ Public Class ConditionListForm
         Dim nXta As Integer = 0
         Dim nRow As Integer = 0
 
-        Dim qSvrNo_Key As String = SheetHelpers.Screens(2).qRsl
+        Dim qSvrNo_Key As String = SheetHelpers.Screens(2).Result
 
         ' Indexes start at 1, so entry 0 of each dimension stays unused.
         Dim qCttA(87, (SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt + 1) + 1) As String
 
-        Dim n0XtaSvr As Integer = DialogLauncher.SplashWindow.XtaAas1.MaxRows
+        Dim n0XtaSvr As Integer = DialogLauncher.SplashWindow.GridSheet.MaxRows
 
         'キー SvrNo の Row を抽出する
 
@@ -245,7 +245,7 @@ Public Class ConditionListForm
 
         'Xtaの列幅・列非表示などを設定します
 
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
             ' Only columns 3 to 74 take their width, visibility and caption from the source sheet.
             ' Columns 75 to 86 stay hidden as set in aScc_Prp.
             For nX = 3 To 74
@@ -292,14 +292,14 @@ Public Class ConditionListForm
         Dim nXta As Integer = 0
         Dim nRow As Integer = 0
 
-        Dim qSvrNo_Key As String = SheetHelpers.Screens(2).qRsl
+        Dim qSvrNo_Key As String = SheetHelpers.Screens(2).Result
 
         Dim qNow As String = AppUtilities.FormatDate(-1, False, 11)
 
         ReDim AppUtilities.LinkIntArray((SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt + 1) + 1)
 
         With DataSheet
-            For nY = 1 To DialogLauncher.SplashWindow.XtaAas1.MaxRows
+            For nY = 1 To DialogLauncher.SplashWindow.GridSheet.MaxRows
 
                 '抽出条件. キー SvrNo の Row を抽出する
 
@@ -339,12 +339,12 @@ Public Class ConditionListForm
             Exit Function
         End If
 
-        SheetHelpers.ChangeRange.bEnt = True
+        SheetHelpers.ChangeRange.Entered = True
 
         b2Chg = False
 
         ' The confirmation box appears only when that setting is on.
-        If DataLoader.LocalSettings.bChkDiaFin Then
+        If DataLoader.LocalSettings.DiaFinishChecked Then
             AppUtilities.q0Msg = "保存しました。"
             AppUtilities.q0Ttl = "■ 条件抽出一覧変更ファイル保存 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)

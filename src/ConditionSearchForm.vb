@@ -329,12 +329,12 @@ Public Class ConditionSearchForm
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         ' 11 is the same operation mode value passed to aXta_KeyDwn in the KeyDown handler.
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 1
-        SheetHelper.CurrentSettings.nBdrSty = 0
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0
         SheetHelper.CurrentSettings.nRowHei = -1
-        SheetHelper.CurrentSettings.nCelBakClr = -11
+        SheetHelper.CurrentSettings.CellBackColorMode = -11
         SheetHelper.InitializeSheet(DataSheet)
         SheetHelper.aXta_RowClr(DataSheet, AppData.o1ClrEdt1, AppData.o1ClrEdt2)
         ' Row 17 is the AND/OR combo row below the sixteen condition rows.

@@ -337,10 +337,10 @@ Public Class ConditionSearchForm2
                     Case 2      ' マスタ参照
                         ' nPrc is set before the master dialog opens. If the user leaves it
                         ' without choosing (bEnt false), the text cell keeps its current value.
-                        MasterData.nPrc = 1                             ' マスタ参照パラメータ
+                        MasterData.MasterPrice = 1                             ' マスタ参照パラメータ
                         aZzc_Mas("sci", SearchState.ScienceHeader, 0, "")   ' タグ=コントロール
-                        If Not MasterData.bEnt Then Exit Sub    ' 入力された？
-                        SheetHelper.aXta_SetTxt(XtaStr1, 1, 1, MasterData.qSel, 1)
+                        If Not MasterData.MasterEntry Then Exit Sub    ' 入力された？
+                        SheetHelper.aXta_SetTxt(XtaStr1, 1, 1, MasterData.MasterSelection, 1)
                     Case 3      ' クリア
                         SheetHelper.aXta_SetTxt(XtaStr1, 1, 1, "", 1)
                 End Select
@@ -615,15 +615,15 @@ Public Class ConditionSearchForm2
         ' Keep them in step when changing one sheet's behaviour.
         With CurrentSettings
             .nOprMod = 11               ' 操作モード(11：ワーク)
-            .bCelEdt = False            ' [再設定 True/False]
+            .CellEditEnabled = False            ' [再設定 True/False]
             .bResizeCol = False         ' 列幅調整 [True/False]
             .nScrBar = 0                ' スクロールバー無し
-            .nBdrSty = 0                ' 境界線
+            .BorderStyleIndex = 0                ' 境界線
             .nRowHei = -1               ' 行高さ自動
         End With
         SheetHelper.InitializeSheet(CheckSheet)
         With CheckSheet
-            .RowHeaders(0).Caption = HeaderState.qHedA(SearchState.ScienceHeader)  ' 行ヘッダー   
+            .RowHeaders(0).Caption = HeaderState.HeaderNames(SearchState.ScienceHeader)  ' 行ヘッダー   
             ' The check sheet is protected and locked. Its value is shown only through aXta_SetBol
             ' in aSci_SetCon.
             .Protect = True                                             ' シート保護   
@@ -644,10 +644,10 @@ Public Class ConditionSearchForm2
         SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 11
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 0
+            .BorderStyleIndex = 0
             .nRowHei = -1
         End With
         SheetHelper.InitializeSheet(DateRangeSheet)
@@ -661,7 +661,7 @@ Public Class ConditionSearchForm2
                 Case 77
                     .RowHeaders(0).Caption = "更新日"               ' 行ヘッダー   
                 Case Else
-                    .RowHeaders(0).Caption = HeaderState.qHedA(SearchState.ScienceHeader)  ' 行ヘッダー   
+                    .RowHeaders(0).Caption = HeaderState.HeaderNames(SearchState.ScienceHeader)  ' 行ヘッダー   
             End Select
         End With
 
@@ -677,10 +677,10 @@ Public Class ConditionSearchForm2
         SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 11
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 0
+            .BorderStyleIndex = 0
             .nRowHei = -1
         End With
         SheetHelper.InitializeSheet(SingleDateSheet)
@@ -690,9 +690,9 @@ Public Class ConditionSearchForm2
             ' by InitializeSheet.
             Select Case SearchState.ScienceHeader
                 Case 80
-                    .RowHeaders(0).Caption = HeaderState.qAahHedA(2)         ' 行ヘッダ
+                    .RowHeaders(0).Caption = HeaderState.AahHeaderNames(2)         ' 行ヘッダ
                 Case 86
-                    .RowHeaders(0).Caption = HeaderState.qXpdHedA(2)         ' 行ヘッダ
+                    .RowHeaders(0).Caption = HeaderState.ExportHeaderNames(2)         ' 行ヘッダ
             End Select
         End With
 
@@ -710,10 +710,10 @@ Public Class ConditionSearchForm2
         SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 11               ' 操作モード(11：ワーク)
-            .bCelEdt = False            ' [再設定 True/False]
+            .CellEditEnabled = False            ' [再設定 True/False]
             .bResizeCol = False         ' 列幅調整 [True/False]
             .nScrBar = 0                ' スクロールバー無し
-            .nBdrSty = 0                ' 境界線
+            .BorderStyleIndex = 0                ' 境界線
             .nRowHei = -1               ' 行高さ自動
         End With
         SheetHelper.InitializeSheet(XtaNum1)
@@ -730,8 +730,8 @@ Public Class ConditionSearchForm2
                 ' Maps the header number to the per-field numeric format index. For example,
                 ' header 49 gives 1 and header 60 gives 12.
                 i2Hed = SearchState.ScienceHeader - 36 - 12     ' 計上金額指定Idx[00 - ]
-                SheetHelper.aXta_FmtNum(XtaNum1, 1, 1, HeaderState.bNumZero, HeaderState.bNumCmaA(i2Hed), n1KtaNum, HeaderState.nNumKtaA(i2Hed), -j1KtaNum, j1KtaNum, False, True, True, 1)              ' 1
-                SheetHelper.aXta_FmtNum(XtaNum1, 3, 1, HeaderState.bNumZero, HeaderState.bNumCmaA(i2Hed), n1KtaNum, HeaderState.nNumKtaA(i2Hed), -j1KtaNum, j1KtaNum, False, True, True, 1)              ' 2
+                SheetHelper.aXta_FmtNum(XtaNum1, 1, 1, HeaderState.bNumZero, HeaderState.NumberCommaEnabled(i2Hed), n1KtaNum, HeaderState.NumberKetaCounts(i2Hed), -j1KtaNum, j1KtaNum, False, True, True, 1)              ' 1
+                SheetHelper.aXta_FmtNum(XtaNum1, 3, 1, HeaderState.bNumZero, HeaderState.NumberCommaEnabled(i2Hed), n1KtaNum, HeaderState.NumberKetaCounts(i2Hed), -j1KtaNum, j1KtaNum, False, True, True, 1)              ' 2
         End Select
         With XtaNum1
             Select Case SearchState.ScienceHeader
@@ -742,7 +742,7 @@ Public Class ConditionSearchForm2
                 Case 76
                     .RowHeaders(0).Caption = "履歴累計数値"         ' 行ヘッダー
                 Case Else
-                    .RowHeaders(0).Caption = HeaderState.qHedA(SearchState.ScienceHeader)  ' 行ヘッダー   
+                    .RowHeaders(0).Caption = HeaderState.HeaderNames(SearchState.ScienceHeader)  ' 行ヘッダー   
             End Select
 
         End With
@@ -765,10 +765,10 @@ Public Class ConditionSearchForm2
         SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 11               ' 操作モード(11：ワーク)
-            .bCelEdt = False            ' [再設定 True/False]
+            .CellEditEnabled = False            ' [再設定 True/False]
             .bResizeCol = False         ' 列幅調整 [True/False]
             .nScrBar = 0                ' スクロールバー無し
-            .nBdrSty = 0                ' 境界線
+            .BorderStyleIndex = 0                ' 境界線
             .nRowHei = -1               ' 行高さ自動
         End With
         SheetHelper.InitializeSheet(XtaStr1)
@@ -777,8 +777,8 @@ Public Class ConditionSearchForm2
         ' disabled below, and a header matching no case keeps an empty caption and IME off.
         Select Case iHed
             Case 1 To 36
-                qHed = HeaderState.qHedA(iHed)                      ' ヘッダー
-                bIme = HeaderState.bImeA(iHed)                      ' IME
+                qHed = HeaderState.HeaderNames(iHed)                      ' ヘッダー
+                bIme = HeaderState.ImeEnabled(iHed)                      ' IME
                 bKnj = True                                         ' 漢字考慮あり
             Case 78
                 qHed = "覚書"                                       ' ヘッダー
@@ -788,11 +788,11 @@ Public Class ConditionSearchForm2
                 bIme = True                                         ' IME
             Case 81 To 84       ' 自由アドレス帳
                 ' Address-book headers 81 to 84 map to array indexes 3 to 6, so 81 gives 3.
-                qHed = HeaderState.qAahHedA(iHed - 78)                      ' ヘッダー
-                bIme = HeaderState.bAahImeA(iHed - 78)                      ' IME
+                qHed = HeaderState.AahHeaderNames(iHed - 78)                      ' ヘッダー
+                bIme = HeaderState.AahImeEnabled(iHed - 78)                      ' IME
             Case 85       ' 年末調整
-                qHed = HeaderState.qXpdHedA(1)                      ' ヘッダー
-                bIme = HeaderState.bXpdIme                          ' IME
+                qHed = HeaderState.ExportHeaderNames(1)                      ' ヘッダー
+                bIme = HeaderState.ExportImeEnabled                          ' IME
         End Select
         With XtaStr1
             SheetHelper.aXta_FmtTxt(XtaStr1, 1, 1, bIme, 60, False)

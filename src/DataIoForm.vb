@@ -200,10 +200,10 @@ Public Class DataIoForm
         Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         ' CurrentSettings is shared, so it is set here just before this sheet is initialized.
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = False
         SheetHelper.CurrentSettings.nScrBar = 0    '表示するスクロールバー=なし
-        SheetHelper.CurrentSettings.nBdrSty = 0
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0
 
         Call SheetHelper.InitializeSheet(Me.DataSheet)
         Call SheetHelper.aXta_FmtTxt(Me.DataSheet, 1, 1, False, 480, False)

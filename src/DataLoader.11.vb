@@ -563,7 +563,7 @@ Partial Friend Module DataLoader
         v += ",[qUsrNme]"
         s += ",''"
         v += ",[qPwd]"
-        s += ",'" + ReplaceApostrophes(SheetHelpers.PasswordState.qPwdSve) + "'"
+        s += ",'" + ReplaceApostrophes(SheetHelpers.PasswordState.SavedPassword) + "'"
         v += ",[qExt]"
         s += ",''"
         v += ",[qExtX]"

@@ -424,7 +424,7 @@ CloseDb:
         ' ReDim without Preserve clears all earlier counts. If the method fails partway, the
         ' groups before the failure hold fresh counts and the rest hold 0. Slot 0 and slot nGrpS +
         ' 1 are never filled.
-        ReDim LinkIntArray(o1Max.nGrpS + 1)
+        ReDim LinkIntArray(o1Max.MaxGroups + 1)
 
         Try
             qSql = "SELECT COUNT([qIdz]) FROM TblAax"
@@ -434,7 +434,7 @@ CloseDb:
 
             ' One connection object is reused for every group. It is closed at the end of each
             ' pass so the next group's file can be opened on it.
-            For ii = 1 To o1Max.nGrpS
+            For ii = 1 To o1Max.MaxGroups
                 If bMdb_Open(oCnn, q1FilA(ii), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
                 With oCmd
                     .Connection = oCnn
@@ -482,9 +482,9 @@ CloseDb:
             n0Lnk(jj) = LinkIntArray(jj)
         Next
 
-        For ii = 1 To o1Max.nGrpS
+        For ii = 1 To o1Max.MaxGroups
             ' The Then branch is empty, so groups of any other class are skipped.
-            If Groups(ii).MasterClass <> nCla Then
+            If Groups(ii).ClassNumber <> nCla Then
             Else
                 ' n0Cur starts at 0 and is the same variable for every matching group. Whatever
                 ' value these calls leave in it carries into the next group.

@@ -370,7 +370,7 @@ Lbl_Ret:
         Dim cmd As OleDbCommand
         Dim dtr As OleDbDataReader
         ' The ID sits in column 86 of whichever array is active.
-        If PrintPreviewHelper.Settings.bScf Then
+        If PrintPreviewHelper.Settings.UseScannedData Then
             qIdz = q1ScfA(86, nAasRow)
         Else
             qIdz = q1AasA(86, nAasRow)
@@ -443,7 +443,7 @@ Lbl_Ret:
             ' after it.
             qSql = _
                           "SELECT [qIdz] FROM TblAax" _
-                & SearchState.qSql _
+                & SearchState.Sql _
                 & " AND [qIdz]='" & Replace(qIdzSme, "'", "''") & "';"
             cnn = New OleDbConnection
             cmd = New OleDbCommand
@@ -496,7 +496,7 @@ Lbl_Ret:
             ReDim LinkStringArray(o1Max.nAasRowS + 1)
             qSql = _
                           "SELECT [qIdz] FROM TblAax" _
-                & SearchState.qSql _
+                & SearchState.Sql _
                 & " ORDER BY [qIdz];"
             cnn = New OleDbConnection
             cmd = New OleDbCommand
@@ -549,12 +549,12 @@ Lbl_Ret:
         Dim nGrpPos As Integer = 0
         ' nGrpS here holds the array capacity, not a group count. With 5 groups of 100 rows the
         ' arrays get 501 slots, even when only the current group is read.
-        nGrpS = o1Max.nGrpS * o1Max.nAasRowS
+        nGrpS = o1Max.MaxGroups * o1Max.nAasRowS
         ' Index 2 of the combo reads every group from 1 to o1Max.nGrpS; any other index reads only
         ' the current group.
         If LocalSettings.ScheduleGroupComboIndex = 2 Then
             nGrpPos = 1
-            nGrpMax = o1Max.nGrpS
+            nGrpMax = o1Max.MaxGroups
         Else
             nGrpPos = o1App.nGrpNow
             nGrpMax = o1App.nGrpNow

@@ -59,7 +59,7 @@ Partial Module DataLoader
                 nRowMax = AppUtilities.n_Cchg(.ExecuteScalar().ToString())
 
                 '進捗バー
-                With DialogLauncher.SplashWindow.XpgBtm1
+                With DialogLauncher.SplashWindow.ProgressBar
                     .Maximum = nRowMax
                     .Step = 1
                     .Value = 0
@@ -85,7 +85,7 @@ Partial Module DataLoader
                         ' The bar moves in steps of nRowPgb. With 25 rows it shows 10 and 20
                         ' during the loop and reaches 25 only when set to Maximum after the loop.
                         If nRowNow Mod nRowPgb = 0 Then
-                            With DialogLauncher.SplashWindow.XpgBtm1
+                            With DialogLauncher.SplashWindow.ProgressBar
                                 If .Value < nRowMax Then
                                     .Value += nRowPgb
                                 End If
@@ -94,7 +94,7 @@ Partial Module DataLoader
                         End If
 
                         '非screen
-                        AppData.q1AasA(1, nRowNow) = SheetHelpers.Screens(1).qRsl
+                        AppData.q1AasA(1, nRowNow) = SheetHelpers.Screens(1).Result
 
                         ' Field groups map to fixed indexes: qStr01-36 to 3-38, qDte01-12 to
                         ' 39-50, dNum01-12 to 51-62, bChk01-12 to 63-74. For example, qStr10 lands
@@ -292,7 +292,7 @@ Partial Module DataLoader
                 .Dispose()
             End With
 
-            With DialogLauncher.SplashWindow.XtaAas1
+            With DialogLauncher.SplashWindow.GridSheet
                 .Redraw = False
                 .MaxRows = 0
                 ' MaxRows is set to 0 first so the existing rows are dropped before the new count
@@ -305,7 +305,7 @@ Partial Module DataLoader
                 ' not necessarily this sheet.
                 System.Windows.Forms.SendKeys.Send("^{Down}")
 
-                With DialogLauncher.SplashWindow.XpgBtm1
+                With DialogLauncher.SplashWindow.ProgressBar
                     .Value = .Maximum
                     ' The half-second pause keeps the full bar on screen before LodAas_Exit resets
                     ' it to 0.
@@ -331,7 +331,7 @@ Partial Module DataLoader
 
 LodAas_Exit:
         ' This runs on success and failure alike, so the bar is always left at 0.
-        With DialogLauncher.SplashWindow.XpgBtm1
+        With DialogLauncher.SplashWindow.ProgressBar
             .Value = 0
             .Refresh()
         End With
@@ -595,7 +595,7 @@ LodAax_Exit:
             With o1StmR
                 ' The file holds four lines per column, in the order Aas, Aab, Aah, Xpd. For
                 ' example, column 3's Aah width is on line (3 - 1) * 4 + 3 = 11.
-                For nLin = 1 To SheetHelpers.o1Max.nClaS
+                For nLin = 1 To SheetHelpers.o1Max.MaxClasses
                     'ファイルを読み込む
                     qLin = .ReadLine
                     '属性

@@ -30,7 +30,7 @@ Partial Module DataLoader
                 ' Headers is filled from index 1 up to nClaS, so the array must already reach
                 ' nClaS, and index 0 is not touched. Every class is looked up under the same fixed
                 ' qIdz value.
-                For p As Integer = 1 To SheetHelpers.o1Max.nClaS
+                For p As Integer = 1 To SheetHelpers.o1Max.MaxClasses
 
                     q0Sql = "SELECT * FROM TblHed" & _
                             " WHERE [qIdz]='1000000000000000'" & _
@@ -273,7 +273,7 @@ Partial Module DataLoader
                 LocalSettings.MailUser = .ReadLine
                 ' Only the mail password passes through q_PwdDec. Every other line is taken as
                 ' stored.
-                LocalSettings.MailPassword = q_PwdDec(.ReadLine)
+                LocalSettings.MailPassword = q_PwdDec(.ReadLine, False)
                 LocalSettings.MailBcc = .ReadLine
                 LocalSettings.DlsChecked = .ReadLine
                 LocalSettings.DlhChecked = .ReadLine
@@ -428,7 +428,7 @@ Partial Module DataLoader
         If MasterData.MasterClass = -1 Then
             'マスター全種の連結
             Dim o0Clp As New System.Text.StringBuilder
-            For z As Integer = 1 To SheetHelpers.o1Max.nClaS
+            For z As Integer = 1 To SheetHelpers.o1Max.MaxClasses
                 q0FilMas = BuildMasterFileName(MasterData.MasterKind, z, bRetFil)
                 q0ClpMas = ""
                 If bRetFil = True Then

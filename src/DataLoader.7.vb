@@ -173,7 +173,7 @@ Partial Module DataLoader
                 Dim dr As OleDbDataReader = .ExecuteReader()
                 If dr.Read() Then
                     ' ToString turns a null column into an empty string instead of throwing.
-                    SheetHelpers.PasswordState.qPwdSve = dr("qPwd").ToString().TrimEnd()
+                    SheetHelpers.PasswordState.SavedPassword = dr("qPwd").ToString().TrimEnd()
                 End If
                 dr.Close()
                 .Dispose()
@@ -203,8 +203,8 @@ Partial Module DataLoader
         LoadGroupPasswords = False
         Dim nGrp As Integer = 0
         Dim qPwd As String = ""
-        ReDim LinkStringArray(o1Max.nGrpS + 1)
-        For nGrp = 1 To o1Max.nGrpS
+        ReDim LinkStringArray(o1Max.MaxGroups + 1)
+        For nGrp = 1 To o1Max.MaxGroups
             If Not LoadGroupPassword(nGrp, qPwd, nRetErr, qRetErr) Then Exit Function
             LinkStringArray(nGrp) = qPwd
         Next

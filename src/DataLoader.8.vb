@@ -46,7 +46,7 @@ Partial Module DataLoader
 
             '更新
             With MainWindow
-                .XpnLft1.Focus()
+                .LeftExpander.Focus()
                 qSetSql = qZzf_SetSqlAax(nSgn, nDatMur, nDatMit, nCnt, dSryKei, qIdz, qCmtXtd, qZipXtd, qColVal)
                 With oCmd
                     .CommandText = "UPDATE TblAax SET " & qSetSql & " WHERE [qIdz]=?;"
@@ -66,7 +66,7 @@ Partial Module DataLoader
                 End If
 
                 'グリッド描画
-                With SplashWindow.XtaAas1
+                With SplashWindow.GridSheet
                     '書込み行
                     nWrtRow = .ActivePosition.Row + 1
                     'グリッドに格納する列配列値を作成する
@@ -183,7 +183,7 @@ Partial Module DataLoader
         Try
             sw = New StreamWriter(q1FilCol, False, System.Text.Encoding.GetEncoding("shift_jis"))
             With sw
-                For nCls = 1 To o1Max.nClaS
+                For nCls = 1 To o1Max.MaxClasses
                     .WriteLine(o1ColA(nCls).AasClipboardWidth)
                     .WriteLine(o1ColA(nCls).AabClipboardWidth)
                     .WriteLine(o1ColA(nCls).AahClipboardWidth)
@@ -237,7 +237,7 @@ Partial Module DataLoader
                 .ExecuteNonQuery()
 
                 '追加
-                For nCls = 1 To o1Max.nClaS
+                For nCls = 1 To o1Max.MaxClasses
                     qSetSql = qZzf_SetSqlHed(nCls)
                     .CommandText = "INSERT INTO TblHed" & qSetSql & ";"
                     .ExecuteNonQuery()
@@ -687,7 +687,7 @@ Partial Module DataLoader
         Dim nCls As Integer
         Dim bArrErr As Boolean = False
 
-        For nCls = 1 To o1Max.nGrpS
+        For nCls = 1 To o1Max.MaxGroups
             If Not SavePasswordGroup(nCls, LinkStringArray(nCls), nRetErr, qRetErr) Then
                 bArrErr = True
             End If

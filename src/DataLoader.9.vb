@@ -87,7 +87,7 @@ EndProc:
                 .Transaction = Trn
                 .CommandType = CommandType.Text
                 ''------------------------------
-                For nRowC = 1 To SplashWindow.XtaAas1.MaxRows
+                For nRowC = 1 To SplashWindow.GridSheet.MaxRows
                     Pwg1q = False
                     ' Each sheet row is looked up in the changed rows, so the work grows with rows
                     ' times changes.

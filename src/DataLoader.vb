@@ -280,7 +280,7 @@ Partial Module DataLoader
                 AppUtilities.q0Msg = "重複禁止項目に、すでに同一データがあります。" _
                             & vbCrLf & vbCrLf & vbCrLf _
                             & "　　重複禁止項目： " _
-                            & SheetHelpers.HeaderState.qHedA(SheetHelpers.HeaderState.nHedNot) _
+                            & SheetHelpers.HeaderState.HeaderNames(SheetHelpers.HeaderState.nHedNot) _
                             & vbCrLf & vbCrLf _
                             & "　　重複データ： " _
                             & qGet _
@@ -382,7 +382,7 @@ Partial Module DataLoader
 
         ' With the unique feature off or not enabled locally, nothing is locked and the call
         ' succeeds. nRetUse is left as the caller passed it.
-        If SheetHelpers.Features.bUni = False Or LocalSettings.UniChecked = False Then
+        If SheetHelpers.Features.UnicodeEnabled = False Or LocalSettings.UniChecked = False Then
             HandleUniqueUsage = True
             Exit Function
         End If
@@ -662,11 +662,11 @@ Partial Module DataLoader
         Dim nMyn As Integer = 0
         ' The label shows a one-based position over the file count. With nGrpS = 4 and nMyn = 2 it
         ' reads "3/5", since groups run from 0 through nGrpS inclusive.
-        Dim qDsp2 As String = "/" & (SheetHelpers.o1Max.nGrpS + 1).ToString
+        Dim qDsp2 As String = "/" & (SheetHelpers.o1Max.MaxGroups + 1).ToString
 
         Try
 
-            For nMyn = 0 To SheetHelpers.o1Max.nGrpS
+            For nMyn = 0 To SheetHelpers.o1Max.MaxGroups
                 If AppUtilities.b_Dir1(AppData.q1FilA(nMyn), bFil, nRetErr, qRetErr) = False Then Exit Function
                 With oXlb
                     .Text = "ファイル処理中です・・・ " _

@@ -98,7 +98,7 @@ Partial Module DataLoader
 
                     ' Positions 1 and 2 of the tab-separated row hold the group label and an empty
                     ' cell, so the first column read lands at position 3.
-                    qFldT = "[" + nGrp.ToString + "] " + SheetHelpers.Groups(nGrp).qGrp + vbTab + vbTab
+                    qFldT = "[" + nGrp.ToString + "] " + SheetHelpers.Groups(nGrp).GroupName + vbTab + vbTab
                     o1Sb.Append(qFldT)
 
                     For nFldS = 3 To 86
@@ -329,7 +329,7 @@ Partial Module DataLoader
 
             bRetNav = bMdb_Close(o1Cnct, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
-            With SplashWindow.XtaAas1
+            With SplashWindow.GridSheet
                 nRowC = .MaxRows
                 ' ReDim Preserve can only grow the last dimension, so the 87 fields stay and rows
                 ' are added. For example, MaxRows 10 with 2 records fills rows 11 and 12.

@@ -31,7 +31,7 @@ Public Class DepositForm
         Call aCst_SetCon()
 
         '----- 処理終了時の戻り値をセット -----------------------
-        SheetHelpers.Z16State.nKnd = 20
+        SheetHelpers.Z16State.Kind = 20
 
         '----- フォームを表示する -------------------------------
         Call AppUtilities.a_FrmCtr(Me, False)
@@ -64,14 +64,14 @@ Public Class DepositForm
 
         ' Tab 0 (normal) gives 21 and tab 1 (correction) gives 22. This replaces the 20 set on
         ' Shown, so the caller can tell confirm from cancel.
-        SheetHelpers.Z16State.nKnd = 21 + Me.XtbCst1.SelectedIndex
+        SheetHelpers.Z16State.Kind = 21 + Me.XtbCst1.SelectedIndex
 
         ' Both tabs' flags are stored whatever tab is chosen; nKnd records which tab that was.
         SheetHelpers.Z16State.bNorNum = Me.ChkNor1.Checked
-        SheetHelpers.Z16State.bNorMrk = Me.ChkNor2.Checked
+        SheetHelpers.Z16State.NormalMark = Me.ChkNor2.Checked
 
         SheetHelpers.Z16State.bCorNum = Me.ChkCor1.Checked
-        SheetHelpers.Z16State.bCorMrk = Me.ChkCor2.Checked
+        SheetHelpers.Z16State.CorrectMark = Me.ChkCor2.Checked
 
         Me.Close()
 
@@ -103,7 +103,7 @@ Public Class DepositForm
         Dim Wk As String = ""
 
         '----- 対象表示 -----------------------------------------
-        Select Case SheetHelpers.Z16State.nKnd
+        Select Case SheetHelpers.Z16State.Kind
             ' nKnd here is still the caller's target kind; Shown overwrites it with 20 only after
             ' this runs.
             Case 11

@@ -352,15 +352,15 @@ Public Class DepositListForm
         ' The flags are reset before the dialog runs, so only choices made in this dialog count.
         ' The dialog is given 11, 12 or 13 (z2ColSta + nKnd), and after it returns, processing
         ' runs only if nKnd has become 21.
-        SheetHelpers.Z16State.nKnd = z2ColSta + nKnd : SheetHelpers.Z16State.bNorNum = False : SheetHelpers.Z16State.bNorMrk = False : SheetHelpers.Z16State.bCorNum = False : SheetHelpers.Z16State.bCorMrk = False : DialogLauncher.RunCommand("z162", "")
-        Select Case SheetHelpers.Z16State.nKnd
+        SheetHelpers.Z16State.Kind = z2ColSta + nKnd : SheetHelpers.Z16State.bNorNum = False : SheetHelpers.Z16State.NormalMark = False : SheetHelpers.Z16State.bCorNum = False : SheetHelpers.Z16State.CorrectMark = False : DialogLauncher.RunCommand("z162", "")
+        Select Case SheetHelpers.Z16State.Kind
             Case 20
             Case 21                                                      ' 行処理
                 If SheetHelpers.Z16State.bNorNum = True Then b2IdxNum = True
-                If SheetHelpers.Z16State.bNorMrk = True Then b2IdxMrk = True
+                If SheetHelpers.Z16State.NormalMark = True Then b2IdxMrk = True
                 ' With neither count nor mark chosen there is nothing to write, so the rows are
                 ' left untouched.
-                If SheetHelpers.Z16State.bNorNum = False And SheetHelpers.Z16State.bNorMrk = False Then Exit Sub
+                If SheetHelpers.Z16State.bNorNum = False And SheetHelpers.Z16State.NormalMark = False Then Exit Sub
                 aCst_PrcNor(nKnd, b2IdxNum, b2IdxMrk)                    ' 行処理を実行
             Case 22
         End Select
@@ -518,8 +518,8 @@ Public Class DepositListForm
 
         '■----- スプレッドシートのプロパティをセット
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))    ' 共通部品変数をセット
-        SheetHelper.CurrentSettings.nOprMod = 11 : SheetHelper.CurrentSettings.bCelEdt = False                   ' 単一セル選択に設定
-        SheetHelper.CurrentSettings.bResizeCol = True : SheetHelper.CurrentSettings.nScrBar = 5 : SheetHelper.CurrentSettings.nBdrSty = 2 : SheetHelper.CurrentSettings.nRowS = DialogLauncher.SplashWindow.XtaAas1.MaxRows  ' 印刷時枠スタイル＝点線（2）用にセット
+        SheetHelper.CurrentSettings.nOprMod = 11 : SheetHelper.CurrentSettings.CellEditEnabled = False                   ' 単一セル選択に設定
+        SheetHelper.CurrentSettings.bResizeCol = True : SheetHelper.CurrentSettings.nScrBar = 5 : SheetHelper.CurrentSettings.BorderStyleIndex = 2 : SheetHelper.CurrentSettings.nRowS = DialogLauncher.SplashWindow.GridSheet.MaxRows  ' 印刷時枠スタイル＝点線（2）用にセット
         SheetHelper.InitializeSheet(GridSheet)                           ' シート初期化
         For n2Col = 1 To z2ColBik
             Select Case n2Col
@@ -616,8 +616,8 @@ Public Class DepositListForm
 
         '■----- データを書き込む
         If DataLoader.ProcessClipboard(12, GridSheet, z2ColIdz, "", "") = True Then
-            b2Chg = False : SheetHelpers.Z16State.bChg = True
-            If DataLoader.LocalSettings.bChkDiaFin = True Then
+            b2Chg = False : SheetHelpers.Z16State.Changed = True
+            If DataLoader.LocalSettings.DiaFinishChecked = True Then
                 AppUtilities.q0Msg = "保存しました。" : AppUtilities.q0Ttl = "■ ファイル保存 ■" : AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)
             End If
             bCst_Sve = True

@@ -18,7 +18,7 @@ Public Class DepositSelectionForm
         '
         ' 終了処理
         '
-        SheetHelper.aXta_ColFil(GridSheet, 2, DataLoader.o1ColA(SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).nCla).qClpAasCW)
+        SheetHelper.aXta_ColFil(GridSheet, 2, DataLoader.o1ColA(SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).ClassNumber).AasClipboardWidth)
         '
     End Sub
     ''' <summary>
@@ -30,7 +30,7 @@ Public Class DepositSelectionForm
         '
         SetProperties()
         '
-        SheetHelper.aXta_ColFil(GridSheet, 1, DataLoader.o1ColA(SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).nCla).qClpAasCW)
+        SheetHelper.aXta_ColFil(GridSheet, 1, DataLoader.o1ColA(SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).ClassNumber).AasClipboardWidth)
         SheetHelpers.FormatHeaders("aas")
         SheetHelpers.aZzc_AasFixCol(GridSheet)
         ' カスタマイズ
@@ -82,13 +82,13 @@ Public Class DepositSelectionForm
         ConfigTimer.Enabled = False
         ' A setting of 1 starts the quick search and 2 starts the barcode search, each only if
         ' that feature is enabled. Any other value does nothing.
-        Select Case DataLoader.LocalSettings.nCboIpfBcf
+        Select Case DataLoader.LocalSettings.IpfBcfComboIndex
             Case 1
-                If SheetHelpers.Features.bIpf Then
+                If SheetHelpers.Features.ImportFind Then
                     SheetHelpers.QuickFind(True)
                 End If
             Case 2
-                If SheetHelpers.Features.bBcdG Then
+                If SheetHelpers.Features.BarcodeGenerate Then
                     SheetHelpers.SearchBarcodeRow()
                 End If
         End Select
@@ -107,7 +107,7 @@ Public Class DepositSelectionForm
     Private Sub GridSheet_CellDoubleClick(sender As Object, e As GrapeCity.Win.ElTabelleSheet.ClickEventArgs) _
                     Handles GridSheet.CellDoubleClick
         '
-        DialogLauncher.MainWindow.aAaa_Aaa("")
+        DialogLauncher.MainWindow.ResolveCategory("")
     End Sub
     ''' <summary>
     ''' CellNotifyイベント
@@ -172,7 +172,7 @@ Public Class DepositSelectionForm
         If e.KeyCode = Keys.Enter Then
             ' Enter opens the record the same way a double-click does and is not passed on to the
             ' sheet key handler.
-            DialogLauncher.MainWindow.aAaa_Aaa("")
+            DialogLauncher.MainWindow.ResolveCategory("")
         Else
             SheetHelper.aXta_KeyDwn(GridSheet, e, 20, lbEnb, lbVis)
         End If
@@ -217,10 +217,10 @@ Public Class DepositSelectionForm
         '画面のフォントの色グレーを取得
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         SheetHelper.CurrentSettings.nOprMod = 21
-        SheetHelper.CurrentSettings.bCelEdt = False 'TRUEの場合、ダブルクリックで入力開始できる
+        SheetHelper.CurrentSettings.CellEditEnabled = False 'TRUEの場合、ダブルクリックで入力開始できる
         SheetHelper.CurrentSettings.bResizeCol = True
         SheetHelper.CurrentSettings.nScrBar = 5
-        SheetHelper.CurrentSettings.nBdrSty = 2
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2
         ' InitializeSheet uses the CurrentSettings values set above, so they must be assigned
         ' before this call.
         SheetHelper.InitializeSheet(GridSheet)
@@ -258,12 +258,12 @@ Public Class DepositSelectionForm
     ''' </summary>
     Private Sub OpenDepositList()
         ' 入金データに対して更新ありのフラグ
-        SheetHelpers.Z16State.bChg = False
+        SheetHelpers.Z16State.Changed = False
         ' 「入金一覧」画面を起動する
         DialogLauncher.RunCommand("z161", "")
         '
         ' 再表示処理
-        If SheetHelpers.Z16State.bChg = True Then
+        If SheetHelpers.Z16State.Changed = True Then
             ' This is reached only when the deposit list set bChg. The flag is cleared just before
             ' launch, so only changes made during this visit cause a refresh.
             AppUtilities.q0Msg = "「入金一覧」でデータが変更されましたので、「一覧選択」画面の表示を更新します。"

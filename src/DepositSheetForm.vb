@@ -83,10 +83,10 @@ Public Class DepositSheetForm
 
         'スプレッド個別の初期設定
         CurrentSettings.nOprMod = 12                                'データモード
-        CurrentSettings.bCelEdt = False                             'セル矩形処理
+        CurrentSettings.CellEditEnabled = False                             'セル矩形処理
         CurrentSettings.bResizeCol = False                          'ロード後スコープサイズ変更
         CurrentSettings.nScrBar = 5                                 'スクロールバー表示
-        CurrentSettings.nBdrSty = 2                                 '罫線処理
+        CurrentSettings.BorderStyleIndex = 2                                 '罫線処理
         ' Last processed row, 1-based: year rows start at row 11, so 9 years end at row 11 + 9 - 1
         ' = 19.
         CurrentSettings.nRowS = z2RowMrk + nMrkS - 1                '処理行最終
@@ -134,7 +134,7 @@ Public Class DepositSheetForm
         Dim vItmAry(11) As String               '項目データ配列
         Dim vRowAry(0) As String                '対象行データ配列
 
-        With DialogLauncher.SplashWindow.XtaAas1    '請求書入力のシート
+        With DialogLauncher.SplashWindow.GridSheet    '請求書入力のシート
 
             '明細行の位置を取得
             nRow = .ActivePosition.Row + 1      '明細行セット(1オリジン)

@@ -295,18 +295,18 @@ Module DialogLauncher
         ' The reset must run before qKnd is set. Otherwise the reset could clear the "drv" request
         ' to the selection window.
         SheetHelpers.ResetSelectionState()
-        SheetHelpers.SelectionState.qKnd = "drv"
+        SheetHelpers.SelectionState.Kind = "drv"
         ' This reenters RunCommand and shows the selection window modally before the sync window.
         ' Its result is read from SelectionState afterwards.
         RunCommand("sel1")
         ' If the selection was not confirmed, the sync window is never shown and qDkoPth keeps its
         ' old value.
-        If SheetHelpers.SelectionState.bEnt = False Then
+        If SheetHelpers.SelectionState.Entered = False Then
             Exit Sub
         End If
         ' The folder is appended to the selected value. For example, a selection of "E:" gives
         ' "E:\DokoKob5\".
-        SheetHelpers.o1App.qDkoPth = SheetHelpers.SelectionState.qSel & "\DokoKob5\"
+        SheetHelpers.o1App.DkoPath = SheetHelpers.SelectionState.SelectedText & "\DokoKob5\"
         l2fst5.Cursor = Cursors.WaitCursor  ' カーソルを砂時計にする
         ' 起動処理
         l2fst5.ShowDialog()
@@ -452,12 +452,12 @@ Module DialogLauncher
         Dim l2myn1 As MyNumberForm
         ' The password window runs only when nMyn is 3. For any other value, bSme is not touched
         ' here, so the value left by earlier code decides whether the window opens.
-        Select Case SheetHelpers.Features.nMyn
+        Select Case SheetHelpers.Features.MynumberKind
             Case 3
-                SheetHelpers.PasswordState.qKnd = "chk"
+                SheetHelpers.PasswordState.Kind = "chk"
                 ' Cleared before the password window is shown, so closing it without a match keeps
                 ' the form closed.
-                SheetHelpers.PasswordState.bSme = False
+                SheetHelpers.PasswordState.SameAsSaved = False
                 l2pwd1 = New PasswordForm
                 With l2pwd1
                     .Cursor = Cursors.WaitCursor  ' カーソルを砂時計にする
@@ -469,7 +469,7 @@ Module DialogLauncher
                     .Dispose()
                 End With
         End Select
-        If SheetHelpers.PasswordState.bSme = False Then
+        If SheetHelpers.PasswordState.SameAsSaved = False Then
             Exit Sub
         End If
 
@@ -530,19 +530,19 @@ Module DialogLauncher
 
 
         ' 起動処理
-        PrintPreviewHelper.Settings.bExe = False
+        PrintPreviewHelper.Settings.IsStandalone = False
         l2pra1.ShowDialog()
 
         ' ウインドウ破棄
         l2pra1.Dispose()
         ' Output follows only when the dialog set bExe. Closing it without that set ends here.
-        If PrintPreviewHelper.Settings.bExe = True Then
+        If PrintPreviewHelper.Settings.IsStandalone = True Then
             ' LocalWork takes the LocalSettings value before the preview or print window runs.
             DataLoader.LocalWork = DataLoader.LocalSettings
 
             ' Flow 12 opens the preview window. Every other value goes straight to the print
             ' progress window. Both go back through RunCommand.
-            Select Case PrintPreviewHelper.Settings.nKndFlw
+            Select Case PrintPreviewHelper.Settings.FlowKind
                 Case 12
                     RunCommand("prv1")
                 Case Else

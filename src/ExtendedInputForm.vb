@@ -12,7 +12,7 @@ Partial Public Class ExtendedInputForm
         ' FormClosing runs for every way of closing, so the rows go back to the calling window's
         ' fields even when the title bar is used to close.
         aXpd_SetDat()
-        SheetHelper.aXta_ColFil(DataSheet, 2, DataLoader.LocalSettings.qClpXpdCW)
+        SheetHelper.aXta_ColFil(DataSheet, 2, DataLoader.LocalSettings.ClipboardXpdWidth)
 
     End Sub
 
@@ -25,7 +25,7 @@ Partial Public Class ExtendedInputForm
         AppUtilities.a_FrmHid(Me)
 
         aXpd_Prp()
-        SheetHelper.aXta_ColFil(DataSheet, 1, DataLoader.LocalSettings.qClpXpdCW)
+        SheetHelper.aXta_ColFil(DataSheet, 1, DataLoader.LocalSettings.ClipboardXpdWidth)
 
         ' The master label and the master keys in KeyDown apply only when the configured customer
         ' matches this name.
@@ -95,18 +95,18 @@ Partial Public Class ExtendedInputForm
                                     'マスタ登録
                                     n1Row = DataSheet.ActivePosition.Row + 1
                                     SheetHelper.aXta_DoEvents(DataSheet)
-                                    DataLoader.MasterData.nPrc = 2
+                                    DataLoader.MasterData.MasterPrice = 2
                                     SheetHelpers.aZzc_Mas("xpd", 2, n1Row, SheetHelper.qXta_Get(DataSheet, 1, n1Row, 1, False))
                                     SendKeys.Send("%{DOWN}")
                                 Else
                                     'マスタ呼出
                                     n1Row = DataSheet.ActivePosition.Row + 1
-                                    DataLoader.MasterData.nPrc = 1
+                                    DataLoader.MasterData.MasterPrice = 1
                                     SheetHelpers.aZzc_Mas("xpd", 1, n1Row, SheetHelper.qXta_Get(DataSheet, 1, n1Row, 1, False))
                                     ' Only a confirmed pick is written into column 1 and marks the
                                     ' data as changed; a cancelled pick leaves the cell as it was.
-                                    If DataLoader.MasterData.bEnt Then
-                                        SheetHelper.aXta_SetTxt(DataSheet, 1, n1Row, DataLoader.MasterData.qSel, 1)
+                                    If DataLoader.MasterData.MasterEntry Then
+                                        SheetHelper.aXta_SetTxt(DataSheet, 1, n1Row, DataLoader.MasterData.MasterSelection, 1)
                                         AppData.b1Chg = True
                                     End If
                                     SendKeys.Send("%{DOWN}")
@@ -115,7 +115,7 @@ Partial Public Class ExtendedInputForm
                                 If .Control Then
                                     'マスタ編集
                                     SheetHelper.aXta_DoEvents(DataSheet)
-                                    DataLoader.MasterData.nPrc = 3
+                                    DataLoader.MasterData.MasterPrice = 3
                                     ' Editing passes no cell text, while registering passes the
                                     ' row's current column 1 text.
                                     SheetHelpers.aZzc_Mas("xpd", 2, DataSheet.ActivePosition.Row + 1, "")
@@ -159,13 +159,13 @@ Partial Public Class ExtendedInputForm
         'Xta設定
         With SheetHelper.CurrentSettings
             .nOprMod = 11
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = True
             .nScrBar = 5
-            .nBdrSty = 2
+            .BorderStyleIndex = 2
             ' The same nXpdS is the last row read in aXpd_SetCon and written in aXpd_SetDat, so it
             ' sets how many rows are loaded and saved.
-            .nRowS = SheetHelpers.o1Max.nXpdS
+            .nRowS = SheetHelpers.o1Max.MaxExports
         End With
 
         SheetHelper.InitializeSheet(DataSheet)                                             'Xta初期設定
@@ -173,7 +173,7 @@ Partial Public Class ExtendedInputForm
         SheetHelper.aXta_FmtTxt(DataSheet, _
                           1, _
                           -1, _
-                          SheetHelpers.HeaderState.bXpdIme, _
+                          SheetHelpers.HeaderState.ExportImeEnabled, _
                           60, _
                           False)
         SheetHelper.FormatDateCells(DataSheet, _
@@ -186,9 +186,9 @@ Partial Public Class ExtendedInputForm
                           3, _
                           -1, _
                           SheetHelpers.HeaderState.bNumZero, _
-                          SheetHelpers.HeaderState.bXpdCma, _
+                          SheetHelpers.HeaderState.ExportCommaEnabled, _
                           AppData.n1KtaNum, _
-                          SheetHelpers.HeaderState.nXpdKta, _
+                          SheetHelpers.HeaderState.ExportKeta, _
                           -AppData.j1KtaNum, _
                           AppData.j1KtaNum, _
                           False, _
@@ -206,7 +206,7 @@ Partial Public Class ExtendedInputForm
             For n1Cnt = 1 To 4
                 ' ColumnHeaders is 0-based, while the captions and the helpers' column numbers
                 ' start at 1.
-                .ColumnHeaders.Item(n1Cnt - 1).Caption = SheetHelpers.HeaderState.qXpdHedA(n1Cnt)
+                .ColumnHeaders.Item(n1Cnt - 1).Caption = SheetHelpers.HeaderState.ExportHeaderNames(n1Cnt)
             Next
             .Dock = DockStyle.Fill
         End With
@@ -240,12 +240,12 @@ Partial Public Class ExtendedInputForm
         ' Events stay off while the fields fill the sheet and are turned back on after the last
         ' column.
         With DialogLauncher.AboutWindow
-            SheetHelper.aXta_SetClpFlx(DataSheet, 1, 1, 1, SheetHelpers.o1Max.nXpdS, .TxtXpd1.Text, 1, False) 'Xtaにデータ設定
-            SheetHelper.aXta_SetClpFlx(DataSheet, 2, 1, 2, SheetHelpers.o1Max.nXpdS, .TxtXpd2.Text, 1, False) 'Xtaにデータ設定
-            SheetHelper.aXta_SetClpFlx(DataSheet, 3, 1, 3, SheetHelpers.o1Max.nXpdS, .TxtXpd3.Text, 1, False) 'Xtaにデータ設定
+            SheetHelper.aXta_SetClpFlx(DataSheet, 1, 1, 1, SheetHelpers.o1Max.MaxExports, .TxtXpd1.Text, 1, False) 'Xtaにデータ設定
+            SheetHelper.aXta_SetClpFlx(DataSheet, 2, 1, 2, SheetHelpers.o1Max.MaxExports, .TxtXpd2.Text, 1, False) 'Xtaにデータ設定
+            SheetHelper.aXta_SetClpFlx(DataSheet, 3, 1, 3, SheetHelpers.o1Max.MaxExports, .TxtXpd3.Text, 1, False) 'Xtaにデータ設定
             ' Column 4 is read with mode 2 and columns 1 to 3 with mode 1; aXpd_SetDat uses the
             ' same modes when writing back, so keep the pairs matched.
-            SheetHelper.aXta_SetClpFlx(DataSheet, 4, 1, 4, SheetHelpers.o1Max.nXpdS, .TxtXpd4.Text, 2, False) 'Xtaにデータ設定
+            SheetHelper.aXta_SetClpFlx(DataSheet, 4, 1, 4, SheetHelpers.o1Max.MaxExports, .TxtXpd4.Text, 2, False) 'Xtaにデータ設定
         End With
 
         AppUtilities.EventsEnabled = True
@@ -267,13 +267,13 @@ Partial Public Class ExtendedInputForm
             '個数
             .TxtXpd0.Text = n1RCn.ToString
             '文字１
-            .TxtXpd1.Text = SheetHelper.GetClipboardText(DataSheet, 1, 1, 1, SheetHelpers.o1Max.nXpdS, 1)
+            .TxtXpd1.Text = SheetHelper.GetClipboardText(DataSheet, 1, 1, 1, SheetHelpers.o1Max.MaxExports, 1)
             '文字２
-            .TxtXpd2.Text = SheetHelper.GetClipboardText(DataSheet, 2, 1, 2, SheetHelpers.o1Max.nXpdS, 1)
+            .TxtXpd2.Text = SheetHelper.GetClipboardText(DataSheet, 2, 1, 2, SheetHelpers.o1Max.MaxExports, 1)
             '文字３
-            .TxtXpd3.Text = SheetHelper.GetClipboardText(DataSheet, 3, 1, 3, SheetHelpers.o1Max.nXpdS, 1)
+            .TxtXpd3.Text = SheetHelper.GetClipboardText(DataSheet, 3, 1, 3, SheetHelpers.o1Max.MaxExports, 1)
             '数値
-            .TxtXpd4.Text = SheetHelper.GetClipboardText(DataSheet, 4, 1, 4, SheetHelpers.o1Max.nXpdS, 2)
+            .TxtXpd4.Text = SheetHelper.GetClipboardText(DataSheet, 4, 1, 4, SheetHelpers.o1Max.MaxExports, 2)
         End With
 
     End Sub

@@ -195,7 +195,7 @@ Public Class ExtractionForm
 
     Private Sub aScf_Edi()
         ' The mail button appears only when Features.bMal is set.
-        MailButton.Visible = SheetHelpers.Features.bMal
+        MailButton.Visible = SheetHelpers.Features.MailEnabled
     End Sub
     ' 動的メソッド *********************************************★
 
@@ -232,14 +232,14 @@ Public Class ExtractionForm
 
         SheetHelpers.ResetDialogState()                                 '入出力初期
 
-        SheetHelpers.DialogState.nKnd = 72                              '種別＝72（その他）※項目整理
+        SheetHelpers.DialogState.Kind = 72                              '種別＝72（その他）※項目整理
         SheetHelpers.DialogState.nRowEnd = DataSheet.MaxRows            '行最後数＝AAS 行最大数
 
         DialogLauncher.RunCommand("dio1", "")                           '入出力実行
 
         ' Cancelling the dialog returns before the label or cursor is changed, so nothing needs
         ' restoring.
-        If SheetHelpers.DialogState.bEnt = False Then
+        If SheetHelpers.DialogState.Entered = False Then
             Return
         End If
 
@@ -255,7 +255,7 @@ Public Class ExtractionForm
 
         '---------------------------------------------------------------------------------------------------- 項目整理
 
-        Select Case DataLoader.LocalSettings.nCboMrkFld                 '項目区切り
+        Select Case DataLoader.LocalSettings.MarkFieldComboIndex                 '項目区切り
             Case 2                                                      ', 区切り
                 r2Mrk1 = ","
             Case 3                                                      '; 区切り
@@ -268,7 +268,7 @@ Public Class ExtractionForm
             Case Else                                                   'タブ区切り
                 r2Mrk1 = vbTab.ToString()
         End Select
-        Select Case DataLoader.LocalSettings.nCboMrkDat                 'データ区切り
+        Select Case DataLoader.LocalSettings.MarkDataComboIndex                 'データ区切り
             Case 2                                                      '" 区切り
                 r2Mrk2 = """"
             Case 3                                                      '' 区切り
@@ -355,7 +355,7 @@ Public Class ExtractionForm
                                 Case 3 To 74                                '2 かなは除く。AAS列位置と一致
                                     b1OutCan = b1PosChk(n1DioCol - 2)
                                     If b1OutCan And b1OutFst Then
-                                        r2Hed = SheetHelpers.HeaderState.qHedA(n1DioCol - 2)
+                                        r2Hed = SheetHelpers.HeaderState.HeaderNames(n1DioCol - 2)
                                     End If
                                 ' Columns 75, 76, 81 and 82 are never exported. Columns 77-80 are
                                 ' exported only with bExpAah, and 83 only with bExpUpd.
@@ -457,7 +457,7 @@ Public Class ExtractionForm
                 Try
                     ' Append is False, so an existing file is overwritten. The text is encoded as
                     ' Shift_JIS, so characters outside that code page cannot be kept as they are.
-                    Using s1Fio As New StreamWriter(DataLoader.LocalSettings.qFilDio, False,
+                    Using s1Fio As New StreamWriter(DataLoader.LocalSettings.FileDio, False,
                         System.Text.Encoding.GetEncoding("shift_jis"))   'テキスト ファイルを新規作成
 
                         s1Fio.Write(z1Out.ToString)
@@ -500,19 +500,19 @@ ExpEnd:
 
         ' Header numbers are two less than the q2AasA column, and 0 means the item is not set.
         ' Example: nHedMal 5 gives array column 7, which is sheet column 6.
-        n1PosMal = SheetHelpers.HeaderState.nHedMal + 2                 'メール 位置
-        If SheetHelpers.HeaderState.nHedSir1 <> 0 Then                  '氏名１ 位置
-            n1PosSh1 = SheetHelpers.HeaderState.nHedSir1 + 2
+        n1PosMal = SheetHelpers.HeaderState.MailColumn + 2                 'メール 位置
+        If SheetHelpers.HeaderState.SirColumn1 <> 0 Then                  '氏名１ 位置
+            n1PosSh1 = SheetHelpers.HeaderState.SirColumn1 + 2
         End If
-        If SheetHelpers.HeaderState.nHedSir2 <> 0 Then                  '氏名２ 位置
-            n1PosSh2 = SheetHelpers.HeaderState.nHedSir2 + 2
+        If SheetHelpers.HeaderState.SirColumn2 <> 0 Then                  '氏名２ 位置
+            n1PosSh2 = SheetHelpers.HeaderState.SirColumn2 + 2
         End If
-        If SheetHelpers.HeaderState.nHedSir3 <> 0 Then                  '氏名３ 位置
-            n1PosSh3 = SheetHelpers.HeaderState.nHedSir3 + 2
+        If SheetHelpers.HeaderState.SirColumn3 <> 0 Then                  '氏名３ 位置
+            n1PosSh3 = SheetHelpers.HeaderState.SirColumn3 + 2
         End If
 
         ' This is tested after the positions are computed, so an unset mail item is never read.
-        If SheetHelpers.HeaderState.nHedMal = 0 Then
+        If SheetHelpers.HeaderState.MailColumn = 0 Then
             AppUtilities.q0Msg = "メール項目が設定されていません。" & vbCrLf & vbCrLf & "（まず「項目設定」で、メール項目を設定してください）"
             AppUtilities.q0Ttl = "■ メール項目未設定 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
@@ -574,8 +574,8 @@ ExpEnd:
         End With
 
         ' Print passes 11 and preview passes 12.
-        PrintPreviewHelper.Settings.nKndFlw = nKndFlw                   '種別フロー
-        PrintPreviewHelper.Settings.bScf = True                         '条件検索
+        PrintPreviewHelper.Settings.FlowKind = nKndFlw                   '種別フロー
+        PrintPreviewHelper.Settings.UseScannedData = True                         '条件検索
 
         DialogLauncher.RunCommand("pra1", "")                           'AAA結果出力
 
@@ -595,10 +595,10 @@ ExpEnd:
                     o1XtaClrA(3))                                       'AASライブラリ初期化
 
         SheetHelper.CurrentSettings.nOprMod = 12                        '動作モード
-        SheetHelper.CurrentSettings.bCelEdt = False                     'エディット許可フラグ
+        SheetHelper.CurrentSettings.CellEditEnabled = False                     'エディット許可フラグ
         SheetHelper.CurrentSettings.bResizeCol = True                   '列リサイズ
         SheetHelper.CurrentSettings.nScrBar = 5                         'スクロールバー
-        SheetHelper.CurrentSettings.nBdrSty = 2                         '枠線形式
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2                         '枠線形式
 
         InitializeSheet(DataSheet)                                      'AAS初期化（この後にセルの書式設定をする）
 
@@ -640,7 +640,7 @@ ExpEnd:
 
     Private Sub aScf_SetCon()                                        '条件セット
 
-        Dim r2Rsl As String = SheetHelpers.Screens(2).qRsl              '検索結果
+        Dim r2Rsl As String = SheetHelpers.Screens(2).Result              '検索結果
 
         Dim b1Hid(86) As Boolean                                        '隠し
         Dim n1Wid(86) As Integer                                        '幅
@@ -650,7 +650,7 @@ ExpEnd:
         Dim n1Row As Integer = 0                                        'AAS 行位置
         Dim n1RowMax As Integer = 0                                     'AAS 行最大数
 
-        With DialogLauncher.SplashWindow.XtaAas1                        'AAS
+        With DialogLauncher.SplashWindow.GridSheet                        'AAS
             ' This copies the visibility, width and caption of sheet columns 2-85 from the XtaAas1
             ' sheet of DialogLauncher.SplashWindow. Columns 0 and 1 keep this sheet's own
             ' settings.
@@ -699,8 +699,8 @@ ExpEnd:
 
         SheetHelpers.aZzc_HedFmtAasNum(DataSheet, SheetHelpers.HeaderState.bNumZero, False) 'AAS数字書式
 
-        aXta_FmtNum(DataSheet, 80, -1, SheetHelpers.HeaderState.bNumZero, SheetHelpers.HeaderState.bAahCmaA(8), n1KtaNum, _
-                    SheetHelpers.HeaderState.nAahKtaA(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
+        aXta_FmtNum(DataSheet, 80, -1, SheetHelpers.HeaderState.bNumZero, SheetHelpers.HeaderState.AahCommaEnabled(8), n1KtaNum, _
+                    SheetHelpers.HeaderState.AahKetaCounts(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
 
         DataSheet.Protect = True
         With DataSheet

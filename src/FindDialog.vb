@@ -169,22 +169,22 @@ Public Class FindDialog
         Else
 
             '検索する文字が入力された場合
-            FindState.bEnt = True                                               '検索ファイル操作="登録"、"検索"
+            FindState.Entered = True                                               '検索ファイル操作="登録"、"検索"
 
             '検索文字Bﾌｧｲﾙ検索文字をひとつずらす
-            If qStr1 <> FindState.qFnd1 Then
+            If qStr1 <> FindState.Term1 Then
                 ' The shift runs from the oldest end down, so each value moves before it is
                 ' overwritten. The value in qFnd8 is dropped.
-                FindState.qFnd8 = FindState.qFnd7
-                FindState.qFnd7 = FindState.qFnd6
-                FindState.qFnd6 = FindState.qFnd5
-                FindState.qFnd5 = FindState.qFnd4
-                FindState.qFnd4 = FindState.qFnd3
-                FindState.qFnd3 = FindState.qFnd2
-                FindState.qFnd2 = FindState.qFnd1
+                FindState.Term8 = FindState.Term7
+                FindState.Term7 = FindState.Term6
+                FindState.Term6 = FindState.Term5
+                FindState.Term5 = FindState.Term4
+                FindState.Term4 = FindState.Term3
+                FindState.Term3 = FindState.Term2
+                FindState.Term2 = FindState.Term1
                 ' The history only moves when the text differs from the latest search, so
                 ' repeating the last search adds no duplicate.
-                FindState.qFnd1 = qStr1
+                FindState.Term1 = qStr1
             End If
 
             ' The fuzzy setting is read from the second cell of row 1 and saved before closing, so
@@ -212,10 +212,10 @@ Public Class FindDialog
         With CurrentSettings
             ' Must match the mode passed to aXta_KeyDwn in DataSheet_KeyDown.
             .nOprMod = 11                                                       '動作モード(1ｾﾙ輸入)
-            .bCelEdt = True                                                     'エルシートのセル編集(True=可能,False=不可能)
+            .CellEditEnabled = True                                                     'エルシートのセル編集(True=可能,False=不可能)
             .bResizeCol = False                                                 '列幅変更
             .nScrBar = 0                                                        'スクロールバー表示(0=非表示,1=表示横,2=表示縦,3=表示縦横)
-            .nBdrSty = 0                                                        '枠の設定(0=文字列までを枠で囲う,1=列全体を枠で囲う)
+            .BorderStyleIndex = 0                                                        '枠の設定(0=文字列までを枠で囲う,1=列全体を枠で囲う)
         End With
         ' InitializeSheet runs after CurrentSettings is filled, so the values above take effect.
         InitializeSheet(DataSheet)                                              'エルシート初期設定
@@ -268,21 +268,21 @@ Public Class FindDialog
             Select Case jJ1                                                     '以前の検索文字、全部で手当てが必要
 
                 Case 1
-                    qStr1 = FindState.qFnd1
+                    qStr1 = FindState.Term1
                 Case 2
-                    qStr1 = FindState.qFnd2
+                    qStr1 = FindState.Term2
                 Case 3
-                    qStr1 = FindState.qFnd3
+                    qStr1 = FindState.Term3
                 Case 4
-                    qStr1 = FindState.qFnd4
+                    qStr1 = FindState.Term4
                 Case 5
-                    qStr1 = FindState.qFnd5
+                    qStr1 = FindState.Term5
                 Case 6
-                    qStr1 = FindState.qFnd6
+                    qStr1 = FindState.Term6
                 Case 7
-                    qStr1 = FindState.qFnd7
+                    qStr1 = FindState.Term7
                 Case 8
-                    qStr1 = FindState.qFnd8
+                    qStr1 = FindState.Term8
 
             End Select
 

@@ -133,7 +133,7 @@ Public Class GroupInfoForm
     Private Sub aGrj_Edi()
 
         With DataSheet
-            If o1Max.nClaS > 1 Then
+            If o1Max.MaxClasses > 1 Then
             Else
                 .Columns(0).Hidden = True
                 ' The hidden column's width moves to the next column, so the total sheet width
@@ -155,12 +155,12 @@ Public Class GroupInfoForm
         aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 12
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = True                                'コラム幅の自動変更を有効にする
             .nScrBar = 5                                      'スクロールバーを表示しない：3 表示する単純式：0 [旧5]
-            .nBdrSty = 2
+            .BorderStyleIndex = 2
             ' One sheet row per group, which matches the 1 To o1Max.nGrpS loop in aGrj_SetCon.
-            .nRowS = o1Max.nGrpS
+            .nRowS = o1Max.MaxGroups
         End With
         InitializeSheet(DataSheet)
 
@@ -213,11 +213,11 @@ Public Class GroupInfoForm
 
         With DataSheet
             .Redraw = False
-            For n2Row = 1 To o1Max.nGrpS
+            For n2Row = 1 To o1Max.MaxGroups
                 ' Running total of file counts. For counts 3, 0 and 5 the header shows "8".
                 n2T1 += LinkIntArray(n2Row)
-                aXta_SetTxt(DataSheet, 1, n2Row, q1ClaA(Groups(n2Row).nCla), 1)
-                aXta_SetTxt(DataSheet, 2, n2Row, Groups(n2Row).qGrp, 1)
+                aXta_SetTxt(DataSheet, 1, n2Row, q1ClaA(Groups(n2Row).ClassNumber), 1)
+                aXta_SetTxt(DataSheet, 2, n2Row, Groups(n2Row).GroupName, 1)
                 aXta_SetTxt(DataSheet, 3, n2Row, Format(LinkIntArray(n2Row), "###,###,##0"), 1)
                 aXta_SetTxt(DataSheet, 4, n2Row, q2Tmp, 1)
 
@@ -231,7 +231,7 @@ Public Class GroupInfoForm
             Next n2Row
             .ColumnHeaders(2, 1).Caption = Format(n2T1, "###,###,###,##0")
             ' The file total times the group count. For example, 1,200 × 3 gives "／3,600".
-            .ColumnHeaders(3, 1).Caption = "／" & Format(o1Max.nAasRowS * o1Max.nGrpS, "###,###,###,##0")
+            .ColumnHeaders(3, 1).Caption = "／" & Format(o1Max.nAasRowS * o1Max.MaxGroups, "###,###,###,##0")
             .Redraw = True
         End With
 

@@ -9,7 +9,7 @@ Public Class GroupPasswordForm
     '*		フォーム・メニュー・コントロール	*
     '****************************************
     Private Sub pwg1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        GroupPasswordTemp.bSme = False                                          'S.M.Eロジックを取り込んだのか。（初期値＝false）
+        GroupPasswordTemp.SameAsSaved = False                                          'S.M.Eロジックを取り込んだのか。（初期値＝false）
 
         a_FrmHid(Me)                                                            'フォームを隠す
 
@@ -97,17 +97,17 @@ Public Class GroupPasswordForm
         Select Case xInpPwg                                                     '入力パスワードの内容の判定
             '＜システムパスワード(No.3)と同じ＞
             Case qSys
-                qPwg_Dsp(41, GroupPasswordTemp.qPwdSve)                         'パスワード特別開示
+                qPwg_Dsp(41, GroupPasswordTemp.SavedPassword)                         'パスワード特別開示
                 MoveActive(PasswordSheet, 1, 2)                                 '重度到達時編集不能のため、セルポインタを移動する(それ以外は無効)
                 PasswordSheet.Focus()                                           'コントロールにフォーカスを設定
                 Exit Sub                                                        'パスワードの特別開示後は再入力してもらう
 
                 '＜管理パスワードと同じ＞
-            Case o1App.qPwgMng
-                o1App.bPwgMng = True                                            '特別版メニュー起動フラグに　ONを設定する
+            Case o1App.PasswordManagerValue
+                o1App.PasswordManagerEnabled = True                                            '特別版メニュー起動フラグに　ONを設定する
                 '＜グループパスワードと同じ＞
-            Case GroupPasswordTemp.qPwdSve
-                If GroupPasswordTemp.bMng = True Then
+            Case GroupPasswordTemp.SavedPassword
+                If GroupPasswordTemp.Managed = True Then
                     qPwg_Dsp(21, "")                                            '入力パスワード違いエラーメッセージを表示する
                     MoveActive(PasswordSheet, 1, 2)                             '重度到達時編集不能のため、セルポインタを移動する(それ以外は無効)
                     PasswordSheet.Focus()                                       'コントロールにフォーカスを設定
@@ -120,7 +120,7 @@ Public Class GroupPasswordForm
                 Exit Sub
         End Select
         '***入力チェックOK***
-        GroupPasswordTemp.bSme = True
+        GroupPasswordTemp.SameAsSaved = True
         Me.Close()
     End Sub
 
@@ -132,10 +132,10 @@ Public Class GroupPasswordForm
         aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))   'スプレッドプロパティ用構造体初期化(通常の色)
         With CurrentSettings
             .nOprMod = 11                                                       '操作モード(11:パスワード入力)
-            .bCelEdt = True                                                     'セル移動後すぐに編集モードに入る(true:する/false:しない)初期値=false
+            .CellEditEnabled = True                                                     'セル移動後すぐに編集モードに入る(true:する/false:しない)初期値=false
             .bResizeCol = False                                                 '列幅変更(can't)
             .nScrBar = 0                                                        'スクロールバー(0:無/1:垂直/2:水平/3:両方)
-            .nBdrSty = 0                                                        '境界線の表示(初期値=0:境界なし/1:通常)
+            .BorderStyleIndex = 0                                                        '境界線の表示(初期値=0:境界なし/1:通常)
             .nRowHei = -1                                                       '行の高さ(-1を指定すると文字の大きさで決定)
         End With
         InitializeSheet(PasswordSheet)                                          'スプレッドセルの初期化
@@ -144,7 +144,7 @@ Public Class GroupPasswordForm
         ClearColors(PasswordSheet, 1, 1, Color.Black, Color.Gainsboro, False)   '見出しクリア
         ClearColors(PasswordSheet, 1, 2, Color.Black, AppData.o1ClrEdt1, False) '入力欄クリア
 
-        If GroupPasswordTemp.bMng = True Then
+        If GroupPasswordTemp.Managed = True Then
             PasswordSheet.RowHeaders(0, 1).Caption = "管理パスワード"
             InstructionLabel.Text = "管理パスワードを入力してください。（利用パスワード不可）"
         End If
@@ -158,7 +158,7 @@ Public Class GroupPasswordForm
     '*		サブシステムとグループとパスワード種別を表示する
     '****************************************
     Private Sub aPwg_SetCon()
-        aXta_SetTxt(PasswordSheet, 1, 1, Groups(GroupPasswordTemp.nGrp).qGrp, 1)     'グループ名
+        aXta_SetTxt(PasswordSheet, 1, 1, Groups(GroupPasswordTemp.Group).GroupName, 1)     'グループ名
     End Sub
 
     '****************************************

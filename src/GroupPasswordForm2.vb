@@ -211,12 +211,12 @@ Public Class GroupPasswordForm2
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3) )
         ' コーディネートの設定
         SheetHelper.CurrentSettings.nOprMod     = 11        ' 11:更新 21:照会
-        SheetHelper.CurrentSettings.bCelEdt     = True      ' シート①～③：書式変更可能
+        SheetHelper.CurrentSettings.CellEditEnabled     = True      ' シート①～③：書式変更可能
         SheetHelper.CurrentSettings.bResizeCol  = False      ' 列幅変更不能
         ' スクロールバー
         SheetHelper.CurrentSettings.nScrBar     = 0   ' 0:なし 1:縦 2:横 3:両方
         ' 罫線
-        SheetHelper.CurrentSettings.nBdrSty     = 0         ' 0:初期設定に準拠 1:点線 2:実線
+        SheetHelper.CurrentSettings.BorderStyleIndex     = 0         ' 0:初期設定に準拠 1:点線 2:実線
         SheetHelper.CurrentSettings.nRowHei     = -1     ' 行高さ
         ' 初期設定
         SheetHelper.InitializeSheet( AdminPasswordSheet )
@@ -238,14 +238,14 @@ Public Class GroupPasswordForm2
         SheetHelper.aXta_IniStr( AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3) )
         ' コーディネートの設定
         SheetHelper.CurrentSettings.nOprMod     = 11          ' 11:更新 21:照会
-        SheetHelper.CurrentSettings.bCelEdt     = False       ' シート①～③：書式変更可能
+        SheetHelper.CurrentSettings.CellEditEnabled     = False       ' シート①～③：書式変更可能
         SheetHelper.CurrentSettings.bResizeCol  = True       ' 列幅変更不能
         ' スクロールバー
         SheetHelper.CurrentSettings.nScrBar     = 5  ' 0:なし 1:縦 2:横 3:両方
         ' 罫線
-        SheetHelper.CurrentSettings.nBdrSty     = 2         ' 0:初期設定に準拠 1:点線 2:実線
+        SheetHelper.CurrentSettings.BorderStyleIndex     = 2         ' 0:初期設定に準拠 1:点線 2:実線
         ' 行数
-        SheetHelper.CurrentSettings.nRowS       = SheetHelpers.o1Max.nGrpS
+        SheetHelper.CurrentSettings.nRowS       = SheetHelpers.o1Max.MaxGroups
         ' 初期設定
         SheetHelper.InitializeSheet( UserPasswordSheet )
 
@@ -302,7 +302,7 @@ Public Class GroupPasswordForm2
         '  管理パスワードシートのデータ取得
         q2Wk     = AppData.qZza_SysPwd()         ' システムパスワードの取得
         ' When nothing is stored, the entry is not read and stays empty.
-        If SheetHelpers.o1App.qPwgMng <> "" Then
+        If SheetHelpers.o1App.PasswordManagerValue <> "" Then
             q1KanyPas  = SheetHelper.qXta_Get( AdminPasswordSheet, 1, 1, 1, False )   ' 現在の管理パスワード
 
             ' 管理者用パスワードが設定されていた場合には一致するかどうか確認
@@ -324,14 +324,14 @@ Public Class GroupPasswordForm2
             ' shows the stored admin password in a message and changes nothing.
             Case q2Wk
                 '  メッセージ&ビープ
-                qPwg_Dsp(41, SheetHelpers.o1App.qPwgMng)
+                qPwg_Dsp(41, SheetHelpers.o1App.PasswordManagerValue)
                 '  入力位置への移動
                 SheetHelper.MoveActive( AdminPasswordSheet, 1, 1 )
                 AdminPasswordSheet.Focus()
 
             ' Also reached when no password is stored, since the empty entry equals the empty
             ' stored value.
-            Case SheetHelpers.o1App.qPwgMng
+            Case SheetHelpers.o1App.PasswordManagerValue
 
                 ' 続行処理
 
@@ -346,7 +346,7 @@ Public Class GroupPasswordForm2
                 If AppUtilities.n_MsgBox( 2, AppUtilities.q0Msg , AppUtilities.q0Ttl, 30, True ) <> 1 Then Exit Sub
 
                 '  管理者用パスワードの初期化
-                SheetHelpers.o1App.qPwgMng  = ""
+                SheetHelpers.o1App.PasswordManagerValue  = ""
                 qPwg_Dsp(91, "")  ' メッセージ&ビープ
 
             ' Any other entry is refused, and the cursor returns to the current-password cell.
@@ -375,14 +375,14 @@ Public Class GroupPasswordForm2
 
         ' 読み込んだパスワードを代入する
         '   L： リンク情報読み込み用変数
-        Dim q0Lnk( SheetHelpers.o1Max.nGrpS + 1 ) As String
+        Dim q0Lnk( SheetHelpers.o1Max.MaxGroups + 1 ) As String
 
         ' The array is sized nGrpS + 1 so that indexes 1 to nGrpS fit, and slot 0 is unused. If
         ' loading fails, the password column stays blank for every group and LblErr1 asks the user
         ' to set and save them again.
         If DataLoader.LoadData("pwg", "", "", "") Then
             '  パスワードが読み込めた回数だけ繰り返し展開
-            For i = 1 To SheetHelpers.o1Max.nGrpS
+            For i = 1 To SheetHelpers.o1Max.MaxGroups
                 ' Reads the shared array that bPwg_Sve2 fills before saving.
                 q0Lnk(i)  = AppUtilities.LinkStringArray(i)
             Next
@@ -394,13 +394,13 @@ Public Class GroupPasswordForm2
 
         '  種目等の表示
         With UserPasswordSheet
-            For i = 1 To SheetHelpers.o1Max.nGrpS
+            For i = 1 To SheetHelpers.o1Max.MaxGroups
                 ' Position takes the column first, then a zero-based row, so group i goes to row i
                 ' - 1; group 1 is row 0.
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, i - 1)
-                .CellText     = AppData.q1ClaA( SheetHelpers.Groups(i).nCla )
+                .CellText     = AppData.q1ClaA( SheetHelpers.Groups(i).ClassNumber )
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(1, i - 1)
-                .CellText     = SheetHelpers.Groups(i).qGrp
+                .CellText     = SheetHelpers.Groups(i).GroupName
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(2, i - 1)
                 .CellText     = q0Lnk(i)
             Next
@@ -426,7 +426,7 @@ Public Class GroupPasswordForm2
 
         ' SheetHelpers.o1App.qPwgMng は、保存済みのパスワード
 
-        If SheetHelpers.o1App.qPwgMng <> "" Then
+        If SheetHelpers.o1App.PasswordManagerValue <> "" Then
             q1KanyPas  = SheetHelper.qXta_Get( AdminPasswordSheet, 1, 1, 1, False )   ' 現在の管理パスワード
 
             '  保存済みパスワードとの比較
@@ -445,7 +445,7 @@ Public Class GroupPasswordForm2
         Select Case q1KanyPas
             Case q4Wk
                 '  メッセージ&ビープ
-                qPwg_Dsp(41, SheetHelpers.o1App.qPwgMng)
+                qPwg_Dsp(41, SheetHelpers.o1App.PasswordManagerValue)
                 '  入力位置への移動
                 SheetHelper.MoveActive( AdminPasswordSheet, 1, 1 )
                 AdminPasswordSheet.Focus()
@@ -453,7 +453,7 @@ Public Class GroupPasswordForm2
             ' Reached when the entry matches the stored password, or when both are empty because
             ' none is stored. The new and confirmation entries are compared before emptiness is
             ' checked.
-            Case SheetHelpers.o1App.qPwgMng
+            Case SheetHelpers.o1App.PasswordManagerValue
 
                 '  入力データの取得
                 q2KanyPas = SheetHelper.qXta_Get( AdminPasswordSheet, 1, 2, 1, False )
@@ -480,7 +480,7 @@ Public Class GroupPasswordForm2
                 Else
                     ' 重複、データ空不在
 
-                    SheetHelpers.o1App.qPwgMng = q2KanyPas
+                    SheetHelpers.o1App.PasswordManagerValue = q2KanyPas
                     '  保存
                     If Not DataLoader.SaveData("pwg", "", "") Then Exit Function
                     qPwg_Dsp(51, "")
@@ -515,10 +515,10 @@ Public Class GroupPasswordForm2
 
         ' ReDim without Preserve discards what LoadData left, so every slot from 1 to nGrpS is
         ' rewritten from the sheet before saving.
-        ReDim AppUtilities.LinkStringArray( SheetHelpers.o1Max.nGrpS + 1 )
+        ReDim AppUtilities.LinkStringArray( SheetHelpers.o1Max.MaxGroups + 1 )
 
         '  利用パスワードシートのデータ取得
-        For i = 1 To SheetHelpers.o1Max.nGrpS
+        For i = 1 To SheetHelpers.o1Max.MaxGroups
             AppUtilities.LinkStringArray(i) = SheetHelper.qXta_Get( UserPasswordSheet, 3, i, 1, False )
         Next
 

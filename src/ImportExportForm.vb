@@ -46,7 +46,7 @@ Public Class ImportExportForm
 		aZzc_Msg(False, "しばらくお待ちください…")
 
 		'初期表示タブを決定
-		Select Case DialogState.nKnd
+		Select Case DialogState.Kind
 			' 11 is import, and 12 and 72 are export. Any other value leaves both sheets hidden.
 			Case 11
 				'インポート
@@ -419,7 +419,7 @@ Public Class ImportExportForm
 
 		' The tabs, sheet setup and label prefix all depend on the mode. For any other value the
 		' label reads only the suffix.
-		Select Case DialogState.nKnd
+		Select Case DialogState.Kind
 			Case 11
 				'インポート
 
@@ -436,11 +436,11 @@ Public Class ImportExportForm
 				'Xta1初期設定
 				aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
 				CurrentSettings.nOprMod = 11
-				CurrentSettings.bCelEdt = False
+				CurrentSettings.CellEditEnabled = False
 				CurrentSettings.bResizeCol = True
 				CurrentSettings.nScrBar = 5
-				CurrentSettings.nBdrSty = 2
-				CurrentSettings.nCelBakClr = -1
+				CurrentSettings.BorderStyleIndex = 2
+				CurrentSettings.CellBackColorMode = -1
 				InitializeSheet(Me.ImportSheet)
 				aXta_RowClr(Me.ImportSheet, o1ClrEdt1, o1ClrEdt2)
 
@@ -450,21 +450,21 @@ Public Class ImportExportForm
 					nBun += 1
 					' The label uses full-width digits, e.g. nCol 12 gives "１２". In this loop nCol
 					' and nBun are equal, so the header index matches the list slot.
-					sLis(nBun) = "≪文字－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.qHedA(nCol)
+					sLis(nBun) = "≪文字－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.HeaderNames(nCol)
 				Next
 				For nCol = 1 To 12
 					nBun += 1
 					' The header is indexed by the list slot, not by nCol. Date item 1 is slot 37
 					' and shows qHedA(37); numbers take slots 49 to 60 and checks take 61 to 72.
-					sLis(nBun) = "≪日付－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.qHedA(nBun)
+					sLis(nBun) = "≪日付－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.HeaderNames(nBun)
 				Next
 				For nCol = 1 To 12
 					nBun += 1
-					sLis(nBun) = "≪数値－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.qHedA(nBun)
+					sLis(nBun) = "≪数値－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.HeaderNames(nBun)
 				Next
 				For nCol = 1 To 12
 					nBun += 1
-					sLis(nBun) = "≪チェック－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.qHedA(nBun)
+					sLis(nBun) = "≪チェック－" & StrConv(nCol.ToString, VbStrConv.Wide) & "≫ " & HeaderState.HeaderNames(nBun)
 				Next
 				' Every skip path in this form writes 73, so this slot must stay the "do not
 				' import" entry.
@@ -501,11 +501,11 @@ Public Class ImportExportForm
 				'Xta1 初期設定
 				aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
 				CurrentSettings.nOprMod = 11
-				CurrentSettings.bCelEdt = False
+				CurrentSettings.CellEditEnabled = False
 				CurrentSettings.bResizeCol = True
 				CurrentSettings.nScrBar = 5
-				CurrentSettings.nBdrSty = 2
-				CurrentSettings.nCelBakClr = -1
+				CurrentSettings.BorderStyleIndex = 2
+				CurrentSettings.CellBackColorMode = -1
 				InitializeSheet(Me.XtaExp1)
 				aXta_RowClr(Me.XtaExp1, o1ClrEdt1, o1ClrEdt2)
 
@@ -538,7 +538,7 @@ Public Class ImportExportForm
 
 					For nCol = 1 To 36
 						.CellPosition = New Position(3, nCol - 1)
-						.CellText = HeaderState.qHedA(nCol)
+						.CellText = HeaderState.HeaderNames(nCol)
 					Next
 
 					nBun = 36
@@ -546,7 +546,7 @@ Public Class ImportExportForm
 						.CellPosition = New Position(7, nCol - 1)
 						' Right column row n shows header 36 + n, so rows 1 to 36 cover headers 37
 						' to 72.
-						.CellText = HeaderState.qHedA(nBun + nCol)
+						.CellText = HeaderState.HeaderNames(nBun + nCol)
 					Next
 
 				End With
@@ -580,7 +580,7 @@ Public Class ImportExportForm
 		Dim nRow As Integer = 0
 		Dim nCno As Integer = 0
 
-		Select Case DialogState.nKnd
+		Select Case DialogState.Kind
 			Case 11
 				'インポート
 
@@ -631,7 +631,7 @@ Public Class ImportExportForm
 		Dim nRow As Integer = 0
 		Dim nCbo As Integer = 0
 
-		Select Case DialogState.nKnd
+		Select Case DialogState.Kind
 			Case 11
 				'インポート
 

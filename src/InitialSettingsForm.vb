@@ -604,26 +604,26 @@ Partial Public Class InitialSettingsForm
         ' ホスト問い合わせ対応
         ' ████████████████████████████████
 
-        SettingsTabs.TabPages.Item(1).Visible = SheetHelpers.Features.bMal : SettingsTabs.TabPages.Item(2).Visible = SheetHelpers.o1Max.nClaS > 1
+        SettingsTabs.TabPages.Item(1).Visible = SheetHelpers.Features.MailEnabled : SettingsTabs.TabPages.Item(2).Visible = SheetHelpers.o1Max.MaxClasses > 1
 
         ' These indexes go straight to LocalSheet.Rows. When rows are added or moved, keep them in
         ' step with the row numbers used in aIni_SetCon and aIni_SetDat.
         With LocalSheet                                                   ' ローカルタブ
-            .Rows(5).Hidden = Not SheetHelpers.Features.bIpf              ' ExPro
+            .Rows(5).Hidden = Not SheetHelpers.Features.ImportFind              ' ExPro
             ' Not binds tighter than And, so the row is hidden only when bIpf and bBcdG are both
             ' False. Example: bIpf False and bBcdG True leaves the row shown.
-            .Rows(6).Hidden = Not SheetHelpers.Features.bIpf And Not SheetHelpers.Features.bBcdG  ' 開始画面
-            .Rows(7).Hidden = Not SheetHelpers.Features.bSir              ' 社判
+            .Rows(6).Hidden = Not SheetHelpers.Features.ImportFind And Not SheetHelpers.Features.BarcodeGenerate  ' 開始画面
+            .Rows(7).Hidden = Not SheetHelpers.Features.SirEnabled              ' 社判
             .Rows(8).Hidden = Not SheetHelpers.Features.bZipAdr           ' 住所→郵便番号
             .Rows(9).Hidden = Not SheetHelpers.Features.bZipAdr           ' 住所→郵便番号
-            .Rows(16).Hidden = Not SheetHelpers.Features.bUni             ' Uni
+            .Rows(16).Hidden = Not SheetHelpers.Features.UnicodeEnabled             ' Uni
             .Rows(18).Hidden = Not SheetHelpers.Features.bBakAuto         ' 自動バックアップ
-            .Rows(20).Hidden = Not SheetHelpers.Features.bSkd             ' 集金予定表を開始画面にする
-            .Rows(21).Hidden = Not SheetHelpers.Features.bSkd             ' 集金予定表を開始画面にする
-            .Rows(22).Hidden = Not SheetHelpers.Features.bSkd             ' 集金予定表を開始画面にする
-            .Rows(23).Hidden = Not SheetHelpers.Features.bSkd             ' 集金予定表を開始画面にする
-            .Rows(24).Hidden = Not SheetHelpers.Features.bMal             ' メール送信後に自動で入力済みにする
-            .Rows(25).Hidden = Not SheetHelpers.Features.bBcdG            ' バーコード発行
+            .Rows(20).Hidden = Not SheetHelpers.Features.SkdEnabled             ' 集金予定表を開始画面にする
+            .Rows(21).Hidden = Not SheetHelpers.Features.SkdEnabled             ' 集金予定表を開始画面にする
+            .Rows(22).Hidden = Not SheetHelpers.Features.SkdEnabled             ' 集金予定表を開始画面にする
+            .Rows(23).Hidden = Not SheetHelpers.Features.SkdEnabled             ' 集金予定表を開始画面にする
+            .Rows(24).Hidden = Not SheetHelpers.Features.MailEnabled             ' メール送信後に自動で入力済みにする
+            .Rows(25).Hidden = Not SheetHelpers.Features.BarcodeGenerate            ' バーコード発行
             .Rows(26).Hidden = Not SheetHelpers.Features.bMap             ' 地図
         End With
 
@@ -632,7 +632,7 @@ Partial Public Class InitialSettingsForm
             ' With one class or fewer, column 0 is hidden and its width is added to column 1, so
             ' the sheet keeps its overall width. Example: widths 100 and 200 leave column 1 at
             ' 300.
-            Select Case SheetHelpers.o1Max.nClaS : Case Is <= 1
+            Select Case SheetHelpers.o1Max.MaxClasses : Case Is <= 1
 
                 .Columns(0).Hidden = True
                 .Columns(1).Width += .Columns(0).Width                    ' クラス数１のとき非表示
@@ -679,19 +679,19 @@ Partial Public Class InitialSettingsForm
         Dim n0Dmy As Integer = 0
         ' The array upper bound is nClaS + 1, which gives nClaS + 2 elements. Only 1..nClaS are
         ' filled. Example: n0Dmy = 3 gives "クラス３", with the digit made full-width by StrConv.
-        Dim q1Dmy(SheetHelpers.o1Max.nClaS + 1) As String                 ' クラス
+        Dim q1Dmy(SheetHelpers.o1Max.MaxClasses + 1) As String                 ' クラス
 
-        For n0Dmy = 1 To SheetHelpers.o1Max.nClaS
+        For n0Dmy = 1 To SheetHelpers.o1Max.MaxClasses
             q1Dmy(n0Dmy) = "クラス" & StrConv(CStr(n0Dmy), VbStrConv.Wide)
         Next
 
         With LocalSheet
             SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
             SheetHelper.CurrentSettings.nOprMod = 11                      ' 編集可能
-            SheetHelper.CurrentSettings.bCelEdt = True
+            SheetHelper.CurrentSettings.CellEditEnabled = True
             SheetHelper.CurrentSettings.bResizeCol = True                 ' 列幅を変更出来る
             SheetHelper.CurrentSettings.nScrBar = 5
-            SheetHelper.CurrentSettings.nBdrSty = 2
+            SheetHelper.CurrentSettings.BorderStyleIndex = 2
             SheetHelper.CurrentSettings.bNumDsp = True                    ' 数字表示
             SheetHelper.InitializeSheet(LocalSheet)
             SheetHelper.aXta_FmtTxt(LocalSheet, 1, 13, False, 480, False) ' ExPro入出力ファイル基本フォルダ
@@ -699,25 +699,25 @@ Partial Public Class InitialSettingsForm
             ' The maximum digit count comes from the upper limit. Example: nJmpAas = 500 gives
             ' length 3 and a range of 1 to 500. The hint text in row 2 is built from the same
             ' value.
-            SheetHelper.aXta_FmtNum(LocalSheet, 1, 1, False, False, CStr(SheetHelpers.o1Max.nJmpAas).Length, 0, 1, SheetHelpers.o1Max.nJmpAas, True, False, True, 1)     ' 住所録１頁あたりの件数
-            SheetHelper.aXta_FmtNum(LocalSheet, 1, 2, False, False, CStr(SheetHelpers.o1Max.nJmpPrv).Length, 0, 1, SheetHelpers.o1Max.nJmpPrv, True, False, True, 1)     ' タテヨコレイアウト１頁あたりの件数
+            SheetHelper.aXta_FmtNum(LocalSheet, 1, 1, False, False, CStr(SheetHelpers.o1Max.MaxJumpAas).Length, 0, 1, SheetHelpers.o1Max.MaxJumpAas, True, False, True, 1)     ' 住所録１頁あたりの件数
+            SheetHelper.aXta_FmtNum(LocalSheet, 1, 2, False, False, CStr(SheetHelpers.o1Max.MaxJumpPrevious).Length, 0, 1, SheetHelpers.o1Max.MaxJumpPrevious, True, False, True, 1)     ' タテヨコレイアウト１頁あたりの件数
             ' Range 0 to 12 with two digits; the hint written to row 3 below uses the same 12 and
             ' must change with it.
             SheetHelper.aXta_FmtNum(LocalSheet, 1, 3, True, False, 2, 0, 0, 12, True, False, True, 1)                                              ' 住所録の列の数
             ' Range 0 to 99, which fits the two-digit length given here.
             SheetHelper.aXta_FmtNum(LocalSheet, 1, 23, True, False, 2, 0, 0, 99, True, False, True, 1)                                             ' 集金予定表の予定件数
-            SheetHelper.aXta_SetTxt(LocalSheet, 2, 1, "（1～" & CStr(SheetHelpers.o1Max.nJmpAas) & "）", 1)      ' 住所録１頁あたりの件数範囲
-            SheetHelper.aXta_SetTxt(LocalSheet, 2, 2, "（1～" & CStr(SheetHelpers.o1Max.nJmpPrv) & "）", 1)      ' タテヨコレイアウト１頁あたりの件数範囲
+            SheetHelper.aXta_SetTxt(LocalSheet, 2, 1, "（1～" & CStr(SheetHelpers.o1Max.MaxJumpAas) & "）", 1)      ' 住所録１頁あたりの件数範囲
+            SheetHelper.aXta_SetTxt(LocalSheet, 2, 2, "（1～" & CStr(SheetHelpers.o1Max.MaxJumpPrevious) & "）", 1)      ' タテヨコレイアウト１頁あたりの件数範囲
             SheetHelper.aXta_SetTxt(LocalSheet, 2, 3, "（0～" & CStr(12) & "）", 1)      ' 住所録の列の数範囲
         End With
 
         With MailSheet
             SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
             SheetHelper.CurrentSettings.nOprMod = 11                      ' 編集可能
-            SheetHelper.CurrentSettings.bCelEdt = True
+            SheetHelper.CurrentSettings.CellEditEnabled = True
             SheetHelper.CurrentSettings.bResizeCol = True                 ' 列幅を変更出来る
             SheetHelper.CurrentSettings.nScrBar = 0
-            SheetHelper.CurrentSettings.nBdrSty = 2
+            SheetHelper.CurrentSettings.BorderStyleIndex = 2
             SheetHelper.InitializeSheet(MailSheet)
             SheetHelper.aXta_FmtTxt(MailSheet, 1, 1, False, 480, False)   ' 顧客表メール文ファイル
             SheetHelper.aXta_FmtTxt(MailSheet, 1, 2, True, 60, False)     ' 顧客メール名表示
@@ -735,12 +735,12 @@ Partial Public Class InitialSettingsForm
         With ClassSheet
             SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
             SheetHelper.CurrentSettings.nOprMod = 11                      ' 編集可能
-            SheetHelper.CurrentSettings.bCelEdt = False
+            SheetHelper.CurrentSettings.CellEditEnabled = False
             SheetHelper.CurrentSettings.bResizeCol = True                 ' 列幅を変更出来る
             SheetHelper.CurrentSettings.nScrBar = 5
-            SheetHelper.CurrentSettings.nBdrSty = 2
+            SheetHelper.CurrentSettings.BorderStyleIndex = 2
             ' One data row per class; GroupSheet below gets one row per group (nGrpS).
-            SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.nClaS  ' データ行数
+            SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.MaxClasses  ' データ行数
             SheetHelper.InitializeSheet(ClassSheet)
             SheetHelper.aXta_FmtTxt(ClassSheet, 1, -1, True, 60, False)
             SheetHelper.aXta_RowClr(ClassSheet, AppData.o1ClrEdt1, AppData.o1ClrEdt2)   ' 保存対象
@@ -749,16 +749,16 @@ Partial Public Class InitialSettingsForm
         With GroupSheet
             SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
             SheetHelper.CurrentSettings.nOprMod = 11                      ' 編集可能
-            SheetHelper.CurrentSettings.bCelEdt = False
+            SheetHelper.CurrentSettings.CellEditEnabled = False
             SheetHelper.CurrentSettings.bResizeCol = True                 ' 列幅を変更出来る
             SheetHelper.CurrentSettings.nScrBar = 5
-            SheetHelper.CurrentSettings.nBdrSty = 2
-            SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.nGrpS  ' データ行数
+            SheetHelper.CurrentSettings.BorderStyleIndex = 2
+            SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.MaxGroups  ' データ行数
             SheetHelper.InitializeSheet(GroupSheet)
             SheetHelper.aXta_FmtTxt(GroupSheet, 2, -1, True, 60, False)   ' クラス⇒クラススペース
             SheetHelper.aXta_RowClr(GroupSheet, AppData.o1ClrEdt1, AppData.o1ClrEdt2)   ' 保存対象
             ' Column 1, rows 1..nGrpS become a combo of the nClaS class labels built above.
-            SheetHelper.aXta_SetCboA(GroupSheet, 1, 1, 1, SheetHelpers.o1Max.nGrpS, q1Dmy, SheetHelpers.o1Max.nClaS, True)
+            SheetHelper.aXta_SetCboA(GroupSheet, 1, 1, 1, SheetHelpers.o1Max.MaxGroups, q1Dmy, SheetHelpers.o1Max.MaxClasses, True)
         End With
 
     End Sub
@@ -780,9 +780,9 @@ Partial Public Class InitialSettingsForm
         AppUtilities.EventsEnabled = False                                ' ************* イベント中断 ************* 
 
         Dim n0Idx As Integer = 0
-        Dim q1Dmy(SheetHelpers.o1Max.nClaS + 1) As String                 ' クラス
+        Dim q1Dmy(SheetHelpers.o1Max.MaxClasses + 1) As String                 ' クラス
 
-        For n0Idx = 1 To SheetHelpers.o1Max.nClaS
+        For n0Idx = 1 To SheetHelpers.o1Max.MaxClasses
             q1Dmy(n0Idx) = "クラス" & StrConv(CStr(n0Idx), VbStrConv.Wide)
         Next
 
@@ -835,20 +835,20 @@ Partial Public Class InitialSettingsForm
         With ClassSheet
             ' Fills column 1 from a text block for rows 1..nClaS; aIni_SetDat reads the same range
             ' back with GetClipboardText.
-            SheetHelper.aXta_SetClpFlx(ClassSheet, 1, 1, 1, SheetHelpers.o1Max.nClaS, DataLoader.IniData.ClipboardClass, 1, False)   ' コンボボックス選択
+            SheetHelper.aXta_SetClpFlx(ClassSheet, 1, 1, 1, SheetHelpers.o1Max.MaxClasses, DataLoader.IniData.ClipboardClass, 1, False)   ' コンボボックス選択
         End With
 
         ' Group rows take their class combo from SheetHelpers.Groups(1..nGrpS).nCla. On save they
         ' are written to IniData.ClipboardGroupClass rather than back into Groups, so what is
         ' shown here and what is stored come from different places.
-        For n0Idx = 1 To SheetHelpers.o1Max.nGrpS
-            SheetHelper.aXta_SetCbo(GroupSheet, 1, n0Idx, SheetHelpers.Groups(n0Idx).nCla)
+        For n0Idx = 1 To SheetHelpers.o1Max.MaxGroups
+            SheetHelper.aXta_SetCbo(GroupSheet, 1, n0Idx, SheetHelpers.Groups(n0Idx).ClassNumber)
         Next
 
         With GroupSheet
             ' Column 2 of GroupSheet is filled and read back over rows 1..nGrpS, the same range in
             ' both places.
-            SheetHelper.aXta_SetClpFlx(GroupSheet, 2, 1, 2, SheetHelpers.o1Max.nGrpS, DataLoader.IniData.ClipboardGroupName, 1, False)    ' コンボボックス選択
+            SheetHelper.aXta_SetClpFlx(GroupSheet, 2, 1, 2, SheetHelpers.o1Max.MaxGroups, DataLoader.IniData.ClipboardGroupName, 1, False)    ' コンボボックス選択
         End With
 
         BodyTextBox.Text = AppData.q1MlxBody
@@ -914,21 +914,21 @@ Partial Public Class InitialSettingsForm
         End With
 
         With ClassSheet
-            DataLoader.IniData.ClipboardClass = SheetHelper.GetClipboardText(ClassSheet, 1, 1, 1, SheetHelpers.o1Max.nClaS, 1)   ' クラスシート⇒クリップボードに格納⇒文字列を取得
+            DataLoader.IniData.ClipboardClass = SheetHelper.GetClipboardText(ClassSheet, 1, 1, 1, SheetHelpers.o1Max.MaxClasses, 1)   ' クラスシート⇒クリップボードに格納⇒文字列を取得
         End With
 
         ' Reset before appending; without it a second save in the same session would add a second
         ' list after the first.
         DataLoader.IniData.ClipboardGroupClass = ""
 
-        For n0Idx = 1 To SheetHelpers.o1Max.nGrpS
+        For n0Idx = 1 To SheetHelpers.o1Max.MaxGroups
             ' One combo index per group, each followed by vbCrLf, including the last. Example:
             ' nGrpS = 3 with classes 2, 1, 1 gives "2" & vbCrLf & "1" & vbCrLf & "1" & vbCrLf.
             DataLoader.IniData.ClipboardGroupClass += SheetHelper.GetComboIndex(GroupSheet, 1, n0Idx).ToString & vbCrLf  ' クラスシート⇒クリップボードに格納⇒文字列を取得（クラスコンボボックス）
         Next
 
         With GroupSheet
-            DataLoader.IniData.ClipboardGroupName = SheetHelper.GetClipboardText(GroupSheet, 2, 1, 2, SheetHelpers.o1Max.nGrpS, 1)   ' クラススペースシート⇒クリップボードに格納⇒文字列を取得
+            DataLoader.IniData.ClipboardGroupName = SheetHelper.GetClipboardText(GroupSheet, 2, 1, 2, SheetHelpers.o1Max.MaxGroups, 1)   ' クラススペースシート⇒クリップボードに格納⇒文字列を取得
         End With
 
         ' The body goes to AppData rather than DataLoader.LocalSettings, so it is not written by
@@ -954,7 +954,7 @@ Partial Public Class InitialSettingsForm
         aIni_SetDat()                                                     ' table-objectに格納
         SheetHelpers.aZzc_ClpDiv()                                        ' クラス取得を分解
         ' Read after aZzc_ClpDiv, so the label shows the group name as it stands after that call.
-        DialogLauncher.MainWindow.LblGrp1.Text = SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).qGrp   ' グループ名表示
+        DialogLauncher.MainWindow.GroupLabel.Text = SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).GroupName   ' グループ名表示
         With DialogLauncher.SplashWindow
             SheetHelpers.aZzc_AasFixCol(.GridSheet)                       ' ＥｘＰｒｏ表示
         End With

@@ -57,7 +57,7 @@ Public Class ItemMoveForm
         Me.ItemSheet.Visible = False
 
         '初期設定
-        n2Cla = Groups(o1App.nGrpNow).nCla
+        n2Cla = Groups(o1App.nGrpNow).ClassNumber
 
         'フォームを隠す
         AppUtilities.a_FrmHid(Me)
@@ -299,17 +299,17 @@ Public Class ItemMoveForm
 
         '初期処理
         Call ResetSelectionState()
-        SelectionState.qKnd = "cla"
-        SelectionState.nSel = n2Cla
+        SelectionState.Kind = "cla"
+        SelectionState.Selected = n2Cla
 
         'クラス選択
         Call DialogLauncher.RunCommand("sel1", "")
 
         '選択中止の時
-        If SelectionState.bEnt = False Then Exit Sub
+        If SelectionState.Entered = False Then Exit Sub
 
         '選択クラスを取得
-        nCla = SelectionState.nSel
+        nCla = SelectionState.Selected
 
         '前クラスと同じならば、何もしない
         If n2Cla = nCla Then Exit Sub
@@ -364,7 +364,7 @@ Public Class ItemMoveForm
         'フォームの表示設定
 
         'クラス選択の表示設定
-        Me.ClassGroup.Visible = (o1Max.nClaS > 1)
+        Me.ClassGroup.Visible = (o1Max.MaxClasses > 1)
 
     End Sub
 
@@ -386,11 +386,11 @@ Public Class ItemMoveForm
         'シート設定
         Call aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         CurrentSettings.nOprMod = 11             '標準クラスのスプレッドシート基本設定
-        CurrentSettings.bCelEdt = False          'セル表示モード
+        CurrentSettings.CellEditEnabled = False          'セル表示モード
         CurrentSettings.bResizeCol = True        '列幅変更可能
         CurrentSettings.nScrBar = 5              'スクロールバー
-        CurrentSettings.nBdrSty = 2              '罫線スタイル
-        CurrentSettings.nCelBakClr = -11
+        CurrentSettings.BorderStyleIndex = 2              '罫線スタイル
+        CurrentSettings.CellBackColorMode = -11
 
         Call InitializeSheet(Me.ItemSheet)       'シート設定
         Call aXta_RowClr(Me.ItemSheet, o1ClrSel1, o1ClrSel2)       '行選択背景色
@@ -645,7 +645,7 @@ Public Class ItemMoveForm
             b2Chg = False
 
             'メッセージボックス設定
-            If LocalSettings.bChkDiaFin Then
+            If LocalSettings.DiaFinishChecked Then
                 AppUtilities.q0Msg = "項目移動しました。"
                 AppUtilities.q0Ttl = "■ 項目移動 ■"
                 AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)       'OKボタンのみのメッセージボックス表示

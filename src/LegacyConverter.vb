@@ -38,10 +38,10 @@ Module LegacyConverter
         Else
             ' Sized one above nGrpS, so indexes 1..nGrpS are valid. If the load below fails, every
             ' entry stays 0 and each group may take the full o1Max.nAasRowS rows.
-            ReDim n2GrjS(o1Max.nGrpS + 1)
+            ReDim n2GrjS(o1Max.MaxGroups + 1)
             '── データを読込む ──────────────────────────────────────────────────
             If DataLoader.RunDataOperation("grj", 0, 0) Then
-                For nGrp = 1 To o1Max.nGrpS
+                For nGrp = 1 To o1Max.MaxGroups
                     ' Copied before either conversion runs, because bZzv_Cnv35Aax and
                     ' bZzv_Cnv45Aax read these counts for each group.
                     n2GrjS(nGrp) = LinkIntArray(nGrp)
@@ -98,7 +98,7 @@ Module LegacyConverter
         End If
 
         '── 顧客ﾏｽﾀｰデータのアップデート ──────────────────────────────────────
-        For nGrp = 1 To o1Max.nGrpS
+        For nGrp = 1 To o1Max.MaxGroups
             ' The group number is padded with leading zeros and handed to q_StrRit. The file names
             ' follow the same kob30x pattern as the 00 master file.
             qFil = q_StrRit("00" & nGrp.ToString, 2, 0)
@@ -223,7 +223,7 @@ Module LegacyConverter
         End If
 
         '── 顧客ﾏｽﾀｰデータのアップデート ──────────────────────────────────────
-        For nGrp = 1 To o1Max.nGrpS
+        For nGrp = 1 To o1Max.MaxGroups
             qFil = q_StrRit("00" & nGrp.ToString, 2, 0)
             qPthFil = q_AddYen(qFol) & "kob40x" & qFil & ".mdb"
 
@@ -656,7 +656,7 @@ Exit_:
         Dim cOleRdr As OleDb.OleDbDataReader
 
         ' Sized one above nClaS, so indexes 1..nClaS are valid and index 0 is unused.
-        ReDim qClaA(o1Max.nClaS + 1)
+        ReDim qClaA(o1Max.MaxClasses + 1)
 
         With oXlb
             .Text = "クラスのコンバージョン中です・・・"
@@ -664,7 +664,7 @@ Exit_:
         End With
 
         '── 初期値 ────────────────────────────────────────────────
-        For nCla = 1 To o1Max.nClaS
+        For nCla = 1 To o1Max.MaxClasses
             qClaA(nCla) = "＜クラス－" & StrConv(CStr(nCla), vbWide) & "＞"
         Next nCla
 
@@ -695,7 +695,7 @@ Exit_:
                         ' Rows whose lCla is outside 1..nClaS are ignored. For a repeated lCla,
                         ' the last row read wins.
                         Select Case nCntV
-                            Case 1 To o1Max.nClaS
+                            Case 1 To o1Max.MaxClasses
                                 qClaA(n_Cchg(cOleRdr("lCla").ToString)) = ReplaceApostrophes(cOleRdr("qCla").ToString.TrimEnd())
                         End Select
                     Loop
@@ -712,9 +712,9 @@ Exit_:
             End With
 
             '── 印刷文字列をつくる ────────────────────────────────────
-            DataLoader.IniData.qClpCla = ""
-            For nCla = 1 To o1Max.nClaS
-                DataLoader.IniData.qClpCla = DataLoader.IniData.qClpCla & qClaA(nCla) & vbCrLf
+            DataLoader.IniData.ClipboardClass = ""
+            For nCla = 1 To o1Max.MaxClasses
+                DataLoader.IniData.ClipboardClass = DataLoader.IniData.ClipboardClass & qClaA(nCla) & vbCrLf
             Next nCla
 
         Catch ex As Exception
@@ -748,8 +748,8 @@ Exit_:
         Dim cOleCnm As OleDb.OleDbConnection
         Dim cOleRdr As OleDb.OleDbDataReader
 
-        ReDim nCla(o1Max.nGrpS + 1)
-        ReDim qGrpA(o1Max.nGrpS + 1)
+        ReDim nCla(o1Max.MaxGroups + 1)
+        ReDim qGrpA(o1Max.MaxGroups + 1)
 
         With oXlb
             .Text = "グループのコンバージョン中です・・・"
@@ -757,7 +757,7 @@ Exit_:
         End With
 
         '── 初期値 ────────────────────────────────────────────────
-        For nGrp = 1 To o1Max.nGrpS
+        For nGrp = 1 To o1Max.MaxGroups
             ' Groups with no row default to class 1 and to the group number as a name.
             nCla(nGrp) = 1
             qGrpA(nGrp) = "＜グループ－" & StrConv(CStr(nGrp), vbWide) & "＞"
@@ -788,7 +788,7 @@ Exit_:
 
                         nCntV = n_Cchg(cOleRdr("lGrp").ToString)
                         Select Case nCntV
-                            Case 1 To o1Max.nGrpS
+                            Case 1 To o1Max.MaxGroups
                                 ' The class number is stored without a range check.
                                 nCla(nCntV) = n_Cchg(cOleRdr("lCla").ToString)
                                 qGrpA(nCntV) = ReplaceApostrophes(cOleRdr("qGrp").ToString.TrimEnd())
@@ -807,11 +807,11 @@ Exit_:
             End With
 
             '── 印刷文字列をつくる ────────────────────────────────────
-            DataLoader.IniData.qClpGrpCla = ""
-            DataLoader.IniData.qClpGrpNme = ""
-            For nGrp = 1 To o1Max.nGrpS
-                DataLoader.IniData.qClpGrpCla = DataLoader.IniData.qClpGrpCla & nCla(nGrp).ToString & vbCrLf
-                DataLoader.IniData.qClpGrpNme = DataLoader.IniData.qClpGrpNme & qGrpA(nGrp) & vbCrLf
+            DataLoader.IniData.ClipboardGroupClass = ""
+            DataLoader.IniData.ClipboardGroupName = ""
+            For nGrp = 1 To o1Max.MaxGroups
+                DataLoader.IniData.ClipboardGroupClass = DataLoader.IniData.ClipboardGroupClass & nCla(nGrp).ToString & vbCrLf
+                DataLoader.IniData.ClipboardGroupName = DataLoader.IniData.ClipboardGroupName & qGrpA(nGrp) & vbCrLf
             Next nGrp
 
         Catch ex As Exception
@@ -842,7 +842,7 @@ Exit_:
         End With
 
         '── 印刷文字列をつくる ────────────────────────────────────
-        For nCla = 1 To o1Max.nClaS
+        For nCla = 1 To o1Max.MaxClasses
             If bZzv_Cnv35HedCla(oXlb, qPthFil, nCla) Then
                 nRetCntO += 1
             Else
@@ -1628,7 +1628,7 @@ Exit_:
         Dim cOleCnm As OleDb.OleDbConnection
         Dim cOleRdr As OleDb.OleDbDataReader
 
-        ReDim qClaA(o1Max.nClaS + 1)
+        ReDim qClaA(o1Max.MaxClasses + 1)
 
         With oXlb
             .Text = "クラスのコンバージョン中です・・・"
@@ -1636,7 +1636,7 @@ Exit_:
         End With
 
         '── 初期値 ────────────────────────────────────────────────
-        For nCla = 1 To o1Max.nClaS
+        For nCla = 1 To o1Max.MaxClasses
             qClaA(nCla) = "＜クラス－" & StrConv(CStr(nCla), vbWide) & "＞"
         Next nCla
 
@@ -1665,7 +1665,7 @@ Exit_:
 
                         nCntV = n_Cchg(cOleRdr("lCla").ToString)
                         Select Case nCntV
-                            Case 1 To o1Max.nClaS
+                            Case 1 To o1Max.MaxClasses
                                 qClaA(n_Cchg(cOleRdr("lCla").ToString)) = ReplaceApostrophes(cOleRdr("qCla").ToString.TrimEnd())
                         End Select
                     Loop
@@ -1682,9 +1682,9 @@ Exit_:
             End With
 
             '── 印刷文字列をつくる ────────────────────────────────────
-            DataLoader.IniData.qClpCla = ""
-            For nCla = 1 To o1Max.nClaS
-                DataLoader.IniData.qClpCla = DataLoader.IniData.qClpCla & qClaA(nCla) & vbCrLf
+            DataLoader.IniData.ClipboardClass = ""
+            For nCla = 1 To o1Max.MaxClasses
+                DataLoader.IniData.ClipboardClass = DataLoader.IniData.ClipboardClass & qClaA(nCla) & vbCrLf
             Next nCla
 
         Catch ex As Exception
@@ -1716,8 +1716,8 @@ Exit_:
         Dim cOleCnm As OleDb.OleDbConnection
         Dim cOleRdr As OleDb.OleDbDataReader
 
-        ReDim nCla(o1Max.nGrpS + 1)
-        ReDim qGrpA(o1Max.nGrpS + 1)
+        ReDim nCla(o1Max.MaxGroups + 1)
+        ReDim qGrpA(o1Max.MaxGroups + 1)
 
         With oXlb
             .Text = "グループのコンバージョン中です・・・"
@@ -1725,7 +1725,7 @@ Exit_:
         End With
 
         '── 初期値 ────────────────────────────────────────────────
-        For nGrp = 1 To o1Max.nGrpS
+        For nGrp = 1 To o1Max.MaxGroups
             nCla(nGrp) = 1
             qGrpA(nGrp) = "＜グループ－" & StrConv(CStr(nGrp), vbWide) & "＞"
         Next nGrp
@@ -1755,7 +1755,7 @@ Exit_:
 
                         nCntV = n_Cchg(cOleRdr("lGrp").ToString)
                         Select Case nCntV
-                            Case 1 To o1Max.nGrpS
+                            Case 1 To o1Max.MaxGroups
                                 nCla(nCntV) = n_Cchg(cOleRdr("lCla").ToString)
                                 ' Version 4 names this column qNme instead of qGrp.
                                 qGrpA(nCntV) = ReplaceApostrophes(cOleRdr("qNme").ToString.TrimEnd())
@@ -1774,11 +1774,11 @@ Exit_:
             End With
 
             '── 印刷文字列をつくる ────────────────────────────────────
-            DataLoader.IniData.qClpGrpCla = ""
-            DataLoader.IniData.qClpGrpNme = ""
-            For nGrp = 1 To o1Max.nGrpS
-                DataLoader.IniData.qClpGrpCla = DataLoader.IniData.qClpGrpCla & nCla(nGrp).ToString & vbCrLf
-                DataLoader.IniData.qClpGrpNme = DataLoader.IniData.qClpGrpNme & qGrpA(nGrp) & vbCrLf
+            DataLoader.IniData.ClipboardGroupClass = ""
+            DataLoader.IniData.ClipboardGroupName = ""
+            For nGrp = 1 To o1Max.MaxGroups
+                DataLoader.IniData.ClipboardGroupClass = DataLoader.IniData.ClipboardGroupClass & nCla(nGrp).ToString & vbCrLf
+                DataLoader.IniData.ClipboardGroupName = DataLoader.IniData.ClipboardGroupName & qGrpA(nGrp) & vbCrLf
             Next nGrp
 
         Catch ex As Exception
@@ -1808,7 +1808,7 @@ Exit_:
         End With
 
         '── 印刷文字列をつくる ────────────────────────────────────
-        For nCla = 1 To o1Max.nClaS
+        For nCla = 1 To o1Max.MaxClasses
             If bZzv_Cnv45HedCla(oXlb, qPthFil, nCla) Then
                 nRetCntO += 1
             Else
@@ -2677,7 +2677,7 @@ Exit_:
 
         qFld = qFld & ",[nXpdRowS]"
         ' The expansion row count comes from the current o1Max.nXpdS, not from the old record.
-        qVal = qVal & "," & o1Max.nXpdS.ToString
+        qVal = qVal & "," & o1Max.MaxExports.ToString
 
         qFld = qFld & ",[qClpXpdStr]"
         qVal = qVal & ",'" & qXpdA(1) & "'"

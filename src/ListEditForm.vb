@@ -227,14 +227,14 @@ Public Class ListEditForm
 
         Call SheetHelper.aXta_DoEvents(DataSheet)
 
-        DataLoader.MasterData.nPrc = 1
+        DataLoader.MasterData.MasterPrice = 1
         Call SheetHelpers.aZzc_Mas("chg", nCol, nRow, SheetHelper.qXta_Get(DataSheet, nCol, nRow, 1, False))            'マスタ表示
 
         '選択値をセルに設定
-        If DataLoader.MasterData.bEnt Then
+        If DataLoader.MasterData.MasterEntry Then
             ' The cell is overwritten and marked changed only when a choice was confirmed in the
             ' lookup list. Otherwise both stay untouched.
-            Call SheetHelper.aXta_SetTxt(DataSheet, nCol, nRow, DataLoader.MasterData.qSel, 1)
+            Call SheetHelper.aXta_SetTxt(DataSheet, nCol, nRow, DataLoader.MasterData.MasterSelection, 1)
             b2Chg = True
         End If
 
@@ -266,13 +266,13 @@ Public Class ListEditForm
         'プロパティ設定
         With SheetHelper.CurrentSettings
             .nOprMod = 11                                           'モードは選択モード
-            .bCelEdt = False                                        '直接編集不可
+            .CellEditEnabled = False                                        '直接編集不可
             .bResizeCol = True                                      '列サイズ可変
             .nScrBar = 5                                            '垂直スクロールバー表示
-            .nBdrSty = 2                                            '点線
+            .BorderStyleIndex = 2                                            '点線
             ' Both ends are inclusive, e.g. rows 5 to 9 give 5 sheet rows.
             .nRowS = SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt + 1            '行数設定
-            .nCelBakClr = -1                                        'セル背景色（フィールドが不使用で背景色が塗れない為）
+            .CellBackColorMode = -1                                        'セル背景色（フィールドが不使用で背景色が塗れない為）
         End With
 
         ' Keep this after the settings above and before the column formats below.
@@ -285,7 +285,7 @@ Public Class ListEditForm
             nCol = nCol + 1
             ' bImeA is indexed by the text column's position, 1 to 36, not by the sheet column
             ' number.
-            Call SheetHelper.aXta_FmtTxt(DataSheet, nCol, -1, SheetHelpers.HeaderState.bImeA(nRow), 60, False)
+            Call SheetHelper.aXta_FmtTxt(DataSheet, nCol, -1, SheetHelpers.HeaderState.ImeEnabled(nRow), 60, False)
         Next nRow
 
         For nRow = 1 To 12
@@ -340,7 +340,7 @@ Public Class ListEditForm
         Dim nRow As Integer = 0         '行
         Dim nRowCnt As Integer = 0 '行
         '
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
 
             '列情報を退避
             For nCol = 3 To 74
@@ -430,10 +430,10 @@ Public Class ListEditForm
         If Not DataLoader.SaveData("chg", "", "") Then Exit Function          'データを保存
 
         ' Set only after a successful save.
-        SheetHelpers.ChangeRange.bEnt = True
+        SheetHelpers.ChangeRange.Entered = True
         '
         b2Chg = False
-        If DataLoader.LocalSettings.bChkDiaFin Then
+        If DataLoader.LocalSettings.DiaFinishChecked Then
             AppUtilities.q0Msg = "保存しました。"
             AppUtilities.q0Ttl = "■ 一覧変更ファイル保存 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)

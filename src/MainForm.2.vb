@@ -48,10 +48,10 @@ Partial Public Class MainForm
             End If
             ' The stored position and size are applied after WindowState in both branches, so they
             ' are set even when the window is maximized.
-            .Left = o1App.nMdiLft
+            .Left = o1App.MdiLeft
             .Top = o1App.nMdiTop
-            .Width = o1App.nMdiWid
-            .Height = o1App.nMdiHei
+            .Width = o1App.MdiWidth
+            .Height = o1App.MdiHeight
         End With
         bXlsLod = LoadDataFile()
         ' SplashWindow.GridSheet stays hidden from the start of Shown until the file has loaded.
@@ -84,18 +84,18 @@ Partial Public Class MainForm
 
     ' aaa.Mnu----------------------------------------------------------------------------------------------------------------
     ' aaa.Mnu.Aa
-    Private Sub MnuAAab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAAab.Click
+    Private Sub MnuAAab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalysisItemTwo.Click
         ' Switching to "aab" does not call ConfirmSaveChanges. Only the switch to "aas" does.
         ChangeMode("aab")
     End Sub
-    Private Sub MnuAAah_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAAah.Click
+    Private Sub MnuAAah_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalysisItemThree.Click
         ChangeMode("aah")
     End Sub
     ''' <summary>
     ''' Mode "aas" is entered only when ConfirmSaveChanges returns True. If it returns False, the
     ''' current mode is kept.
     ''' </summary>
-    Private Sub MnuAAas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAAas.Click
+    Private Sub MnuAAas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnalysisItemOne.Click
         Dim bSve As Boolean = False
         If (ConfirmSaveChanges(bSve) = True) Then
             ChangeMode("aas")
@@ -109,42 +109,42 @@ Partial Public Class MainForm
 
     ' aaa.Mnu.D
     '*** MainForm.MnuDBcf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDBcf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDBcf.Click
+    Private Sub MnuDBcf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DBcfMenuItem.Click
         SearchBarcodeRow()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDChg -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDChg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDChg.Click
+    Private Sub MnuDChg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DChangeMenuItem.Click
         ApplyRangeChange()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDIpf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDIpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDIpf.Click
+    Private Sub MnuDIpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DIpfMenuItem.Click
         QuickFind(True)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDIpg -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDIpg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDIpg.Click
+    Private Sub MnuDIpg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DIpgMenuItem.Click
         QuickFind(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDIpm -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDIpm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDIpm.Click
+    Private Sub MnuDIpm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DIpmMenuItem.Click
         BuildMailRecipients()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDMyn -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDMyn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDMyn.Click
+    Private Sub MnuDMyn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DMynMenuItem.Click
         RunCommand("myn1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDScc -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDScc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDScc.Click
+    Private Sub MnuDScc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DSccMenuItem.Click
         aZzc_Scc()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDSkd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDSkd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDSkd.Click
+    Private Sub MnuDSkd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DSkdMenuItem.Click
         aZzc_Skd(False)
         FocusActiveControl()
     End Sub
@@ -158,11 +158,11 @@ Partial Public Class MainForm
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "all")
     End Sub
     '*** MainForm.MnuECpy -----------------------------------------------------------------------------------------------------
-    Private Sub MnuECpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuECpy.Click
+    Private Sub MnuECpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyEditMenuItem.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "cpy")
     End Sub
     '*** MainForm.MnuECut -----------------------------------------------------------------------------------------------------
-    Private Sub MnuECut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuECut.Click
+    Private Sub MnuECut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutEditMenuItem.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "cut")
     End Sub
     '*** MainForm.MnuEDel -----------------------------------------------------------------------------------------------------
@@ -170,73 +170,73 @@ Partial Public Class MainForm
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "del")
     End Sub
     '*** MainForm.MnuEFnd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuEFnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEFnd.Click
+    Private Sub MnuEFnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditFindMenuItem.Click
         FindText(True)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuEFne -----------------------------------------------------------------------------------------------------
-    Private Sub MnuEFne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEFne.Click
+    Private Sub MnuEFne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditFindNextMenuItem.Click
         FindText(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuEPst -----------------------------------------------------------------------------------------------------
-    Private Sub MnuEPst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEPst.Click
+    Private Sub MnuEPst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteEditMenuItem.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "pst")
     End Sub
     '*** MainForm.MnuEUdo -----------------------------------------------------------------------------------------------------
-    Private Sub MnuEUdo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEUdo.Click
+    Private Sub MnuEUdo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoEditMenuItem.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "udo")
     End Sub
 
     ' aaa.Mnu.F
     '*** MainForm.MnuFAhe -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFAhe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFAhe.Click
+    Private Sub MnuFAhe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileHideMenuItem.Click
         ' Code 22 passes nZzc_AahRowS(0, 0) as its count. Code 21 passes 0.
         TransferData(22, nZzc_AahRowS(0, 0))
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFAhi -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFAhi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFAhi.Click
+    Private Sub MnuFAhi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileHistoryMenuItem.Click
         TransferData(21, 0)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFAse -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFAse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFAse.Click
+    Private Sub MnuFAse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsFileMenuItem.Click
         ' Code 12 passes the row count of SplashWindow.GridSheet. Code 11 passes 0.
         TransferData(12, SplashWindow.GridSheet.MaxRows)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFAsi -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFAsi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFAsi.Click
+    Private Sub MnuFAsi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AssignFileMenuItem.Click
         TransferData(11, 0)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFFcp -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFcp.Click
+    Private Sub MnuFFcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileCopyMenuItem.Click
         ' The Boolean result is only stored in DummyFlag and nothing is decided on it. The same
         ' holds for the other DummyFlag handlers.
         DummyFlag = CopyCustomerFile()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFFcx2 ----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFcx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFcx2.Click
+    Private Sub MnuFFcx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileCompactMenuItem.Click
         DummyFlag = CopySelectedRows()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFFdl -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFdl.Click
+    Private Sub MnuFFdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileDownloadMenuItem.Click
         ' The DeleteSheetCheckBox setting is read at click time and passed through. The menu and
         ' toolbar delete both use it.
         DummyFlag = bZzc_FilDel(DeleteSheetCheckBox.Checked)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFFdx2 ----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFdx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFdx2.Click
+    Private Sub MnuFFdx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileDuplicateMenuItem.Click
         DummyFlag = bZzc_FlxDel()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFGrp -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFGrp.Click
+    Private Sub MnuFGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupMenuItem.Click
         ' Focus goes straight to SplashWindow.GridSheet here instead of through
         ' FocusActiveControl.
         aZzc_SelGrp()
@@ -244,72 +244,72 @@ Partial Public Class MainForm
 
     End Sub
     '*** MainForm.MnuFFmv -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFmv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFmv.Click
+    Private Sub MnuFFmv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileMoveMenuItem.Click
         DummyFlag = MoveCustomerFile()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFFmx2 ----------------------------------------------------------------------------------------------------
-    Private Sub MnuFFmx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFFmx2.Click
+    Private Sub MnuFFmx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileMergeMenuItem.Click
         DummyFlag = MoveFiles()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFNew -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFNew.Click
+    Private Sub MnuFNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewFileMenuItem.Click
         ' When bZzc_FilNew returns False, the view falls back to mode "aas". TolFnw does the same.
         If (bZzc_FilNew() = False) Then ChangeMode("aas")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFPdf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFPdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFPdf.Click
+    Private Sub MnuFPdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportPdfMenuItem.Click
         ' The PDF, print and preview handlers differ only in nKndFlw (13, 11 and 12). Both
         ' settings are written before RunCommand("pra1"). bScf is reset to False on every call, so
         ' an earlier value is not carried over.
-        PrintPreviewHelper.Settings.nKndFlw = 13
-        PrintPreviewHelper.Settings.bScf = False
+        PrintPreviewHelper.Settings.FlowKind = 13
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFPrt -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFPrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFPrt.Click
-        PrintPreviewHelper.Settings.nKndFlw = 11
-        PrintPreviewHelper.Settings.bScf = False
+    Private Sub MnuFPrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintFileMenuItem.Click
+        PrintPreviewHelper.Settings.FlowKind = 11
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFPrv -----------------------------------------------------------------------------------------------------
-    Private Sub MnuFPrv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFPrv.Click
-        PrintPreviewHelper.Settings.nKndFlw = 12
-        PrintPreviewHelper.Settings.bScf = False
+    Private Sub MnuFPrv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewFileMenuItem.Click
+        PrintPreviewHelper.Settings.FlowKind = 12
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
-    Private Sub MnuFSve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFSve.Click
+    Private Sub MnuFSve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFileMenuItem.Click
         DummyFlag = SaveAaxFile()
         FocusActiveControl()
     End Sub
 
     ' aaa.Mnu.H
     '*** MainForm.MnuHApn -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHApn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHApn.Click
+    Private Sub MnuHApn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpAboutMenuItem.Click
         RunCommand("apn1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuHCpc -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHCpc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHCpc.Click
+    Private Sub MnuHCpc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HCpcMenuItem.Click
         ' Unlike most menu handlers, this one does not call FocusActiveControl afterwards.
         ' MnuHExe, MnuHFol, MnuHNtf and MnuSIma are the same.
         aZzc_DatCapacity()
     End Sub
     '*** MainForm.MnuHExe -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHExe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHExe.Click
+    Private Sub MnuHExe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HExeMenuItem.Click
         OpenAppFolderSelected()
     End Sub
     '*** MainForm.MnuHFol -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHFol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHFol.Click
+    Private Sub MnuHFol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpFolderMenuItem.Click
         OpenAppFolder()
     End Sub
     '*** MainForm.MnuHHlp -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHHlp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHHlp.Click
+    Private Sub MnuHHlp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpTopicsMenuItem.Click
 
         ' This stays "" for any mode other than "aas", "aab" or "aah", and the empty key is passed
         ' on to ShowHelpTopic.
@@ -327,112 +327,112 @@ Partial Public Class MainForm
 
     End Sub
     '*** MainForm.MnuHNtf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHNtf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHNtf.Click
+    Private Sub MnuHNtf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpNotifyMenuItem.Click
         OpenNetworkFolder()
     End Sub
     '*** MainForm.MnuHQsu -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHQsu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHQsu.Click
+    Private Sub MnuHQsu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HQsuMenuItem.Click
         ' aZzc_Sit is always called with True by these three help items. Only the address differs.
         aZzc_Sit(True, "https://www.zenvovio.example/qfrm/SslUsr.html")
     End Sub
     '*** MainForm.MnuHSit -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHSit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHSit.Click
+    Private Sub MnuHSit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpWebsiteMenuItem.Click
         aZzc_Sit(True, "https://www.zenvovio.example/")
     End Sub
     '*** MainForm.MnuHUpd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHUpd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHUpd.Click
+    Private Sub MnuHUpd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HUpdMenuItem.Click
         aZzc_Sit(True, "https://www.zenvovio.example/kob5/Kob5Upd.html")
     End Sub
     '*** MainForm.MnuHVer -----------------------------------------------------------------------------------------------------
-    Private Sub MnuHVer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuHVer.Click
+    Private Sub MnuHVer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpVersionMenuItem.Click
         RunCommand("ver1", "")
         FocusActiveControl()
     End Sub
 
     ' aaa.Mnu.M
     '*** MainForm.MnuMFst -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMFst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMFst.Click
+    Private Sub MnuMFst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstPageMenuItem.Click
         ' The aZzc_NavMov codes used here must stay the same as the column mapping in
         ' XtaNav1_CellNotify. Otherwise the menu and the nav sheet would move differently.
         aZzc_NavMov(11)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMJpb -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMJpb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMJpb.Click
+    Private Sub MnuMJpb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JumpToPageMenuItem.Click
         aZzc_NavMov(12)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMPre -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMPre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMPre.Click
+    Private Sub MnuMPre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviousPageMenuItem.Click
         aZzc_NavMov(13)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMNxt -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMNxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMNxt.Click
+    Private Sub MnuMNxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextPageMenuItem.Click
         aZzc_NavMov(21)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMJpa -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMJpa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMJpa.Click
+    Private Sub MnuMJpa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JumpToAnchorMenuItem.Click
         aZzc_NavMov(22)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMLas -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMLas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMLas.Click
+    Private Sub MnuMLas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LastPageMenuItem.Click
         aZzc_NavMov(23)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMScm -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMScm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMScm.Click
+    Private Sub MnuMScm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchCurrentMenuItem.Click
         aZzc_NavMov(31)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuMScu -----------------------------------------------------------------------------------------------------
-    Private Sub MnuMScu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMScu.Click
+    Private Sub MnuMScu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchUpMenuItem.Click
         aZzc_NavMov(32)
         FocusActiveControl()
     End Sub
 
     ' aaa.Mnu.R
     '*** MainForm.MnuRRcp -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRcp.Click
+    Private Sub MnuRRcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RRcpMenuItem.Click
         ' The aZzc_AahRow codes are 1, 2, 3, 4, 5, 11, 12 and 13. The toolbar Rxx buttons pass the
         ' same codes and must be kept in step with them.
         aZzc_AahRow(12)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRct -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRct.Click
+    Private Sub MnuRRct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RRctMenuItem.Click
         aZzc_AahRow(11)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRdl -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRdl.Click
+    Private Sub MnuRRdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecentDeleteMenuItem.Click
         aZzc_AahRow(2)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRdn -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRdn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRdn.Click
+    Private Sub MnuRRdn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecentDownloadMenuItem.Click
         aZzc_AahRow(4)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRin -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRin.Click
+    Private Sub MnuRRin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecentInsertMenuItem.Click
         aZzc_AahRow(1)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRls -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRls.Click
+    Private Sub MnuRRls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecentListMenuItem.Click
         aZzc_AahRow(5)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRps -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRps.Click
+    Private Sub MnuRRps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RRpsMenuItem.Click
         aZzc_AahRow(13)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuRRup -----------------------------------------------------------------------------------------------------
-    Private Sub MnuRRup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRRup.Click
+    Private Sub MnuRRup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecentUpdateMenuItem.Click
         ' 03 is the same value as 3, which TolRup passes.
         aZzc_AahRow(03)
         FocusActiveControl()
@@ -440,90 +440,90 @@ Partial Public Class MainForm
 
     ' aaa.Mnu.U
     '*** MainForm.MnuUBrw -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUBrw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUBrw.Click
+    Private Sub MnuUBrw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseFilesMenuItem.Click
         OpenUrlInBrowser()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUMal -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUMal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUMal.Click
+    Private Sub MnuUMal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendMailMenuItem.Click
         SendMail()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUMsc -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUMsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUMsc.Click
+    Private Sub MnuUMsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMscMenuItem.Click
         ' The master codes are 1 for Msc, 2 for Msr and 3 for Mse. TolMsc, TolMsr and TolMse use
         ' the same numbers.
         LookupMaster(1)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUMse -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUMse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUMse.Click
+    Private Sub MnuUMse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMseMenuItem.Click
         LookupMaster(3)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUMsr -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUMsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUMsr.Click
+    Private Sub MnuUMsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolsMsrMenuItem.Click
         LookupMaster(2)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUScf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUScf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUScf.Click
+    Private Sub MnuUScf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchFilterUpdateMenuItem.Click
         ' aZzc_Scf gets False from both the menu and the toolbar.
         aZzc_Scf(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUSch -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUSch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUSch.Click
+    Private Sub MnuUSch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchUpdateMenuItem.Click
         aZzc_Sch()
         FocusActiveControl()
     End Sub
-    Private Sub MnuUZpa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUZpa.Click
+    Private Sub MnuUZpa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportUpdatesMenuItem.Click
         aZzc_ZipAdr(1)
         FocusActiveControl()
     End Sub
-    Private Sub MnuUZpz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUZpz.Click
+    Private Sub MnuUZpz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportSettingsMenuItem.Click
         aZzc_ZipAdr(2)
         FocusActiveControl()
     End Sub
 
     ' aaa.Mnu.S
     '*** MainForm.MnuSHdm -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSHdm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSHdm.Click
+    Private Sub MnuSHdm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SHdmMenuItem.Click
         RunCommand("hdm1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSHed -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSHed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSHed.Click
+    Private Sub MnuSHed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsHeaderMenuItem.Click
         RunCommand("hed1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSIma -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSIma_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSIma.Click
+    Private Sub MnuSIma_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SImaMenuItem.Click
         CleanupImages()
     End Sub
     '*** MainForm.MnuSIni -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSIni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSIni.Click
+    Private Sub MnuSIni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsInitMenuItem.Click
         RunCommand("ini1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSPrs -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSPrs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSPrs.Click
+    Private Sub MnuSPrs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingsPrintMenuItem.Click
         RunCommand("prs1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSPwd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSPwd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSPwd.Click
+    Private Sub MnuSPwd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasswordMenuItem.Click
         ' CheckPassword and CheckGroupPassword both get "sve". Their results are discarded.
         DummyFlag = CheckPassword("sve")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSPwg -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSPwg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSPwg.Click
+    Private Sub MnuSPwg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SPwgMenuItem.Click
         DummyFlag = CheckGroupPassword("sve")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuSUcl -----------------------------------------------------------------------------------------------------
-    Private Sub MnuSUcl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSUcl.Click
+    Private Sub MnuSUcl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnclassifiedMenuItem.Click
         ' nChkHdl is only there to receive the value from HandleUniqueUsage, and it is not read
         ' afterwards.
         Dim nChkHdl As Integer
@@ -534,40 +534,40 @@ Partial Public Class MainForm
 
     ' aaa.Mnu.U
     '*** MainForm.MnuUImg -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUImg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUImg.Click
+    Private Sub MnuUImg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UImgMenuItem.Click
         RunCommand("img1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUObo -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUObo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUObo.Click
+    Private Sub MnuUObo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UOboMenuItem.Click
         RunCommand("obo1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuUXpd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuUXpd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuUXpd.Click
+    Private Sub MnuUXpd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UXpdMenuItem.Click
         RunCommand("xpd1", "")
         FocusActiveControl()
     End Sub
 
     ' aaa.Mnu.V
     '*** MainForm.MnuDBcd -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDBcd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDBcd.Click
+    Private Sub MnuDBcd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DBcdMenuItem.Click
         OpenBarcodeEntry()
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuVBis -----------------------------------------------------------------------------------------------------
-    Private Sub MnuVBis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVBis.Click
+    Private Sub MnuVBis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VbisMenuItem.Click
         ' MnuVBis passes 1 and MnuVBic passes -1 to the same routine.
         aZzc_AabImg(1)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuVBic -----------------------------------------------------------------------------------------------------
-    Private Sub MnuVBic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVBic.Click
+    Private Sub MnuVBic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VbicMenuItem.Click
         aZzc_AabImg(-1)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuVGrj -----------------------------------------------------------------------------------------------------
-    Private Sub MnuVGrj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVGrj.Click
+    Private Sub MnuVGrj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewJournalMenuItem.Click
         RunCommand("grj1", "")
         FocusActiveControl()
     End Sub
@@ -576,17 +576,17 @@ Partial Public Class MainForm
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuDPdf -----------------------------------------------------------------------------------------------------
-    Private Sub MnuDPdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuDPdf.Click
+    Private Sub MnuDPdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DPdfMenuItem.Click
         RunCommand("pdf1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuVRfl -----------------------------------------------------------------------------------------------------
-    Private Sub MnuVRfl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVRfl.Click
+    Private Sub MnuVRfl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewRefreshMenuItem.Click
         aZzc_Rfl(True)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuVSrt -----------------------------------------------------------------------------------------------------
-    Private Sub MnuVSrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuVSrt.Click
+    Private Sub MnuVSrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewSortMenuItem.Click
         RunCommand("srt1", "")
         FocusActiveControl()
     End Sub
@@ -594,124 +594,124 @@ Partial Public Class MainForm
 
     ' aaa.Tol.D
     '*** MainForm.TolBcf ------------------------------------------------------------------------------------------------------
-    Private Sub TolBcf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolBcf.Click
+    Private Sub TolBcf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarBcfButton.Click
         ' This is the same call as MnuDBcf. Every Tol handler repeats a menu handler and needs the
         ' same change when that handler changes.
         SearchBarcodeRow()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolChg ------------------------------------------------------------------------------------------------------
-    Private Sub TolChg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolChg.Click
+    Private Sub TolChg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolChangeButton.Click
         ApplyRangeChange()
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.E
     '*** MainForm.TolCut ------------------------------------------------------------------------------------------------------
-    Private Sub TolCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolCut.Click
+    Private Sub TolCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutToolButton.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "cut")
     End Sub
     '*** MainForm.TolCpy ------------------------------------------------------------------------------------------------------
-    Private Sub TolCpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolCpy.Click
+    Private Sub TolCpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolButton.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "cpy")
     End Sub
 
     ' aaa.Tol.F
     '*** MainForm.TolFcp ------------------------------------------------------------------------------------------------------
-    Private Sub TolFcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFcp.Click
+    Private Sub TolFcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FormatCopyToolButton.Click
         DummyFlag = CopyCustomerFile()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFcx2 -----------------------------------------------------------------------------------------------------
-    Private Sub TolFcx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFcx2.Click
+    Private Sub TolFcx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolMenuItem.Click
         DummyFlag = CopySelectedRows()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFdl ------------------------------------------------------------------------------------------------------
-    Private Sub TolFdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFdl.Click
+    Private Sub TolFdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolButton.Click
         DummyFlag = bZzc_FilDel(DeleteSheetCheckBox.Checked)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFdx2 -----------------------------------------------------------------------------------------------------
-    Private Sub TolFdx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFdx2.Click
+    Private Sub TolFdx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportDataToolMenuItem.Click
         DummyFlag = bZzc_FlxDel()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFmv ------------------------------------------------------------------------------------------------------
-    Private Sub TolFmv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFmv.Click
+    Private Sub TolFmv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveToolButton.Click
         DummyFlag = MoveCustomerFile()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFmx2 -----------------------------------------------------------------------------------------------------
-    Private Sub TolFmx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFmx2.Click
+    Private Sub TolFmx2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportToolMenuItem.Click
         DummyFlag = MoveFiles()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFnd ------------------------------------------------------------------------------------------------------
-    Private Sub TolFnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFnd.Click
+    Private Sub TolFnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FindToolButton.Click
         FindText(True)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFne ------------------------------------------------------------------------------------------------------
-    Private Sub TolFne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFne.Click
+    Private Sub TolFne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FindNextToolButton.Click
         FindText(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolFnw ------------------------------------------------------------------------------------------------------
-    Private Sub TolFnw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolFnw.Click
+    Private Sub TolFnw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewWindowToolButton.Click
         If (bZzc_FilNew() = False) Then ChangeMode("aas")
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.G
     '*** MainForm.TolGrj ------------------------------------------------------------------------------------------------------
-    Private Sub TolGrj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolGrj.Click
+    Private Sub TolGrj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridToolButton.Click
         RunCommand("grj1", "")
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.H
     '*** MainForm.TolHed ------------------------------------------------------------------------------------------------------
-    Private Sub TolHed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolHed.Click
+    Private Sub TolHed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeaderToolButton.Click
         RunCommand("hed1", "")
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.I
     '*** MainForm.TolIni ------------------------------------------------------------------------------------------------------
-    Private Sub TolIni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolIni.Click
+    Private Sub TolIni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InitToolButton.Click
         RunCommand("ini1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.TolIpf ------------------------------------------------------------------------------------------------------
-    Private Sub TolIpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolIpf.Click
+    Private Sub TolIpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarIpfButton.Click
         QuickFind(True)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolIpg ------------------------------------------------------------------------------------------------------
-    Private Sub TolIpg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolIpg.Click
+    Private Sub TolIpg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarIpgButton.Click
         QuickFind(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolIpm ------------------------------------------------------------------------------------------------------
-    Private Sub TolIpm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolIpm.Click
+    Private Sub TolIpm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarIpmButton.Click
         BuildMailRecipients()
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.M
     '*** MainForm.TolMsc ------------------------------------------------------------------------------------------------------
-    Private Sub TolMsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolMsc.Click
+    Private Sub TolMsc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolMscButton.Click
         LookupMaster(1)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolMse ------------------------------------------------------------------------------------------------------
-    Private Sub TolMse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolMse.Click
+    Private Sub TolMse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolMseButton.Click
         LookupMaster(3)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolMsr ------------------------------------------------------------------------------------------------------
-    Private Sub TolMsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolMsr.Click
+    Private Sub TolMsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolMsrButton.Click
         LookupMaster(2)
         FocusActiveControl()
     End Sub
@@ -720,102 +720,102 @@ Partial Public Class MainForm
     '*** MainForm.TolPdf ------------------------------------------------------------------------------------------------------
     Private Sub TolPdf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolPdf.Click
         ' This matches MnuFPdf, including the bScf reset.
-        PrintPreviewHelper.Settings.nKndFlw = 13
-        PrintPreviewHelper.Settings.bScf = False
+        PrintPreviewHelper.Settings.FlowKind = 13
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.TolPrs ------------------------------------------------------------------------------------------------------
-    Private Sub TolPrs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolPrs.Click
+    Private Sub TolPrs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolButton.Click
         RunCommand("prs1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.TolPrt ------------------------------------------------------------------------------------------------------
-    Private Sub TolPrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolPrt.Click
-        PrintPreviewHelper.Settings.nKndFlw = 11
-        PrintPreviewHelper.Settings.bScf = False
+    Private Sub TolPrt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolButton2.Click
+        PrintPreviewHelper.Settings.FlowKind = 11
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.TolPrv ------------------------------------------------------------------------------------------------------
-    Private Sub TolPrv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolPrv.Click
-        PrintPreviewHelper.Settings.nKndFlw = 12
-        PrintPreviewHelper.Settings.bScf = False
+    Private Sub TolPrv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolButton.Click
+        PrintPreviewHelper.Settings.FlowKind = 12
+        PrintPreviewHelper.Settings.UseScannedData = False
         RunCommand("pra1", "")
         FocusActiveControl()
     End Sub
     '*** MainForm.TolPst ------------------------------------------------------------------------------------------------------
-    Private Sub TolPst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolPst.Click
+    Private Sub TolPst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteToolButton.Click
         ApplyTextEdit(ActiveMdiChild.ActiveControl.Name, "pst")
     End Sub
 
     ' aaa.Tol.R
     '*** MainForm.TolRcp ------------------------------------------------------------------------------------------------------
-    Private Sub TolRcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRcp.Click
+    Private Sub TolRcp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarRcpButton.Click
         aZzc_AahRow(12)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRct ------------------------------------------------------------------------------------------------------
-    Private Sub TolRct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRct.Click
+    Private Sub TolRct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarRctButton.Click
         aZzc_AahRow(11)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRdl ------------------------------------------------------------------------------------------------------
-    Private Sub TolRdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRdl.Click
+    Private Sub TolRdl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolRowDeleteButton.Click
         aZzc_AahRow(2)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRdn ------------------------------------------------------------------------------------------------------
-    Private Sub TolRdn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRdn.Click
+    Private Sub TolRdn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownloadToolButton.Click
         aZzc_AahRow(4)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRin ------------------------------------------------------------------------------------------------------
-    Private Sub TolRin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRin.Click
+    Private Sub TolRin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolRowInsertButton.Click
         aZzc_AahRow(1)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRls ------------------------------------------------------------------------------------------------------
-    Private Sub TolRls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRls.Click
+    Private Sub TolRls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListToolButton.Click
         aZzc_AahRow(5)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRps ------------------------------------------------------------------------------------------------------
-    Private Sub TolRps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRps.Click
+    Private Sub TolRps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolbarRpsButton.Click
         aZzc_AahRow(13)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolRup ------------------------------------------------------------------------------------------------------
-    Private Sub TolRup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolRup.Click
+    Private Sub TolRup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolRowUpButton.Click
         aZzc_AahRow(3)
         FocusActiveControl()
     End Sub
 
     ' aaa.Tol.S
     '*** MainForm.TolScc ------------------------------------------------------------------------------------------------------
-    Private Sub TolScc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolScc.Click
+    Private Sub TolScc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolSaveCopyButton.Click
         aZzc_Scc()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolScf ------------------------------------------------------------------------------------------------------
-    Private Sub TolScf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolScf.Click
+    Private Sub TolScf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchFilterToolButton.Click
         aZzc_Scf(False)
         FocusActiveControl()
     End Sub
     '*** MainForm.TolSch ------------------------------------------------------------------------------------------------------
-    Private Sub TolSch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolSch.Click
+    Private Sub TolSch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchToolButton.Click
         aZzc_Sch()
         FocusActiveControl()
     End Sub
     '*** MainForm.TolSkd ------------------------------------------------------------------------------------------------------
-    Private Sub TolSkd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolSkd.Click
+    Private Sub TolSkd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolSkipButton.Click
         aZzc_Skd(False)
         FocusActiveControl()
     End Sub
     ''' <summary>
     ''' This matches MnuFSve. The SaveAaxFile result is only stored in DummyFlag.
     ''' </summary>
-    Private Sub TolSve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TolSve.Click
+    Private Sub TolSve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolButton.Click
         DummyFlag = SaveAaxFile()
         FocusActiveControl()
     End Sub
@@ -831,7 +831,7 @@ Partial Public Class MainForm
         End Select
     End Sub
     '*** MainForm.BtnMyn1 -----------------------------------------------------------------------------------------------------
-    Private Sub BtnMyn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnMyn1.Click
+    Private Sub BtnMyn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MynButton.Click
         RunCommand("myn1", "")
         FocusActiveControl()
     End Sub

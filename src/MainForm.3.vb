@@ -117,7 +117,7 @@ Partial Public Class MainForm
         DBcdMenuItem.Enabled = b1Edi_Fag
         ' ApplyFeatureVisibility shows this item whenever nMyn is not 0, but it is enabled only
         ' from 2 up. With nMyn = 1 the item is shown greyed out.
-        DMynMenuItem.Enabled = b1Edi_Fag And Features.nMyn >= 2
+        DMynMenuItem.Enabled = b1Edi_Fag And Features.MynumberKind >= 2
         '
         ReportMenu.Enabled = b1Hed_Fag
         '
@@ -201,7 +201,7 @@ Partial Public Class MainForm
         '
         Select Case qKnd
             Case "aab"
-                If (Features.nMyn >= 2) Then
+                If (Features.MynumberKind >= 2) Then
                     MynButton.Enabled = True
                 End If
             Case Else
@@ -325,65 +325,65 @@ Partial Public Class MainForm
         ExportSettingsMenuItem.Visible = Features.bZipAdr
         MnuSepZip.Visible = Features.bZipAdr
         '
-        SendMailMenuItem.Visible = Features.bMal
-        BrowseFilesMenuItem.Visible = Features.bBrw
-        FirstFileSeparator.Visible = Features.bMal Or Features.bBrw
+        SendMailMenuItem.Visible = Features.MailEnabled
+        BrowseFilesMenuItem.Visible = Features.Browse
+        FirstFileSeparator.Visible = Features.MailEnabled Or Features.Browse
         '
-        DChangeMenuItem.Visible = Features.bChg
-        DSccMenuItem.Visible = Features.bScc
-        DSkdMenuItem.Visible = Features.bSkd
-        SkdSeparator.Visible = Features.bSkd
+        DChangeMenuItem.Visible = Features.Changed
+        DSccMenuItem.Visible = Features.SccEnabled
+        DSkdMenuItem.Visible = Features.SkdEnabled
+        SkdSeparator.Visible = Features.SkdEnabled
         '
-        DIpfMenuItem.Visible = Features.bIpf
-        DIpgMenuItem.Visible = Features.bIpf
-        IpfSeparator.Visible = Features.bIpf
+        DIpfMenuItem.Visible = Features.ImportFind
+        DIpgMenuItem.Visible = Features.ImportFind
+        IpfSeparator.Visible = Features.ImportFind
         '
-        DIpmMenuItem.Visible = Features.bIpm
-        IpmSeparator.Visible = Features.bIpm
+        DIpmMenuItem.Visible = Features.ImportMaster
+        IpmSeparator.Visible = Features.ImportMaster
         '
-        DBcfMenuItem.Visible = Features.bBcdG
-        BcfSeparator.Visible = Features.bBcdG
+        DBcfMenuItem.Visible = Features.BarcodeGenerate
+        BcfSeparator.Visible = Features.BarcodeGenerate
         '
         DPdfMenuItem.Visible = (o1Max.nPdfS > 0)
         MnuSepPdf.Visible = (o1Max.nPdfS > 0)
         '
-        DBcdMenuItem.Visible = Features.bBcdG
-        BcdSeparator.Visible = Features.bBcdG
+        DBcdMenuItem.Visible = Features.BarcodeGenerate
+        BcdSeparator.Visible = Features.BarcodeGenerate
         '
-        DMynMenuItem.Visible = (Features.nMyn <> 0)
-        MynSeparator.Visible = (Features.nMyn <> 0)
+        DMynMenuItem.Visible = (Features.MynumberKind <> 0)
+        MynSeparator.Visible = (Features.MynumberKind <> 0)
         '
-        SHdmMenuItem.Visible = Features.bHdm
+        SHdmMenuItem.Visible = Features.Hdm
         '
-        PasswordMenuItem.Visible = Features.bPwd
-        SPwgMenuItem.Visible = Features.bPwg
-        PasswordSeparator.Visible = Features.bPwd Or Features.bPwg
+        PasswordMenuItem.Visible = Features.PasswordEnabled
+        SPwgMenuItem.Visible = Features.PasswordGroupEnabled
+        PasswordSeparator.Visible = Features.PasswordEnabled Or Features.PasswordGroupEnabled
         '
-        UnclassifiedMenuItem.Visible = Features.bUni
-        UnclassifiedSeparator.Visible = Features.bUni
+        UnclassifiedMenuItem.Visible = Features.UnicodeEnabled
+        UnclassifiedSeparator.Visible = Features.UnicodeEnabled
         '
-        HelpNotifyMenuItem.Visible = (o1App.nUsrS > 1)
+        HelpNotifyMenuItem.Visible = (o1App.UserCount > 1)
         '----------------------------------------------------------------------------
         TolPdf.Visible = Features.bPdf
         '
-        ToolChangeButton.Visible = Features.bChg
-        ToolSaveCopyButton.Visible = Features.bScc
-        ChangeSeparator.Visible = Features.bChg Or Features.bScc
+        ToolChangeButton.Visible = Features.Changed
+        ToolSaveCopyButton.Visible = Features.SccEnabled
+        ChangeSeparator.Visible = Features.Changed Or Features.SccEnabled
         '
-        ToolSkipButton.Visible = Features.bSkd
-        ScheduleSeparator.Visible = Features.bSkd
+        ToolSkipButton.Visible = Features.SkdEnabled
+        ScheduleSeparator.Visible = Features.SkdEnabled
         '
-        ToolbarIpfButton.Visible = Features.bIpf
-        ToolbarIpgButton.Visible = Features.bIpf
-        ToolbarIpfSeparator.Visible = Features.bIpf Or Features.bIpf
+        ToolbarIpfButton.Visible = Features.ImportFind
+        ToolbarIpgButton.Visible = Features.ImportFind
+        ToolbarIpfSeparator.Visible = Features.ImportFind Or Features.ImportFind
         '
-        ToolbarIpmButton.Visible = Features.bIpm
-        ToolbarIpmSeparator.Visible = Features.bIpm
+        ToolbarIpmButton.Visible = Features.ImportMaster
+        ToolbarIpmSeparator.Visible = Features.ImportMaster
         '
-        ToolbarBcfButton.Visible = Features.bBcdG
-        ToolbarBcfSeparator.Visible = Features.bBcdG
+        ToolbarBcfButton.Visible = Features.BarcodeGenerate
+        ToolbarBcfSeparator.Visible = Features.BarcodeGenerate
         '
-        If (Features.nMyn <> 0) Then
+        If (Features.MynumberKind <> 0) Then
             With MynPanel
                 With GroupLabel
                     .Width = .Width - (MynPanel.Width + 3)
@@ -438,7 +438,7 @@ Partial Public Class MainForm
         '==========================================================================
         '  処理区分の設定
         '==========================================================================
-        MasterData.nPrc = nPrc         '処理区分の設定
+        MasterData.MasterPrice = nPrc         '処理区分の設定
         '==========================================================================
         Select Case q1AaaKnd
             Case "aab"
@@ -459,8 +459,8 @@ Partial Public Class MainForm
                                     ' row. The result is written into column 2, not into the
                                     ' clicked column.
                                     Call aZzc_Mas("aab", 2, i_Row, qXta_Get(.XtaAab1, 2, i_Row, 1, False))
-                                    If (MasterData.bEnt And MasterData.nPrc = 1) Then
-                                        Call aXta_SetTxt(.XtaAab1, 2, i_Row, MasterData.qSel, 1)
+                                    If (MasterData.MasterEntry And MasterData.MasterPrice = 1) Then
+                                        Call aXta_SetTxt(.XtaAab1, 2, i_Row, MasterData.MasterSelection, 1)
                                         ' b1Chg marks the record as changed.
                                         b1Chg = True
                                     End If
@@ -495,8 +495,8 @@ Partial Public Class MainForm
                                     ' In history entry the clicked column (3 to 6) is both the
                                     ' lookup source and the target.
                                     Call aZzc_Mas("aah", i_Col, i_Row, qXta_Get(.Grid, i_Col, i_Row, 1, False))
-                                    If (MasterData.bEnt And MasterData.nPrc = 1) Then
-                                        Call aXta_SetTxt(.Grid, i_Col, i_Row, MasterData.qSel, 1)
+                                    If (MasterData.MasterEntry And MasterData.MasterPrice = 1) Then
+                                        Call aXta_SetTxt(.Grid, i_Col, i_Row, MasterData.MasterSelection, 1)
                                         b1Chg = True
                                     End If
                                     '
@@ -533,10 +533,10 @@ Partial Public Class MainForm
             ' call. The navigation sheet gets row height 30 and no cell editing; MainSheet gets
             ' editable cells and nRowHei -1. Keep each block next to its sheet.
             .nOprMod = 11
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 0
+            .BorderStyleIndex = 0
             .nRowHei = 30
         End With
         '
@@ -555,10 +555,10 @@ Partial Public Class MainForm
         Call aXta_IniStr(Color.Transparent, Color.Transparent, Color.DarkGreen)
         With CurrentSettings
             .nOprMod = 11
-            .bCelEdt = True
+            .CellEditEnabled = True
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 2
+            .BorderStyleIndex = 2
             .nRowHei = -1
         End With
         '
@@ -607,8 +607,8 @@ Partial Public Class MainForm
     '　　戻値：なし
     '*********************************************************************************
     Private Sub aAaa_SetCon()
-        DeleteSheetCheckBox.Checked = LocalSettings.bChkDls
-        DeleteHeaderCheckBox.Checked = LocalSettings.bChkDlh
+        DeleteSheetCheckBox.Checked = LocalSettings.DlsChecked
+        DeleteHeaderCheckBox.Checked = LocalSettings.DlhChecked
         '
     End Sub
 #End Region
@@ -623,8 +623,8 @@ Partial Public Class MainForm
     '*********************************************************************************
     Private Sub aAaa_SetDat()
 
-        LocalSettings.bChkDls = DeleteSheetCheckBox.Checked
-        LocalSettings.bChkDlh = DeleteHeaderCheckBox.Checked
+        LocalSettings.DlsChecked = DeleteSheetCheckBox.Checked
+        LocalSettings.DlhChecked = DeleteHeaderCheckBox.Checked
         '
         With Me
             Select Case .WindowState
@@ -635,10 +635,10 @@ Partial Public Class MainForm
                 Case Else
                     '通常サイズ時のサイズを保存する
                     o1App.nMdiWin = 1
-                    o1App.nMdiLft = .Left
+                    o1App.MdiLeft = .Left
                     o1App.nMdiTop = .Top
-                    o1App.nMdiWid = .Width
-                    o1App.nMdiHei = .Height
+                    o1App.MdiWidth = .Width
+                    o1App.MdiHeight = .Height
             End Select
         End With
     End Sub

@@ -11,7 +11,7 @@ Partial Public Class MainForm
         Select Case qKnd
             Case ""
                 ' Only setting values 1 and 2 map to a mode. Any other value leaves sKnd empty.
-                Select Case DataLoader.LocalSettings.nCboSttAax
+                Select Case DataLoader.LocalSettings.StartAaxComboIndex
                     Case 1
                         sKnd = "aab"
                     Case 2

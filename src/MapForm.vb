@@ -81,9 +81,9 @@ Public Class MapForm
 
         ' An index of zero or less means that address field is not in use; each used field is
         ' followed by a space.
-        If SheetHelpers.HeaderState.nHedAdr1 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.nHedAdr1, 1, False) & " "
-        If SheetHelpers.HeaderState.nHedAdr2 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.nHedAdr2, 1, False) & " "
-        If SheetHelpers.HeaderState.nHedAdr3 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.nHedAdr3, 1, False) & " "
+        If SheetHelpers.HeaderState.AddressColumn1 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.AddressColumn1, 1, False) & " "
+        If SheetHelpers.HeaderState.AddressColumn2 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.AddressColumn2, 1, False) & " "
+        If SheetHelpers.HeaderState.AddressColumn3 > 0 Then xieAdd &= SheetHelper.qXta_Get(xyhAab1.XtaAab1, 2, SheetHelpers.HeaderState.AddressColumn3, 1, False) & " "
 
         xyhAab1 = Nothing
 

@@ -278,7 +278,7 @@ Public Class MasterForm
         With XtaGen1
             ' With at most one class, the class column is hidden and its width is given to column
             ' 1. After aMas_Prp that makes column 1 540 wide (500 + 40).
-            If SheetHelpers.o1Max.nClaS <= 1 Then
+            If SheetHelpers.o1Max.MaxClasses <= 1 Then
                 .Columns(0).Hidden = True
                 .Columns(1).Width += .Columns(0).Width
             End If
@@ -446,10 +446,10 @@ Public Class MasterForm
         Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         'スプレッドシート基本プロパティ
         SheetHelper.CurrentSettings.nOprMod = 11  '動作モード
-        SheetHelper.CurrentSettings.bCelEdt = True             'セル変更可能フラグ
+        SheetHelper.CurrentSettings.CellEditEnabled = True             'セル変更可能フラグ
         SheetHelper.CurrentSettings.bResizeCol = False         '幅変更
         SheetHelper.CurrentSettings.nScrBar = 0                'スクロール種類(0:非表示)
-        SheetHelper.CurrentSettings.nBdrSty = 2                '枠線種類
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2                '枠線種類
         SheetHelper.CurrentSettings.nRowHei = 25               '行の高さ
         ' The CurrentSettings values assigned just above apply to this call. The second block
         ' further down replaces them before XtaGen1 is set up.
@@ -488,15 +488,15 @@ Public Class MasterForm
             Case Else
                 SheetHelper.CurrentSettings.nOprMod = 21  '動作モード
         End Select
-        SheetHelper.CurrentSettings.bCelEdt = False            'セル変更可能フラグ
+        SheetHelper.CurrentSettings.CellEditEnabled = False            'セル変更可能フラグ
         SheetHelper.CurrentSettings.bResizeCol = True          '幅変更
         SheetHelper.CurrentSettings.nScrBar = 5                'スクロール種類
-        SheetHelper.CurrentSettings.nBdrSty = 2                '枠線種類
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2                '枠線種類
         ' nRowS is cut to o1Max.nMasS only when MasterClass is not -1. The lowered count is also
         ' what a later filter clear reloads.
         If DataLoader.MasterData.MasterClass <> -1 Then       '分類が「すべて」以外の場合
-            If DataLoader.MasterData.nRowS > SheetHelpers.o1Max.nMasS Then      '表示行を制限（パフォーマンス対策）
-                DataLoader.MasterData.nRowS = SheetHelpers.o1Max.nMasS
+            If DataLoader.MasterData.nRowS > SheetHelpers.o1Max.MaxMasters Then      '表示行を制限（パフォーマンス対策）
+                DataLoader.MasterData.nRowS = SheetHelpers.o1Max.MaxMasters
             End If
         End If
         SheetHelper.CurrentSettings.nRowS = DataLoader.MasterData.nRowS   'データ行数
@@ -570,7 +570,7 @@ Public Class MasterForm
             Select Case .MaxRows
                 ' o1Max.nMasS is the row limit. Add and insert refuse beyond it, and import cuts
                 ' back to it.
-                Case Is < SheetHelpers.o1Max.nMasS
+                Case Is < SheetHelpers.o1Max.MaxMasters
                     .MaxRows += 1
 
                     Call aMas_ClaBakClr(DataLoader.MasterData.MasterClass, .MaxRows, .MaxRows)
@@ -583,7 +583,7 @@ Public Class MasterForm
         End With
 
         If bMsg = True Then
-            AppUtilities.q0Msg = "すでに最大マスタ登録数（" & Format(SheetHelpers.o1Max.nMasS, "###,###,##0") & "）に達していますので、行追加できません。"
+            AppUtilities.q0Msg = "すでに最大マスタ登録数（" & Format(SheetHelpers.o1Max.MaxMasters, "###,###,##0") & "）に達していますので、行追加できません。"
             AppUtilities.q0Ttl = "■ 行処理 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
         End If
@@ -657,7 +657,7 @@ Public Class MasterForm
         With XtaGen1
             .Redraw = False
             Select Case .MaxRows
-                Case Is < SheetHelpers.o1Max.nMasS
+                Case Is < SheetHelpers.o1Max.MaxMasters
                     'アクティブセル行
                     With .ActivePosition
                         nRow = .Row + 1
@@ -676,7 +676,7 @@ Public Class MasterForm
         End With
 
         If bMsg = True Then
-            AppUtilities.q0Msg = "すでに最大マスタ登録数（" & Format(SheetHelpers.o1Max.nMasS, "###,###,##0") & "）に達していますので、行挿入できません。"
+            AppUtilities.q0Msg = "すでに最大マスタ登録数（" & Format(SheetHelpers.o1Max.MaxMasters, "###,###,##0") & "）に達していますので、行挿入できません。"
             AppUtilities.q0Ttl = "■ 行処理 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
         End If
@@ -763,7 +763,7 @@ Public Class MasterForm
                     ' In edit mode a blank row is appended for new input unless the list is
                     ' already at the cap. At the cap, the last existing row is styled and made
                     ' active instead.
-                    If DataLoader.MasterData.nRowS < SheetHelpers.o1Max.nMasS Then
+                    If DataLoader.MasterData.nRowS < SheetHelpers.o1Max.MaxMasters Then
                         .MaxRows += 1       '追加行挿入
                     End If
 
@@ -1042,13 +1042,13 @@ Public Class MasterForm
         With SheetHelpers.DialogState
             ' 62 selects export in the shared I/O dialog. nRowEnd defaults to the last row, and
             ' the rows written are nRowStt to nRowEnd as the dialog leaves them.
-            .nKnd = 62      'エクスポート
+            .Kind = 62      'エクスポート
             .nRowEnd = XtaGen1.MaxRows
 
             Call DialogLauncher.RunCommand("dio1", "")
         End With
 
-        If SheetHelpers.DialogState.bEnt = False Then Exit Sub
+        If SheetHelpers.DialogState.Entered = False Then Exit Sub
 
         'ウェイト
         With BottomLabel
@@ -1160,12 +1160,12 @@ Lbl_End:
         Call SheetHelpers.ResetDialogState()      '入出力コントロールの初期化
 
         With SheetHelpers.DialogState
-            .nKnd = 61      'インポート
+            .Kind = 61      'インポート
 
             Call DialogLauncher.RunCommand("dio1", "")
         End With
 
-        If SheetHelpers.DialogState.bEnt = False Then Exit Sub
+        If SheetHelpers.DialogState.Entered = False Then Exit Sub
 
         'ウェイト
         With BottomLabel
@@ -1209,8 +1209,8 @@ Lbl_End:
 
                     Call SheetHelper.aXta_SetClpFlx(XtaGen1, 2, nRow + 1, n2ColS, .MaxRows, qDat, 1, False)       '行移動
 
-                    If .MaxRows > SheetHelpers.o1Max.nMasS Then
-                        .MaxRows = SheetHelpers.o1Max.nMasS
+                    If .MaxRows > SheetHelpers.o1Max.MaxMasters Then
+                        .MaxRows = SheetHelpers.o1Max.MaxMasters
                     End If
 
                     Call aMas_ClaBakClr(DataLoader.MasterData.MasterClass, nRow + 1, .MaxRows)

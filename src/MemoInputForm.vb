@@ -74,8 +74,8 @@ Public Class MemoInputForm
 
         MemoSplitContainer.Dock = DockStyle.Fill
 
-        TxtObo1.MaxLength = o1Max.nOboInpS
-        TxtObo2.MaxLength = o1Max.nOboInpS
+        TxtObo1.MaxLength = o1Max.MaxOboInputs
+        TxtObo2.MaxLength = o1Max.MaxOboInputs
 
         'フレームバック
         BottomLabel.Text = "顧客に関する覚書を入力できます。"

@@ -159,12 +159,12 @@ Public Class MessageDialog
                              , Optional ByVal nTme As Integer = 30 _
                              , Optional ByVal bFocYes As Boolean = True) As Integer
         n_MsgBox = 0
-        AppUtilities._messageBoxText.nKnd = nKnd
+        AppUtilities._messageBoxText.Kind = nKnd
         AppUtilities._messageBoxText.qMsg = qMsg
         AppUtilities._messageBoxText.qTtl = qTtl
-        AppUtilities._messageBoxText.nTme = nTme
+        AppUtilities._messageBoxText.Time = nTme
         AppUtilities._messageBoxText.bFocYes = bFocYes
-        AppUtilities._messageBoxText.nRet = 0
+        AppUtilities._messageBoxText.Result = 0
         ' Every call builds a new form, so no icon, colour or button state carries over from the
         ' last dialog.
         With New MessageDialog
@@ -176,7 +176,7 @@ Public Class MessageDialog
         End With
         ' The result travels through the shared AppUtilities._messageBoxText, not the form. A
         ' second dialog opened before this line is reached would overwrite it.
-        n_MsgBox = AppUtilities._messageBoxText.nRet
+        n_MsgBox = AppUtilities._messageBoxText.Result
     End Function
 
     ''' ============================================================================
@@ -221,7 +221,7 @@ Public Class MessageDialog
     Private Sub zMsb_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         ' Preset to 4 so that any close without a button, whether by the timer or the title bar,
         ' reports 4 to the caller. The button handlers overwrite it with 1, 2 or 3.
-        AppUtilities._messageBoxText.nRet = 4
+        AppUtilities._messageBoxText.Result = 4
         AppUtilities.a_FrmHid(Me)
     End Sub
 
@@ -246,7 +246,7 @@ Public Class MessageDialog
     ''' </summary>
     '''========================================================================
     Private Sub CancelCommandButton_Click(sender As System.Object, e As System.EventArgs) Handles CancelCommandButton.Click
-        AppUtilities._messageBoxText.nRet = 3
+        AppUtilities._messageBoxText.Result = 3
         Close()
     End Sub
 
@@ -256,7 +256,7 @@ Public Class MessageDialog
     ''' </summary>
     '''========================================================================
     Private Sub NoButton_Click(sender As System.Object, e As System.EventArgs) Handles NoButton.Click
-        AppUtilities._messageBoxText.nRet = 2
+        AppUtilities._messageBoxText.Result = 2
         Close()
     End Sub
 
@@ -266,7 +266,7 @@ Public Class MessageDialog
     ''' </summary>
     '''========================================================================
     Private Sub OkButton_Click(sender As System.Object, e As System.EventArgs) Handles OkButton.Click
-        AppUtilities._messageBoxText.nRet = 1
+        AppUtilities._messageBoxText.Result = 1
         Close()
     End Sub
 
@@ -276,7 +276,7 @@ Public Class MessageDialog
     ''' </summary>
     '''========================================================================
     Private Sub YesButton_Click(sender As System.Object, e As System.EventArgs) Handles YesButton.Click
-        AppUtilities._messageBoxText.nRet = 1
+        AppUtilities._messageBoxText.Result = 1
         Close()
     End Sub
 
@@ -308,7 +308,7 @@ Public Class MessageDialog
         Dim aAry() As String
 
         ' Kind -2 shows three buttons, so it always gets the wider form.
-        If AppUtilities._messageBoxText.nKnd = -2 Then aFlg = True
+        If AppUtilities._messageBoxText.Kind = -2 Then aFlg = True
 
         '総行数取得
         ReDim aAry(0)
@@ -369,7 +369,7 @@ Public Class MessageDialog
 
         aMsb_FrmSiz(nWidDsp, nHeiDsp)
         '区分
-        Select Case AppUtilities._messageBoxText.nKnd
+        Select Case AppUtilities._messageBoxText.Kind
             Case -2, 2
                 BackColor = Color.Honeydew
                 With QuestionPicture
@@ -407,7 +407,7 @@ Public Class MessageDialog
         End With
 
         'はい/Yes,いいえ/No
-        Select Case AppUtilities._messageBoxText.nKnd
+        Select Case AppUtilities._messageBoxText.Kind
             Case 2
                 With YesButton
                     .Top = OkButton.Top
@@ -452,18 +452,18 @@ Public Class MessageDialog
         End Select
 
         'タイムスケール(sec)
-        If AppUtilities._messageBoxText.nTme > 0 Then
+        If AppUtilities._messageBoxText.Time > 0 Then
             With TimeLabel
                 ' The seconds are written once. The label does not count down.
                 .Text = "ボタンをクリックしない場合、" & vbCrLf & _
-                        AppUtilities._messageBoxText.nTme.ToString & "秒後に自動的に閉じます。"
+                        AppUtilities._messageBoxText.Time.ToString & "秒後に自動的に閉じます。"
                 .Visible = True
             End With
             With CloseTimer
                 ' One tick closes the form, so the interval is the whole timeout, not one second.
                 ' For example, 30 gives 30000 ms. Values above 2147483 overflow the Integer
                 ' product.
-                If AppUtilities._messageBoxText.nTme > 0 Then .Interval = 1000 * AppUtilities._messageBoxText.nTme
+                If AppUtilities._messageBoxText.Time > 0 Then .Interval = 1000 * AppUtilities._messageBoxText.Time
                 .Enabled = True
             End With
         End If

@@ -238,12 +238,12 @@ Public Class MultiCustomerFileForm
 
         '環境変数の設定
         CurrentSettings.nOprMod = 23                        '操作モード
-        CurrentSettings.bCelEdt = False                     'セル操作は入力モード
+        CurrentSettings.CellEditEnabled = False                     'セル操作は入力モード
         CurrentSettings.bResizeCol = True                   '列幅変更True
         CurrentSettings.nScrBar = 5                         '垂直スクロールバーのみ
-        CurrentSettings.nBdrSty = 2                         'グレー細実線
+        CurrentSettings.BorderStyleIndex = 2                         'グレー細実線
         ' The row count follows the main list, so q1AasA rows and sheet rows line up one to one.
-        CurrentSettings.nRowS = SplashWindow.XtaAas1.MaxRows   '行の状態（アサの行数に合わせる）
+        CurrentSettings.nRowS = SplashWindow.GridSheet.MaxRows   '行の状態（アサの行数に合わせる）
 
         '**********************************'
         '★フォーマットの初期処理
@@ -259,7 +259,7 @@ Public Class MultiCustomerFileForm
 
         'フォーマットの配置Cellに対して行う
         '書式設定（数値）
-        Call aXta_FmtNum(CustomerSheet, 80, -1, HeaderState.bNumZero, HeaderState.bAahCmaA(8), n1KtaNum, HeaderState.nAahKtaA(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
+        Call aXta_FmtNum(CustomerSheet, 80, -1, HeaderState.bNumZero, HeaderState.AahCommaEnabled(8), n1KtaNum, HeaderState.AahKetaCounts(8), j1KtaNum * -1, j1KtaNum, False, True, False, 1)
 
         Call aXta_RowClr(CustomerSheet, o1ClrSel1, o1ClrSel2)    '行全体の色設定
         '
@@ -318,11 +318,11 @@ Public Class MultiCustomerFileForm
             'nMax = 画面行数
             nMax = .MaxRows
 
-            oColA = Screens(2).oClr
-            z2AasAGyo = Screens(2).qRsl
+            oColA = Screens(2).HighlightColor
+            z2AasAGyo = Screens(2).Result
 
-            oColB = Screens(3).oClr
-            z2AasBGyo = Screens(3).qRsl
+            oColB = Screens(3).HighlightColor
+            z2AasBGyo = Screens(3).Result
 
             For nGyo = 1 To nMax
 
@@ -336,7 +336,7 @@ Public Class MultiCustomerFileForm
                     Case z2AasBGyo                       '深夜時間
                         .CellBackColor = oColB
                     Case Else
-                        .CellBackColor = Screens(1).oClr
+                        .CellBackColor = Screens(1).HighlightColor
                 End Select
 
             Next
@@ -362,7 +362,7 @@ Public Class MultiCustomerFileForm
         Dim b0HidA(87) As Boolean
         Dim bwHidA(87) As Integer
         Dim u0TxtA(87) As String
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
             ' Hidden state, width and caption are copied from the main list, so this sheet shows
             ' the same columns as that list.
             For nCol = 1 To 86

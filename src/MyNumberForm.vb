@@ -264,7 +264,7 @@ Public Class MyNumberForm
         End With
 
         'メッセージ [MsgBox]
-        If LocalSettings.bChkDiaFin Then
+        If LocalSettings.DiaFinishChecked Then
             q0Msg = qBtn & "を実行いたしました。"
             q0Ttl = "■ 行編集 ■"
             DummyCount = n_MsgBox(1, q0Msg, q0Ttl, 10, True)
@@ -329,10 +329,10 @@ Public Class MyNumberForm
         ' block assigns them all again for XtaRow1, because values left over from the first block
         ' would otherwise apply.
         CurrentSettings.nOprMod = 11                                  'オペレーションモードの設定
-        CurrentSettings.bCelEdt = False                                  'ロック（編集OFF）
+        CurrentSettings.CellEditEnabled = False                                  'ロック（編集OFF）
         CurrentSettings.bResizeCol = False                               '列幅変更の許可（False:許可しない）
         CurrentSettings.nScrBar = 0                                      'シートバーの非表示
-        CurrentSettings.nBdrSty = 2                                      '境界線
+        CurrentSettings.BorderStyleIndex = 2                                      '境界線
         Call InitializeSheet(Me.EditSheet)                               '初期化
         ' Position 1 gets a fixed text format of width 13. Positions 2 to 4 get free text of up to
         ' 60.
@@ -348,10 +348,10 @@ Public Class MyNumberForm
         '初期化（行用）
         Call aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3)) 'エリアテキスト系設定
         CurrentSettings.nOprMod = 11                                  'オペレーションモードの設定
-        CurrentSettings.bCelEdt = False                                  'ロック（編集OFF）
+        CurrentSettings.CellEditEnabled = False                                  'ロック（編集OFF）
         CurrentSettings.bResizeCol = False                               '列幅変更の許可（False:許可しない）
         CurrentSettings.nScrBar = 0                                      'シートバーの非表示
-        CurrentSettings.nBdrSty = 0                                      '境界線
+        CurrentSettings.BorderStyleIndex = 0                                      '境界線
         ' nRowHei is set only for XtaRow1. EditSheet gets whatever value was already in
         ' CurrentSettings.
         CurrentSettings.nRowHei = -1                                     '行の幅はデフォルト

@@ -11,7 +11,7 @@ Public Class OneShotSearchForm
     ''' </summary>
     Private Sub OneShotSearchForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         With InputFormState
-            .nLft = Me.Left
+            .Left = Me.Left
             .nTop = Me.Top
         End With
     End Sub
@@ -120,14 +120,14 @@ Public Class OneShotSearchForm
 
         Else '***検索開始---ipf情報(フォーカス位置・状態)を更新
 
-            InputFormState.bEnt = True
+            InputFormState.Entered = True
 
             '最後に検索した文字列との違いを確認する
-            If q1Fnd <> InputFormState.qFnd1 Then '検索文字が違えば最後に検索した文字リストを1つ下にずらして最終検索文字を登録する
+            If q1Fnd <> InputFormState.Term1 Then '検索文字が違えば最後に検索した文字リストを1つ下にずらして最終検索文字を登録する
                 ' Only the newest entry is compared, so searching the same term twice in a row
                 ' adds no duplicate. A term equal to an older slot is pushed again. The oldest
                 ' entry, qFnd8, is dropped.
-                InputFormState.qFnd8 = InputFormState.qFnd7 : InputFormState.qFnd7 = InputFormState.qFnd6 : InputFormState.qFnd6 = InputFormState.qFnd5 : InputFormState.qFnd5 = InputFormState.qFnd4 : InputFormState.qFnd4 = InputFormState.qFnd3 : InputFormState.qFnd3 = InputFormState.qFnd2 : InputFormState.qFnd2 = InputFormState.qFnd1 : InputFormState.qFnd1 = q1Fnd '★最後に検索した文字列を更新
+                InputFormState.Term8 = InputFormState.Term7 : InputFormState.Term7 = InputFormState.Term6 : InputFormState.Term6 = InputFormState.Term5 : InputFormState.Term5 = InputFormState.Term4 : InputFormState.Term4 = InputFormState.Term3 : InputFormState.Term3 = InputFormState.Term2 : InputFormState.Term2 = InputFormState.Term1 : InputFormState.Term1 = q1Fnd '★最後に検索した文字列を更新
             End If
             With LocalSettings
                 ' ActivePosition.Row is zero-based. Adding 1 stores the row in the form that
@@ -148,12 +148,12 @@ Public Class OneShotSearchForm
     Private Sub aIpf_FrmDsp()
         With Me
             '★フォームの位置・大きさ
-            If InputFormState.bFst = True Then
-                InputFormState.bFst = False
+            If InputFormState.IsFirst = True Then
+                InputFormState.IsFirst = False
                 a_FrmCtr(Me, False)
             Else
                 With Me
-                    .Left = InputFormState.nLft : .Top = InputFormState.nTop
+                    .Left = InputFormState.Left : .Top = InputFormState.nTop
                 End With
             End If
         End With
@@ -168,13 +168,13 @@ Public Class OneShotSearchForm
             ' CurrentSettings is set again before each InitializeSheet call. The two sheets
             ' differ: the list is not editable and uses scroll bar 2, while the input sheet is
             ' editable with no scroll bar.
-            With CurrentSettings : .nOprMod = 21 : .bCelEdt = False : .bResizeCol = False : .nScrBar = 2 : .nBdrSty = 0 : End With
+            With CurrentSettings : .nOprMod = 21 : .CellEditEnabled = False : .bResizeCol = False : .nScrBar = 2 : .BorderStyleIndex = 0 : End With
             Call InitializeSheet(SelectionSheet)
             Call aXta_RowClr(SelectionSheet, o1ClrSel1, o1ClrSel2) 'セルの偶数行（背景色）
 
             '★フォーマット
             Call aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
-            With CurrentSettings : .nOprMod = 11 : .bCelEdt = True : .bResizeCol = False : .nScrBar = 0 : .nBdrSty = 0 : End With
+            With CurrentSettings : .nOprMod = 11 : .CellEditEnabled = True : .bResizeCol = False : .nScrBar = 0 : .BorderStyleIndex = 0 : End With
             Call InitializeSheet(SearchSheet)
             With SearchSheet
                 ' Position is zero-based here, so (0, 0) is the first cell.
@@ -199,7 +199,7 @@ Public Class OneShotSearchForm
         With SelectionSheet
             ' The list shows 48 headings. qHedA is read from index 1, and sheet rows start at 0.
             For nRow = 1 To 48
-                .CellPosition = New Position(0, nRow - 1) : .CellText = HeaderState.qHedA(nRow)
+                .CellPosition = New Position(0, nRow - 1) : .CellText = HeaderState.HeaderNames(nRow)
             Next
         End With
         '選択した文字リストのはいっているhpositionを中心に表示を行う
@@ -208,14 +208,14 @@ Public Class OneShotSearchForm
         '選択文字・カウントをsItmに格納
         For nRow = 1 To nColMax
             Select Case nRow
-                Case 1 : qFnd = InputFormState.qFnd1
-                Case 2 : qFnd = InputFormState.qFnd2
-                Case 3 : qFnd = InputFormState.qFnd3
-                Case 4 : qFnd = InputFormState.qFnd4
-                Case 5 : qFnd = InputFormState.qFnd5
-                Case 6 : qFnd = InputFormState.qFnd6
-                Case 7 : qFnd = InputFormState.qFnd7
-                Case 8 : qFnd = InputFormState.qFnd8
+                Case 1 : qFnd = InputFormState.Term1
+                Case 2 : qFnd = InputFormState.Term2
+                Case 3 : qFnd = InputFormState.Term3
+                Case 4 : qFnd = InputFormState.Term4
+                Case 5 : qFnd = InputFormState.Term5
+                Case 6 : qFnd = InputFormState.Term6
+                Case 7 : qFnd = InputFormState.Term7
+                Case 8 : qFnd = InputFormState.Term8
             End Select
             If qFnd <> "" Then
                 nCou = nCou + 1

@@ -22,7 +22,7 @@ Public Class PasswordForm
         '==============================
         '   消去処理
         '==============================
-        PasswordState.bSme = False
+        PasswordState.SameAsSaved = False
         '==============================
         '   初期設定
         '==============================
@@ -254,10 +254,10 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   1-2.　パスワードチェック
         '------------------------------------------------------------------------------
-        Select Case PasswordState.qKnd
+        Select Case PasswordState.Kind
             '   管理パスワード
             Case "sve"
-                If PasswordState.qPwdSve <> "" Then
+                If PasswordState.SavedPassword <> "" Then
                     qChk1 = qXta_Get(SaveSheet, 1, 1, 1, False)
                     If qChk1 = "" Then
                         Call qPwd_Dsp(11, "現在の")
@@ -267,7 +267,7 @@ Public Class PasswordForm
                     End If
                     Select Case qChk1
                         Case qPwd0
-                        Case PasswordState.qPwdSve
+                        Case PasswordState.SavedPassword
                         Case Else
                             Call qPwd_Dsp(21, "現在の")
                             Call MoveActive(SaveSheet, 1, 1)
@@ -288,7 +288,7 @@ Public Class PasswordForm
                     Me.DeletePasswordButton.Focus()
                     Exit Sub
                 End If
-                PasswordState.qPwdSve = qSve2
+                PasswordState.SavedPassword = qSve2
                 If SaveData("pwd", "", "") = False Then
                     Exit Sub
                 End If
@@ -303,11 +303,11 @@ Public Class PasswordForm
                 End If
                 Select Case qChk1
                     Case qPwd0
-                        Call qPwd_Dsp(41, PasswordState.qPwdSve)
+                        Call qPwd_Dsp(41, PasswordState.SavedPassword)
                         Call MoveActive(CheckSheet, 1, 2)
                         CheckSheet.Focus()
                         Exit Sub
-                    Case PasswordState.qPwdSve
+                    Case PasswordState.SavedPassword
                     Case Else
                         Call qPwd_Dsp(21)
                         Call MoveActive(CheckSheet, 1, 2)
@@ -317,16 +317,16 @@ Public Class PasswordForm
                 '------------------------------------------------------------------------------
                 '   1-4.　パスワード設定
                 '------------------------------------------------------------------------------
-                PasswordState.bSme = True
-                Select Case Features.nMyn
+                PasswordState.SameAsSaved = True
+                Select Case Features.MynumberKind
                     Case 1
                         Dim bChk2 As Boolean = bXta_Get(CheckSheet, 1, 3)
                         If bChk2 = True Then
-                            o1App.bMynChk = True
-                            Features.nMyn = 3
+                            o1App.MynumberCheck = True
+                            Features.MynumberKind = 3
                         Else
-                            o1App.bMynChk = False
-                            Features.nMyn = 2
+                            o1App.MynumberCheck = False
+                            Features.MynumberKind = 2
                         End If
                 End Select
         End Select
@@ -343,7 +343,7 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   2-1.　表の設定
         '------------------------------------------------------------------------------
-        Select Case PasswordState.qKnd
+        Select Case PasswordState.Kind
             Case "sve"
                 CheckSheet.Visible = False
                 With SaveSheet
@@ -353,7 +353,7 @@ Public Class PasswordForm
             Case Else
                 SaveSheet.Visible = False
                 With CheckSheet
-                    Select Case Features.nMyn
+                    Select Case Features.MynumberKind
                         Case 0, 3
                             .MaxRows = 2
                             .Height -= 21
@@ -361,7 +361,7 @@ Public Class PasswordForm
                     MainContainer.Height = .Top + .Height + 48
                 End With
                 Me.AcceptButton = BtnEnt1
-                Select Case Features.nMyn
+                Select Case Features.MynumberKind
                     Case 3
                     Case Else
                         BtnEsc1.Text = "終了(&X)"
@@ -374,14 +374,14 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   2-3.　表の設定
         '------------------------------------------------------------------------------
-        Select Case PasswordState.qKnd
+        Select Case PasswordState.Kind
             Case "sve"
                 Call aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
                 CurrentSettings.nOprMod = 11
-                CurrentSettings.bCelEdt = True
+                CurrentSettings.CellEditEnabled = True
                 CurrentSettings.bResizeCol = False
                 CurrentSettings.nScrBar = 0
-                CurrentSettings.nBdrSty = 0
+                CurrentSettings.BorderStyleIndex = 0
                 CurrentSettings.nRowHei = -1
                 Call InitializeSheet(SaveSheet)
                 For nRow = 1 To 3
@@ -400,10 +400,10 @@ Public Class PasswordForm
             Case Else
                 Call aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
                 CurrentSettings.nOprMod = 11
-                CurrentSettings.bCelEdt = True
+                CurrentSettings.CellEditEnabled = True
                 CurrentSettings.bResizeCol = False
                 CurrentSettings.nScrBar = 0
-                CurrentSettings.nBdrSty = 0
+                CurrentSettings.BorderStyleIndex = 0
                 CurrentSettings.nRowHei = -1
                 Call InitializeSheet(CheckSheet)
                 Call aXta_FmtTxt(CheckSheet, 1, 1, False, 60, True)
@@ -439,10 +439,10 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   1-2.　パスワードチェック
         '------------------------------------------------------------------------------
-        Select Case PasswordState.qKnd
+        Select Case PasswordState.Kind
             '   管理パスワード
             Case "sve"
-                If PasswordState.qPwdSve <> "" Then
+                If PasswordState.SavedPassword <> "" Then
                     qChk1 = qXta_Get(SaveSheet, 1, 1, 1, False)
                     If qChk1 = "" Then
                         Call qPwd_Dsp(11, "現在の")
@@ -452,7 +452,7 @@ Public Class PasswordForm
                     End If
                     Select Case qChk1
                         Case qPwd0
-                        Case PasswordState.qPwdSve
+                        Case PasswordState.SavedPassword
                         Case Else
                             Call qPwd_Dsp(21, "現在の")
                             Call MoveActive(SaveSheet, 1, 1)
@@ -473,7 +473,7 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   1-4.　パスワード削除
         '------------------------------------------------------------------------------
-        PasswordState.qPwdSve = ""
+        PasswordState.SavedPassword = ""
         If SaveData("pwd", "", "") = True Then
             Call qPwd_Dsp(91)
         End If
@@ -497,7 +497,7 @@ Public Class PasswordForm
         '------------------------------------------------------------------------------
         '   1-2.　初期表示
         '------------------------------------------------------------------------------
-        Select Case PasswordState.qKnd
+        Select Case PasswordState.Kind
             Case "sve"
             Case Else
                 '-------------------------------------------------------------------------
@@ -506,7 +506,7 @@ Public Class PasswordForm
                 qPcNam = System.Environment.MachineName
                 Call aXta_SetTxt(CheckSheet, 1, 1, qPcNam, 1)
                 If CheckSheet.MaxRows = 3 Then
-                    Call aXta_SetBol(CheckSheet, 1, 3, o1App.bMynChk)
+                    Call aXta_SetBol(CheckSheet, 1, 3, o1App.MynumberCheck)
                 End If
         End Select
     End Sub

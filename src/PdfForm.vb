@@ -183,10 +183,10 @@ Public Class PdfForm
     ' These settings must be filled in before InitializeSheet below applies them.
     With SheetHelper.CurrentSettings
       .nOprMod = 11          '操作モード [+1：行＋4：列＋8：付属] => [11：行列付属]
-      .bCelEdt = False       'セル編集[T/F] => [不可]
+      .CellEditEnabled = False       'セル編集[T/F] => [不可]
       .bResizeCol = True     '"列幅"の変更 [T：Ｘ軸変更可] => [Ｘ軸変更可]
       .nScrBar = 5           ' スクロールバー　[0:なし 5:らくちん]
-      .nBdrSty = 2           '枠線の種類 => [2:明るい影]
+      .BorderStyleIndex = 2           '枠線の種類 => [2:明るい影]
       .nRowS = SheetHelpers.o1Max.nPdfS '最大行
       .nRowHei = 23      '行の高さデフォルト
     End With

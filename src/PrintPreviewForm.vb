@@ -56,14 +56,14 @@ Public Class PrintPreviewForm
 #Region "ボタンイベント処理"
     Private Sub PdfButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PdfButton.Click
         'ファイル名領域設定処理をＰＤＦにする（後で他区分に設定しないこと）
-        PrintPreviewHelper.Settings.nKndFlw = 13
+        PrintPreviewHelper.Settings.FlowKind = 13
 
         'ＰＤＦ出力
         SheetHelpers.aZzc_PrnPdf(PreviewControl, PreviewDocument, 2)
     End Sub
     Private Sub BtnPrt1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnPrt1.Click
         'ファイル名領域設定処理を印刷にする（後で他区分に設定しないこと）
-        PrintPreviewHelper.Settings.nKndFlw = 11
+        PrintPreviewHelper.Settings.FlowKind = 11
 
         '印刷
         SheetHelpers.aZzc_PrnPdf(PreviewControl, PreviewDocument, 1)
@@ -106,8 +106,8 @@ Public Class PrintPreviewForm
         SheetHelpers.ApplyFormStyle(Me, PreviewContainer, True, z2FrmTtl)
 
         '処理モードによって印刷、ＰＤＦ出力処理を制限する
-        BtnPrt1.Enabled = PrintPreviewHelper.Settings.nKndFlw <> 21
-        PdfButton.Enabled = PrintPreviewHelper.Settings.nKndFlw <> 21
+        BtnPrt1.Enabled = PrintPreviewHelper.Settings.FlowKind <> 21
+        PdfButton.Enabled = PrintPreviewHelper.Settings.FlowKind <> 21
 
         '初期化処理
         With PreviewControl

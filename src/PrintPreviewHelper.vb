@@ -138,15 +138,15 @@ Module PrintPreviewHelper
         ' check passes. It passes nPge 0, so the first-page-only rule never suppresses it.
         Dim qOut As String = ""
         If o1App.nKndApp = 0 Then
-            CurrentProfile.qDat = True.ToString
-            CurrentProfile.bPge1V = False       '   1ページ目以外
-            CurrentProfile.sCoL = 40            '   X座標(ミリ単位)
-            CurrentProfile.sCoT = 40            '   Y座標(ミリ単位)
-            CurrentProfile.qClr = "255000255"   '   RGB
-            CurrentProfile.sFntSiz = 20         '   フォントサイズ
-            CurrentProfile.bFntB = True         '   フォント太字
-            CurrentProfile.bFntU = True         '   フォント下線
-            CurrentProfile.bFntI = True         '   フォント斜め字
+            CurrentProfile.Data = True.ToString
+            CurrentProfile.ShowOnFirstPage = False       '   1ページ目以外
+            CurrentProfile.CoordLeft = 40            '   X座標(ミリ単位)
+            CurrentProfile.CoordTop = 40            '   Y座標(ミリ単位)
+            CurrentProfile.ColorCode = "255000255"   '   RGB
+            CurrentProfile.FontSize = 20         '   フォントサイズ
+            CurrentProfile.FontBold = True         '   フォント太字
+            CurrentProfile.FontUnderline = True         '   フォント下線
+            CurrentProfile.FontItalic = True         '   フォント斜め字
             qOut = "★ 『顧客番』体験版 印字サンプル ★ "
             Call aZzp_OutTxt(oXpd, True, 0, False, False, qOut)
         End If
@@ -166,27 +166,27 @@ Module PrintPreviewHelper
         Dim bTmp As Boolean = bXta_PrfGet("タック横数（枚）")
         ' An output is left unchanged when its setting is missing. The caller keeps its initial 0,
         ' and only the two counts are raised to 1 later.
-        If bTmp = True Then nRetTakXS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nRetTakXS = n_Cchg(CurrentProfile.Data)
 
         ' タック縦数（枚）
         bTmp = bXta_PrfGet("タック縦数（枚）")
-        If bTmp = True Then nRetTakYS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nRetTakYS = n_Cchg(CurrentProfile.Data)
 
         ' タック１枚幅（mm）
         bTmp = bXta_PrfGet("タック１枚幅（mm）")
-        If bTmp = True Then sRetTakWid = ParseFloatOrZero(CurrentProfile.qDat)
+        If bTmp = True Then sRetTakWid = ParseFloatOrZero(CurrentProfile.Data)
 
         ' タック１枚高（mm）
         bTmp = bXta_PrfGet("タック１枚高（mm）")
-        If bTmp = True Then sRetTakHei = ParseFloatOrZero(CurrentProfile.qDat)
+        If bTmp = True Then sRetTakHei = ParseFloatOrZero(CurrentProfile.Data)
 
         ' タック間横隙間（mm）
         bTmp = bXta_PrfGet("タック間横隙間（mm）")
-        If bTmp = True Then sRetGapX = ParseFloatOrZero(CurrentProfile.qDat)
+        If bTmp = True Then sRetGapX = ParseFloatOrZero(CurrentProfile.Data)
 
         ' タック間縦隙間（mm）
         bTmp = bXta_PrfGet("タック間縦隙間（mm）")
-        If bTmp = True Then sRetGapY = ParseFloatOrZero(CurrentProfile.qDat)
+        If bTmp = True Then sRetGapY = ParseFloatOrZero(CurrentProfile.Data)
     End Sub
 
     '----------------------------------------------------------------------------------------
@@ -236,7 +236,7 @@ Module PrintPreviewHelper
         '---------------------------------------------------------------------------------------
         '
         Dim bTmp As Boolean = bXta_PrfGet("共通フォント名")
-        If bTmp = True Then q2FntNme = CurrentProfile.qDat
+        If bTmp = True Then q2FntNme = CurrentProfile.Data
         If q2FntNme = "" Then q2FntNme = "ＭＳ Ｐゴシック"
 
         ' 印字用紙のサイズ（縦と横をセット)
@@ -244,17 +244,17 @@ Module PrintPreviewHelper
 
         ' １ページ顧客数
         bTmp = bXta_PrfGet("１ページ顧客数")
-        If bTmp = True Then nRowS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nRowS = n_Cchg(CurrentProfile.Data)
         ' The default of 20 also keeps the \ and Mod in the page count from dividing by zero.
         If nRowS <= 0 Then nRowS = 20
 
         ' 外枠罫線
         bTmp = bXta_PrfGet("外枠罫線")
-        If bTmp = True Then s2LinOut = sZzp_PenWid(CurrentProfile.qDat)
+        If bTmp = True Then s2LinOut = sZzp_PenWid(CurrentProfile.Data)
 
         ' 内枠罫線
         bTmp = bXta_PrfGet("内枠罫線")
-        If bTmp = True Then s2LinInn = sZzp_PenWid(CurrentProfile.qDat)
+        If bTmp = True Then s2LinInn = sZzp_PenWid(CurrentProfile.Data)
 
         ' 印刷領域(マージン等を考慮して、印刷出来る左上X/Y座標を貰う）
         Call aXpv_Margin(oXpv, sX, sY)
@@ -264,8 +264,8 @@ Module PrintPreviewHelper
         ' Without this setting s2SttLft and s2SttTop keep their previous values and do not reset
         ' to the printable origin.
         If bTmp = True Then
-            s2SttLft = sX + CurrentProfile.sCoL
-            s2SttTop = sY + CurrentProfile.sCoT
+            s2SttLft = sX + CurrentProfile.CoordLeft
+            s2SttTop = sY + CurrentProfile.CoordTop
         End If
 
         '
@@ -280,14 +280,14 @@ Module PrintPreviewHelper
         ' 最初の行
         bTmp = bXta_PrfGet("最初の行")
         If bTmp = True Then
-            sCoL = CurrentProfile.sCoL
-            sCoT = CurrentProfile.sCoT
-            nClrLin = ParseRgbColor(CurrentProfile.qClr)
+            sCoL = CurrentProfile.CoordLeft
+            sCoT = CurrentProfile.CoordTop
+            nClrLin = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         ' 行間
         bTmp = bXta_PrfGet("行間")
-        If bTmp = True Then sPit = CurrentProfile.sSiz
+        If bTmp = True Then sPit = CurrentProfile.Size
 
         ' Banding stays off unless the matching setting has bNet set.
         nBakClrA(1) = -1    ' 背景色 奇数行
@@ -296,12 +296,12 @@ Module PrintPreviewHelper
         ' 奇数行の背景色
         bTmp = bXta_PrfGet("奇数行背景")
         If bTmp = True Then
-            If CurrentProfile.bNet = True Then nBakClrA(1) = ParseRgbColor(CurrentProfile.qClr)
+            If CurrentProfile.bNet = True Then nBakClrA(1) = ParseRgbColor(CurrentProfile.ColorCode)
         End If
         ' 偶数行の背景色
         bTmp = bXta_PrfGet("偶数行背景")
         If bTmp = True Then
-            If CurrentProfile.bNet = True Then nBakClrA(2) = ParseRgbColor(CurrentProfile.qClr)
+            If CurrentProfile.bNet = True Then nBakClrA(2) = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         '
@@ -410,7 +410,7 @@ Module PrintPreviewHelper
         Dim bDatTmp As Boolean
 
         If bXta_PrfGet("データ") = True Then
-            qFntNme = CurrentProfile.qFntNme
+            qFntNme = CurrentProfile.FontName
             If qFntNme = "" Then qFntNme = q2FntNme
             ' The last page may hold fewer rows. The loop stops at Settings.nEnd even when nFilS
             ' rows are not used up.
@@ -466,7 +466,7 @@ Module PrintPreviewHelper
                                 qTxtTmp = "6:"
                                 ' Subtracting 50 maps columns 51–62 onto number-format settings
                                 ' 1–12.
-                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.bNumCmaA(nColLp - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nNumKtaA(nColLp - 50), ParseDecimal(AppData.q1AasA(nColLp, nRowLp)))
+                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.NumberCommaEnabled(nColLp - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.NumberKetaCounts(nColLp - 50), ParseDecimal(AppData.q1AasA(nColLp, nRowLp)))
 
                                 ' チェック
                             Case 63 To 74
@@ -489,7 +489,7 @@ Module PrintPreviewHelper
                             ' Column 80 uses the format settings of the eighth history column.
                             Case 80
                                 qTxtTmp = "6:"
-                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.bAahCmaA(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nAahKtaA(8), ParseDecimal(AppData.q1AasA(nColLp, nRowLp)))
+                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.AahCommaEnabled(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.AahKetaCounts(8), ParseDecimal(AppData.q1AasA(nColLp, nRowLp)))
 
                             Case Else
                                 qTxtTmp = "4:"
@@ -513,7 +513,7 @@ Module PrintPreviewHelper
 
                 ' The cell strings from the loop are laid out with this column page's widths.
                 ' sRetWid returns the table width used for the outer box.
-                DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sPit, qClpColA(nXPge), qClp, qFntNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, nBakClr, nClrLin, s2LinInn, sRetWid)
+                DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sPit, qClpColA(nXPge), qClp, qFntNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, nBakClr, nClrLin, s2LinInn, sRetWid)
 
                 ' Y座標をセット
                 sRetY = sRetY + sPit
@@ -554,7 +554,7 @@ Module PrintPreviewHelper
         Dim bDatTmp As Boolean
 
         If bXta_PrfGet("データ") = True Then
-            qFntNme = CurrentProfile.qFntNme
+            qFntNme = CurrentProfile.FontName
             If qFntNme = "" Then qFntNme = q2FntNme
             For nRowLp = nAasRow To nAasRow - 1 + nFilS
 
@@ -602,7 +602,7 @@ Module PrintPreviewHelper
                             Case 51 To 62
 
                                 qTxtTmp = "6:"
-                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.bNumCmaA(nColLp - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nNumKtaA(nColLp - 50), ParseDecimal(AppData.q1ScfA(nColLp, nRowLp)))
+                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.NumberCommaEnabled(nColLp - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.NumberKetaCounts(nColLp - 50), ParseDecimal(AppData.q1ScfA(nColLp, nRowLp)))
 
                                 ' チェック
                             Case 63 To 74
@@ -622,7 +622,7 @@ Module PrintPreviewHelper
 
                             Case 80
                                 qTxtTmp = "6:"
-                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.bAahCmaA(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nAahKtaA(8), ParseDecimal(AppData.q1ScfA(nColLp, nRowLp)))
+                                qTxtWrk = AppUtilities.FormatNumber(HeaderState.AahCommaEnabled(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.AahKetaCounts(8), ParseDecimal(AppData.q1ScfA(nColLp, nRowLp)))
 
                             Case Else
                                 qTxtTmp = "4:"
@@ -641,7 +641,7 @@ Module PrintPreviewHelper
                     nBakClr = nBakClrA(2)   ' 偶数行背景のカラー
                 End If
 
-                DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sPit, qClpColA(nXPge), qClp, qFntNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, nBakClr, nClrLin, s2LinInn, sRetWid)
+                DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sPit, qClpColA(nXPge), qClp, qFntNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, nBakClr, nClrLin, s2LinInn, sRetWid)
 
                 ' Y座標をセット
                 sRetY = sRetY + sPit
@@ -667,7 +667,7 @@ Module PrintPreviewHelper
 
         Dim bTmp As Boolean = bXta_PrfGet("タイトル")
         If bTmp = True Then
-            qTxtTmp = "【 一 覧 （グループ(" & o1App.nGrpNow.ToString & ")：" & Groups(o1App.nGrpNow).qGrp & "） 】"
+            qTxtTmp = "【 一 覧 （グループ(" & o1App.nGrpNow.ToString & ")：" & Groups(o1App.nGrpNow).GroupName & "） 】"
             Call aZzp_OutTxt(oXpd, True, nPge, False, False, qTxtTmp)
         End If
 
@@ -676,7 +676,7 @@ Module PrintPreviewHelper
             qTxtTmp = ""
             ' Mode 1 always shows "Page n/m". Mode 2 shows it only when the output has more than
             ' one page. Any other value passes an empty string.
-            Select Case n_Cchg(CurrentProfile.qDat)
+            Select Case n_Cchg(CurrentProfile.Data)
             Case 1
                 qTxtTmp = "Page: " & nPge.ToString & "/" & nPgeS.ToString
             Case 2
@@ -692,17 +692,17 @@ Module PrintPreviewHelper
         ' 見出しの背景色
         bTmp = bXta_PrfGet("見出し背景")
         If bTmp = True Then
-            If CurrentProfile.bNet = True Then nClrBak = ParseRgbColor(CurrentProfile.qClr)
+            If CurrentProfile.bNet = True Then nClrBak = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         bTmp = bXta_PrfGet("見出し")
         If bTmp = True Then
             ' Turning the header off returns before sRetY moves, so the caller's header box gets
             ' zero height.
-            If ParseBoolText(CurrentProfile.qDat) = False Then Exit Sub
-            qFntNme = CurrentProfile.qFntNme
+            If ParseBoolText(CurrentProfile.Data) = False Then Exit Sub
+            qFntNme = CurrentProfile.FontName
             If qFntNme = "" Then qFntNme = q2FntNme
-            DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sHei, qClpColA(nXPge), qClpHedA(nXPge), qFntNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, nClrBak, nClrLin, s2LinInn, sRetWid)
+            DummyFlag = bZzp_TblFraTxt(oXpd, True, nXPgeA(nXPge), 1, s2SttLft + sCoL, s2SttTop + sRetY, sHei, qClpColA(nXPge), qClpHedA(nXPge), qFntNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, nClrBak, nClrLin, s2LinInn, sRetWid)
             DummyFlag = RenderBox(oXpd, s2SttLft + sCoL, s2SttTop + sRetY, sWid, sHei, nClrLin, -1, s2LinOut)
 
             ' Ｙ座標をセット
@@ -760,7 +760,7 @@ Module PrintPreviewHelper
         '---------------------------------------------------------------------------------------
         '
         bTmp = bXta_PrfGet("共通フォント名")
-        If bTmp = True Then q2FntNme = CurrentProfile.qDat
+        If bTmp = True Then q2FntNme = CurrentProfile.Data
         If q2FntNme = "" Then q2FntNme = "ＭＳ Ｐゴシック"
 
         ' 印字用紙のサイズ（縦と横をセット)
@@ -768,28 +768,28 @@ Module PrintPreviewHelper
 
         ' 拡張入力の行数
         bTmp = bXta_PrfGet("１ページ「拡張入力」行数")
-        If bTmp = True Then nRirRowS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nRirRowS = n_Cchg(CurrentProfile.Data)
         ' The defaults of 40, 7 and 40 also keep the ceiling divisions below from dividing by
         ' zero.
         If nRirRowS <= 0 Then nRirRowS = 40
 
         ' 画像の横数
         bTmp = bXta_PrfGet("「画像管理」横数")
-        If bTmp = True Then nImgRowS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nImgRowS = n_Cchg(CurrentProfile.Data)
         If nImgRowS <= 0 Then nImgRowS = 7
 
         ' 履歴入力の行数
         bTmp = bXta_PrfGet("１ページ「履歴入力」行数")
-        If bTmp = True Then nAahRowS = n_Cchg(CurrentProfile.qDat)
+        If bTmp = True Then nAahRowS = n_Cchg(CurrentProfile.Data)
         If nAahRowS <= 0 Then nAahRowS = 40
 
         ' 外枠罫線
         bTmp = bXta_PrfGet("外枠罫線")
-        If bTmp = True Then s2LinOut = sZzp_PenWid(CurrentProfile.qDat)
+        If bTmp = True Then s2LinOut = sZzp_PenWid(CurrentProfile.Data)
 
         ' 内枠罫線
         bTmp = bXta_PrfGet("内枠罫線")
-        If bTmp = True Then s2LinInn = sZzp_PenWid(CurrentProfile.qDat)
+        If bTmp = True Then s2LinInn = sZzp_PenWid(CurrentProfile.Data)
 
         ' 印刷領域(マージン等を考慮して、印刷出来る左上X/Y座標を貰う）
         Call aXpv_Margin(oXpv, sCoL, sCoT)
@@ -797,8 +797,8 @@ Module PrintPreviewHelper
         ' 印刷開始座標(X軸／Y軸)
         bTmp = bXta_PrfGet("印刷開始座標")
         If bTmp = True Then
-            s2SttLft = sCoL + CurrentProfile.sCoL
-            s2SttTop = sCoT + CurrentProfile.sCoT
+            s2SttLft = sCoL + CurrentProfile.CoordLeft
+            s2SttTop = sCoT + CurrentProfile.CoordTop
         End If
 
         '
@@ -813,25 +813,25 @@ Module PrintPreviewHelper
         ' 基本入力（行間）
         bTmp = bXta_PrfGet("「基本入力」（行間）")
         If bTmp = True Then
-            bKhnRow = ParseBoolText(CurrentProfile.qDat)
+            bKhnRow = ParseBoolText(CurrentProfile.Data)
         End If
 
         ' 拡張入力（行間）
         bTmp = bXta_PrfGet("「拡張入力」（行間）")
         If bTmp = True Then
-            bSsiRow = ParseBoolText(CurrentProfile.qDat)
+            bSsiRow = ParseBoolText(CurrentProfile.Data)
         End If
 
         ' 画像管理
         bTmp = bXta_PrfGet("「画像管理」")
         If bTmp = True Then
-            bImgP1 = ParseBoolText(CurrentProfile.qDat)
+            bImgP1 = ParseBoolText(CurrentProfile.Data)
         End If
 
         ' 履歴入力（行間）
         bTmp = bXta_PrfGet("「履歴入力」（行間）")
         If bTmp = True Then
-            bAahP1 = ParseBoolText(CurrentProfile.qDat)
+            bAahP1 = ParseBoolText(CurrentProfile.Data)
         End If
 
         ' =============================================================================================================
@@ -1106,10 +1106,10 @@ Module PrintPreviewHelper
 
         '   ■基本入力
         If bXta_PrfGet("「基本入力」（行間）") = True Then
-            sPit = CurrentProfile.sSiz
-            sCoL = CurrentProfile.sCoL
-            sCoT = CurrentProfile.sCoT
-            nClrLin = ParseRgbColor(CurrentProfile.qClr)
+            sPit = CurrentProfile.Size
+            sCoL = CurrentProfile.CoordLeft
+            sCoT = CurrentProfile.CoordTop
+            nClrLin = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         ' Kind 1 falls to the default title 「基本入力」.
@@ -1119,34 +1119,34 @@ Module PrintPreviewHelper
 
         ' 基本入力／見出し
         If bXta_PrfGet("「基本入力」見出し") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
 
                 bHedOut = True
                 bNet = CurrentProfile.bNet  ' 枠
-                qFrmNme = CurrentProfile.qFntNme
+                qFrmNme = CurrentProfile.FontName
 
                 If qFrmNme = "" Then qFrmNme = q2FntNme
 
                 ' 項目の作成
                 For nPgeVrt = 1 To nTl1_Cnt
-                    qDatAah1 &= "5:" & HeaderState.qHedA(nPgeVrt) & vbCrLf
-                    qDatAah2 &= "5:" & HeaderState.qHedA(nTl1_Cnt + nPgeVrt) & vbCrLf
+                    qDatAah1 &= "5:" & HeaderState.HeaderNames(nPgeVrt) & vbCrLf
+                    qDatAah2 &= "5:" & HeaderState.HeaderNames(nTl1_Cnt + nPgeVrt) & vbCrLf
                 Next nPgeVrt
 
                 DummyFlag = bZzp_TblFraTxt(oXpd, True, 1, nTl1_Cnt, s2SttLft + sCoL, s2SttTop + sCoT, sPit * nTl1_Cnt, sHedWid1.ToString _
                                 , qDatAah1 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
 
                 ' The right header starts after the left header and left data widths.
                 DummyFlag = bZzp_TblFraTxt(oXpd, True, 1, nTl1_Cnt, s2SttLft + sCoL + sHedWid1 + sDatWid1, s2SttTop + sCoT, sPit * nTl1_Cnt, sHedWid2.ToString _
                                 , qDatAah2 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
             End If
         End If
         '   ■データ
         If bXta_PrfGet("「基本入力」データ") = True Then
 
-            qFrmNme = CurrentProfile.qFntNme
+            qFrmNme = CurrentProfile.FontName
             If qFrmNme = "" Then qFrmNme = q2FntNme
             ' Columns 3–38 fill the left 36 rows. Dates, numbers and checks (39–74, also 36 rows)
             ' fill the right.
@@ -1162,7 +1162,7 @@ Module PrintPreviewHelper
                             qDatRir2 &= "4:" & qAs(nPgeVrt) & vbCrLf
                         End If
                     Case 51 To 62
-                        qDatRir2 &= "6:" & AppUtilities.FormatNumber(HeaderState.bNumCmaA(nPgeVrt - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nNumKtaA(nPgeVrt - 50), ParseDecimal(qAs(nPgeVrt))) & vbCrLf
+                        qDatRir2 &= "6:" & AppUtilities.FormatNumber(HeaderState.NumberCommaEnabled(nPgeVrt - 50), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.NumberKetaCounts(nPgeVrt - 50), ParseDecimal(qAs(nPgeVrt))) & vbCrLf
                     Case 63 To 74
                         Dim bDatTmp As Boolean = ParseBoolText(qAs(nPgeVrt))
                         If bDatTmp = True Then
@@ -1181,7 +1181,7 @@ Module PrintPreviewHelper
             End If
             DummyFlag = bXpv_TblFraTxt(oXpd, 1, nTl1_Cnt, s2SttLft + sCoL + sTmp, s2SttTop + sCoT, sPit * nTl1_Cnt, sDatWid1.ToString _
                                 , qDatRir1 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
             If bHedOut = True Then
                 sTmp = sHedWid1 + sDatWid1 + sHedWid2
             Else
@@ -1190,7 +1190,7 @@ Module PrintPreviewHelper
 
             DummyFlag = bXpv_TblFraTxt(oXpd, 1, nTl1_Cnt, s2SttLft + sCoL + sTmp, s2SttTop + sCoT, sPit * nTl1_Cnt, sDatWid2.ToString _
                                 , qDatRir2 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
         End If
         ' sTmp becomes the table width, which is also the X offset of the info block and image.
         If bHedOut = True Then
@@ -1201,7 +1201,7 @@ Module PrintPreviewHelper
 
         ' 画像
         If bXta_PrfGet("「基本入力」画像") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
                 bImgExi = False
                 qDatSs2 = BuildImageFileName(0, qAs(86), ".png", bImgExi)
 
@@ -1214,7 +1214,7 @@ Module PrintPreviewHelper
 
         ' 予備情報
         If bXta_PrfGet("「基本入力」予備情報") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
                 If HeaderState.nHedAge > 0 Then
                     ' nHedAge is a 1-based date-field number, so 3 reads column 41.
                     Call aZzc_GetAgeYearS(qAs(38 + HeaderState.nHedAge), "", qDatBs1)
@@ -1236,7 +1236,7 @@ Module PrintPreviewHelper
                         & "5:年数： " & qDatBs2
                 DummyFlag = bXpv_TblFraTxt(oXpd, 1, 4, s2SttLft + sCoL + sTmp, s2SttTop + sCoT, sPit * 4, sDatWid3.ToString _
                                 , qDatBs1 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
                 sTmp3 = sDatWid3
             End If
         End If
@@ -1246,7 +1246,7 @@ Module PrintPreviewHelper
 
         '   ■覚書
         If bXta_PrfGet("覚書入力") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
                 Call a_ClpAryRow(LinkStringArray(1), nTmp1, qA)
                 If nTmp1 <> -1 Then
                     For nPgeHor = 1 To nTmp1
@@ -1258,19 +1258,19 @@ Module PrintPreviewHelper
                         End If
                     Next nPgeHor
                 End If
-                qFrmNme = CurrentProfile.qFntNme
+                qFrmNme = CurrentProfile.FontName
                 If qFrmNme = "" Then qFrmNme = q2FntNme
                 ' Abs gives a positive size whichever corner was stored first.
-                sWid1 = System.Math.Abs(CurrentProfile.sCoR - CurrentProfile.sCoL)
-                sWid2 = System.Math.Abs(CurrentProfile.sCoB - CurrentProfile.sCoT)
+                sWid1 = System.Math.Abs(CurrentProfile.CoordRight - CurrentProfile.CoordLeft)
+                sWid2 = System.Math.Abs(CurrentProfile.CoordBottom - CurrentProfile.CoordTop)
                 DummyFlag = bXpv_TblFraTxt(oXpd, 1, nTmp1 _
-                                    , s2SttLft + CurrentProfile.sCoL _
-                                    , s2SttTop + CurrentProfile.sCoT _
-                                    , CurrentProfile.sSiz * nTmp1 _
+                                    , s2SttLft + CurrentProfile.CoordLeft _
+                                    , s2SttTop + CurrentProfile.CoordTop _
+                                    , CurrentProfile.Size * nTmp1 _
                                     , sWid1.ToString _
                                     , qDatSs1 _
-                                    , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, 0)
-                DummyFlag = RenderBox(oXpd, s2SttLft + CurrentProfile.sCoL, s2SttTop + CurrentProfile.sCoT, sWid1, sWid2, nClrLin, -1, s2LinOut)
+                                    , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, 0)
+                DummyFlag = RenderBox(oXpd, s2SttLft + CurrentProfile.CoordLeft, s2SttTop + CurrentProfile.CoordTop, sWid1, sWid2, nClrLin, -1, s2LinOut)
             End If
         End If
         ' Clearing this keeps the spare-notes box from starting with the notes text.
@@ -1278,7 +1278,7 @@ Module PrintPreviewHelper
 
         '   ■予備
         If bXta_PrfGet("覚書予備") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
                 Call a_ClpAryRow(LinkStringArray(2), nTmp1, qA)
                 If nTmp1 <> -1 Then
                     For nPgeHor = 1 To nTmp1
@@ -1289,18 +1289,18 @@ Module PrintPreviewHelper
                         End If
                     Next nPgeHor
                 End If
-                qFrmNme = CurrentProfile.qFntNme
+                qFrmNme = CurrentProfile.FontName
                 If qFrmNme = "" Then qFrmNme = q2FntNme
-                sWid1 = System.Math.Abs(CurrentProfile.sCoR - CurrentProfile.sCoL)
-                sWid2 = System.Math.Abs(CurrentProfile.sCoB - CurrentProfile.sCoT)
+                sWid1 = System.Math.Abs(CurrentProfile.CoordRight - CurrentProfile.CoordLeft)
+                sWid2 = System.Math.Abs(CurrentProfile.CoordBottom - CurrentProfile.CoordTop)
                 DummyFlag = bXpv_TblFraTxt(oXpd, 1, nTmp1 _
-                                    , s2SttLft + CurrentProfile.sCoL _
-                                    , s2SttTop + CurrentProfile.sCoT _
-                                    , CurrentProfile.sSiz * nTmp1 _
+                                    , s2SttLft + CurrentProfile.CoordLeft _
+                                    , s2SttTop + CurrentProfile.CoordTop _
+                                    , CurrentProfile.Size * nTmp1 _
                                     , sWid1.ToString _
                                     , qDatSs1 _
-                                    , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, 0)
-                DummyFlag = RenderBox(oXpd, s2SttLft + CurrentProfile.sCoL, s2SttTop + CurrentProfile.sCoT, sWid1, sWid2, nClrLin, -1, s2LinOut)
+                                    , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, 0)
+                DummyFlag = RenderBox(oXpd, s2SttLft + CurrentProfile.CoordLeft, s2SttTop + CurrentProfile.CoordTop, sWid1, sWid2, nClrLin, -1, s2LinOut)
             End If
         End If
     End Sub
@@ -1317,7 +1317,7 @@ Module PrintPreviewHelper
         Dim nTmp As Integer = 0
         Dim qA() As String
 
-        qA = Split(LocalSettings.qClpAabCW, vbTab)
+        qA = Split(LocalSettings.ClipboardAabWidth, vbTab)
         For Each qTmp As String In qA
             nCnt += 1
             Select Case nCnt
@@ -1396,10 +1396,10 @@ Module PrintPreviewHelper
 
         '   ■履歴入力（行間）
         If bXta_PrfGet("「履歴入力」（行間）") = True Then
-            sPit = CurrentProfile.sSiz
-            sCoL = CurrentProfile.sCoL
-            sCoT = CurrentProfile.sCoT
-            nClrLin = ParseRgbColor(CurrentProfile.qClr)
+            sPit = CurrentProfile.Size
+            sCoL = CurrentProfile.CoordLeft
+            sCoT = CurrentProfile.CoordTop
+            nClrLin = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         ' タイトル
@@ -1420,8 +1420,8 @@ Module PrintPreviewHelper
 
         ' 履歴入力／見出し
         If bXta_PrfGet("「履歴入力」見出し") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
-                qFrmNme = CurrentProfile.qFntNme
+            If ParseBoolText(CurrentProfile.Data) = True Then
+                qFrmNme = CurrentProfile.FontName
                 If qFrmNme = "" Then qFrmNme = q2FntNme
 
                 ' 履歴入力の見出し
@@ -1429,14 +1429,14 @@ Module PrintPreviewHelper
                 ' The header's first cell is a blank centred cell over the row-number column.
                 For nPgeVrt = 1 To 8
                     qDatAah1 &= vbTab & sWidA(nPgeVrt).ToString
-                    qDatAah2 &= vbTab & "5:" & HeaderState.qAahHedA(nPgeVrt)
+                    qDatAah2 &= vbTab & "5:" & HeaderState.AahHeaderNames(nPgeVrt)
                 Next nPgeVrt
 
                 DummyFlag = bXpv_TblFraTxt(oXpd, 9, 1, s2SttLft + sCoL, s2SttTop + sTmp5 _
                                     , sPit * 2 _
                                     , qDatAah1 _
                                     , qDatAah2 _
-                                    , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, z2ClrBak, nClrLin, s2LinInn)
+                                    , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, z2ClrBak, nClrLin, s2LinInn)
 
                 ' Data starts two pitches below the top when the header is printed, and at sCoT
                 ' when it is not.
@@ -1449,7 +1449,7 @@ Module PrintPreviewHelper
         ' 履歴入力のデータ
         If bXta_PrfGet("「履歴入力」データ") = True Then
 
-            qFrmNme = CurrentProfile.qFntNme
+            qFrmNme = CurrentProfile.FontName
             If qFrmNme = "" Then qFrmNme = q2FntNme
 
             If Settings.UseScannedData = True Then
@@ -1504,9 +1504,9 @@ Module PrintPreviewHelper
                 qDatAah2 &= "4:" & qAahA4(nAahNow) & vbTab
                 qDatAah2 &= "4:" & qAahA5(nAahNow) & vbTab
                 qDatAah2 &= "4:" & qAahA6(nAahNow) & vbTab
-                qDatAah2 &= "6:" & AppUtilities.FormatNumber(HeaderState.bAahCmaA(7), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nAahKtaA(7), ParseDecimal(qAahA7(nAahNow)))
+                qDatAah2 &= "6:" & AppUtilities.FormatNumber(HeaderState.AahCommaEnabled(7), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.AahKetaCounts(7), ParseDecimal(qAahA7(nAahNow)))
                 qDatAah2 &= vbTab
-                qDatAah2 &= "6:" & AppUtilities.FormatNumber(HeaderState.bAahCmaA(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nAahKtaA(8), ParseDecimal(qAahA8(nAahNow)))
+                qDatAah2 &= "6:" & AppUtilities.FormatNumber(HeaderState.AahCommaEnabled(8), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.AahKetaCounts(8), ParseDecimal(qAahA8(nAahNow)))
                 qDatAah2 &= vbCrLf
 
             Next nAahNow
@@ -1517,7 +1517,7 @@ Module PrintPreviewHelper
                                 , sPit * nPos _
                                 , qDatAah1 _
                                 , qDatAah2 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
         End If
     End Sub
 
@@ -1537,7 +1537,7 @@ Module PrintPreviewHelper
 
         ' 履歴入力
         If bXta_PrfGet("「履歴入力」幅拡大縮小率") = True Then
-            qRat = CurrentProfile.qDat
+            qRat = CurrentProfile.Data
             If qRat = "1" Then
                 sRat = 0.1
             ElseIf qRat = "2" Then
@@ -1583,7 +1583,7 @@ Module PrintPreviewHelper
 
         ' The row-number column is a fixed 10 mm before scaling.
         sRetWidA(0) = 10 * sRat
-        qA = Split(LocalSettings.qClpAahCW, vbTab)
+        qA = Split(LocalSettings.ClipboardAahWidth, vbTab)
         For Each qTmp As String In qA
             nCnt += 1
             ' Only the first eight widths are read. Extra fields are ignored.
@@ -1654,13 +1654,13 @@ Module PrintPreviewHelper
 
         ' 画像管理
         If bXta_PrfGet("「画像管理」") = True Then
-            qFontNme = CurrentProfile.qFntNme
+            qFontNme = CurrentProfile.FontName
             If qFontNme = "" Then qFontNme = q2FntNme
 
-            sCoL = CurrentProfile.sCoL
-            sCoT = CurrentProfile.sCoT
-            sCoR = CurrentProfile.sCoR
-            sCoB = CurrentProfile.sCoB
+            sCoL = CurrentProfile.CoordLeft
+            sCoT = CurrentProfile.CoordTop
+            sCoR = CurrentProfile.CoordRight
+            sCoB = CurrentProfile.CoordBottom
 
             ' A 140 mm wide area with 7 across gives 20 mm cells. A 200 mm high area with 4 rows
             ' gives 50 − 5 = 45 mm images.
@@ -1701,7 +1701,7 @@ Module PrintPreviewHelper
                                     , sTmp _
                                     , qTxtHed _
                                     , qTxtRow _
-                                    , qFontNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, z2ClrBak, -1, s2LinInn)
+                                    , qFontNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, z2ClrBak, -1, s2LinInn)
                 sRowTop += sTmp
 
                 ' 画像を貼り付ける
@@ -1752,7 +1752,7 @@ Module PrintPreviewHelper
 
         If bXta_PrfGet("ページ") = True Then
             qTxt = ""
-            Select Case n_Cchg(CurrentProfile.qDat)
+            Select Case n_Cchg(CurrentProfile.Data)
             Case 1
                 qTxt = "Page: " & nPge.ToString & "/" & nPgeS.ToString
             Case 2
@@ -1811,10 +1811,10 @@ Module PrintPreviewHelper
 
         '   ■拡張入力（行間）
         If bXta_PrfGet("「拡張入力」（行間）") = True Then
-            sPit = CurrentProfile.sSiz
-            sCoL = CurrentProfile.sCoL
-            sCoT = CurrentProfile.sCoT
-            nClrLin = ParseRgbColor(CurrentProfile.qClr)
+            sPit = CurrentProfile.Size
+            sCoL = CurrentProfile.CoordLeft
+            sCoT = CurrentProfile.CoordTop
+            nClrLin = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         ' タイトル
@@ -1833,22 +1833,22 @@ Module PrintPreviewHelper
 
         ' 拡張入力／見出し
         If bXta_PrfGet("「拡張入力」見出し") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = True Then
-                qFrmNme = CurrentProfile.qFntNme
+            If ParseBoolText(CurrentProfile.Data) = True Then
+                qFrmNme = CurrentProfile.FontName
                 If qFrmNme = "" Then qFrmNme = q2FntNme
 
                 ' 拡張入力の見出し
                 qDatAah2 = "5:"
                 For nPgeVrt = 1 To 4
                     qDatAah1 = qDatAah1 & vbTab & sWidA(nPgeVrt).ToString
-                    qDatAah2 = qDatAah2 & vbTab & "5:" & HeaderState.qXpdHedA(nPgeVrt)
+                    qDatAah2 = qDatAah2 & vbTab & "5:" & HeaderState.ExportHeaderNames(nPgeVrt)
                 Next nPgeVrt
 
                 DummyFlag = bXpv_TblFraTxt(oXpd, 5, 1, s2SttLft + sCoL, s2SttTop + sTmp _
                                     , sPit * 2 _
                                     , qDatAah1 _
                                     , qDatAah2 _
-                                    , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, z2ClrBak, nClrLin, s2LinInn)
+                                    , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, z2ClrBak, nClrLin, s2LinInn)
 
                 ' Ｙ座標をセットし直し
                 sTmp = sCoT + sPit * 2
@@ -1860,7 +1860,7 @@ Module PrintPreviewHelper
 
         ' 拡張入力のデータ
         If bXta_PrfGet("「拡張入力」データ") = True Then
-            qFrmNme = CurrentProfile.qFntNme
+            qFrmNme = CurrentProfile.FontName
             If qFrmNme = "" Then qFrmNme = q2FntNme
 
             If Settings.UseScannedData = True Then
@@ -1897,7 +1897,7 @@ Module PrintPreviewHelper
                 End If
                 qDatAah2 = qDatAah2 & vbTab
                 ' All extended numbers share the single extended format setting.
-                qDatAah2 = qDatAah2 & "6:" & AppUtilities.FormatNumber(HeaderState.bXpdCma, HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nXpdKta, ParseDecimal(qXpdKtaA(nCnt)))
+                qDatAah2 = qDatAah2 & "6:" & AppUtilities.FormatNumber(HeaderState.ExportCommaEnabled, HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.ExportKeta, ParseDecimal(qXpdKtaA(nCnt)))
                 qDatAah2 = qDatAah2 & vbTab
                 qDatAah2 = qDatAah2 & "5:"
                 Dim bDatTmp As Boolean = ParseBoolText(qXpdJnsA(nCnt))
@@ -1912,7 +1912,7 @@ Module PrintPreviewHelper
                                 , sPit * nTmp _
                                 , qDatAah1 _
                                 , qDatAah2 _
-                                , qFrmNme, CurrentProfile.sFntSiz, ParseRgbColor(CurrentProfile.qClr), CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, nClrLin, s2LinInn)
+                                , qFrmNme, CurrentProfile.FontSize, ParseRgbColor(CurrentProfile.ColorCode), CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, nClrLin, s2LinInn)
         End If
 
     End Sub
@@ -1931,7 +1931,7 @@ Module PrintPreviewHelper
 
         ' 拡張入力
         If bXta_PrfGet("「拡張入力」幅拡大縮小率") = True Then
-            qRat = CurrentProfile.qDat
+            qRat = CurrentProfile.Data
             If qRat = "1" Then
                 sRat = 0.1
             ElseIf qRat = "2" Then
@@ -1977,7 +1977,7 @@ Module PrintPreviewHelper
 
         ' The row-number column is a fixed 10 mm before scaling. Only four widths follow.
         sRetWidA(0) = 10 * sRat
-        qA = Split(LocalSettings.qClpXpdCW, vbTab)
+        qA = Split(LocalSettings.ClipboardXpdWidth, vbTab)
         For Each qTmp As String In qA
             nCnt += 1
             If nCnt > 4 Then Exit Sub
@@ -2023,33 +2023,33 @@ Module PrintPreviewHelper
         ' With bCtl the item is skipped when its setting is off, or when it is first-page-only and
         ' nPge is above 1. nPge 0 is never skipped by the second rule.
         If bCtl = True Then
-            If ParseBoolText(CurrentProfile.qDat) = False Then Exit Sub
-            If CurrentProfile.bPge1V = True And nPge > 1 Then Exit Sub
+            If ParseBoolText(CurrentProfile.Data) = False Then Exit Sub
+            If CurrentProfile.ShowOnFirstPage = True And nPge > 1 Then Exit Sub
         End If
 
-        sCoT = s2SttTop + CurrentProfile.sCoT
+        sCoT = s2SttTop + CurrentProfile.CoordTop
 
         ' Right alignment anchors at sCoR instead of sCoL.
         If bRit = True Then
-            sCoL = s2SttLft + CurrentProfile.sCoR
+            sCoL = s2SttLft + CurrentProfile.CoordRight
         Else
-            sCoL = s2SttLft + CurrentProfile.sCoL
+            sCoL = s2SttLft + CurrentProfile.CoordLeft
         End If
 
-        If CurrentProfile.qFntNme <> "" Then
-            qFntNme = CurrentProfile.qFntNme
+        If CurrentProfile.FontName <> "" Then
+            qFntNme = CurrentProfile.FontName
         Else
             qFntNme = q2FntNme
         End If
 
         ' A size of 0 or less falls back to 10 pt.
-        If CurrentProfile.sFntSiz > 0 Then
-            sFntSiz = CurrentProfile.sFntSiz
+        If CurrentProfile.FontSize > 0 Then
+            sFntSiz = CurrentProfile.FontSize
         Else
             sFntSiz = 10
         End If
 
-        nFntClr = ParseRgbColor(CurrentProfile.qClr)
+        nFntClr = ParseRgbColor(CurrentProfile.ColorCode)
 
         If bVtc = True Then
             '■　「縦書き」の場合
@@ -2058,9 +2058,9 @@ Module PrintPreviewHelper
 
             ' フォントから一文字の高さを求める
             eFnt = Nothing
-            If CurrentProfile.bFntB = True Then eFnt = System.Drawing.FontStyle.Bold
-            If CurrentProfile.bFntU = True Then eFnt = eFnt Or System.Drawing.FontStyle.Underline
-            If CurrentProfile.bFntI = True Then eFnt = eFnt Or System.Drawing.FontStyle.Italic
+            If CurrentProfile.FontBold = True Then eFnt = System.Drawing.FontStyle.Bold
+            If CurrentProfile.FontUnderline = True Then eFnt = eFnt Or System.Drawing.FontStyle.Underline
+            If CurrentProfile.FontItalic = True Then eFnt = eFnt Or System.Drawing.FontStyle.Italic
             oFnt = New System.Drawing.Font(qFntNme, sFntSiz, eFnt)
             ' The row height for vertical text is the font's line height converted to mm. The
             ' column is 1.8 times as wide.
@@ -2087,7 +2087,7 @@ Module PrintPreviewHelper
                                 , sLen * nLen _
                                 , (sLen * sPit2).ToString _
                                 , qTmp _
-                                , qFntNme, sFntSiz, nFntClr, CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI, -1, 0, 0)
+                                , qFntNme, sFntSiz, nFntClr, CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic, -1, 0, 0)
 
         Else
             '■　「縦書き」でない場合
@@ -2095,7 +2095,7 @@ Module PrintPreviewHelper
                           , sCoL, sCoT _
                           , s2PprWid _
                           , qTxt _
-                          , qFntNme, sFntSiz, nFntClr, CurrentProfile.bFntB, CurrentProfile.bFntU, CurrentProfile.bFntI)
+                          , qFntNme, sFntSiz, nFntClr, CurrentProfile.FontBold, CurrentProfile.FontUnderline, CurrentProfile.FontItalic)
         End If
 
     End Sub
@@ -2182,7 +2182,7 @@ Module PrintPreviewHelper
         '---------------------------------------------------------------------------------------
         '
         Dim bTmp As Boolean = bXta_PrfGet("共通フォント名")
-        If bTmp = True Then q2FntNme = CurrentProfile.qDat
+        If bTmp = True Then q2FntNme = CurrentProfile.Data
         If q2FntNme = "" Then q2FntNme = "ＭＳ Ｐゴシック"
 
         ' 印字用紙サイズの取得(縦と横をセット)
@@ -2197,8 +2197,8 @@ Module PrintPreviewHelper
         ' 印刷開始座標(X軸／Y軸)
         bTmp = bXta_PrfGet("印刷開始座標")
         If bTmp = True Then
-            s2SttLft = sX + CurrentProfile.sCoL
-            s2SttTop = sY + CurrentProfile.sCoT
+            s2SttLft = sX + CurrentProfile.CoordLeft
+            s2SttTop = sY + CurrentProfile.CoordTop
         End If
 
         '
@@ -2337,7 +2337,7 @@ Module PrintPreviewHelper
         nX1 = 50
         For nX9 = 1 To 12
             nX1 += 1
-            qRetAasA(nX1) = AppUtilities.FormatNumber(HeaderState.bNumCmaA(nX9), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.nNumKtaA(nX9), ParseDecimal(qRetAasA(nX1)))
+            qRetAasA(nX1) = AppUtilities.FormatNumber(HeaderState.NumberCommaEnabled(nX9), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.NumberKetaCounts(nX9), ParseDecimal(qRetAasA(nX1)))
         Next nX9
 
     End Sub
@@ -2390,18 +2390,18 @@ Module PrintPreviewHelper
         Next nX1
 
         ' 敬称処理
-        If Features.bSir = True Then
+        If Features.SirEnabled = True Then
             Try
                 ' A non-empty name field gets the company or personal suffix. Any exception is
                 ' ignored, and suffixes already appended stay.
-                If HeaderState.bSirCop = True Then
-                    If qAasA(2 + HeaderState.nHedSir1).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir1) &= LocalWork.qSirCop1
-                    If qAasA(2 + HeaderState.nHedSir2).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir2) &= LocalWork.qSirCop2
-                    If qAasA(2 + HeaderState.nHedSir3).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir3) &= LocalWork.qSirCop3
+                If HeaderState.SirCopy = True Then
+                    If qAasA(2 + HeaderState.SirColumn1).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn1) &= LocalWork.SirCopText1
+                    If qAasA(2 + HeaderState.SirColumn2).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn2) &= LocalWork.SirCopText2
+                    If qAasA(2 + HeaderState.SirColumn3).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn3) &= LocalWork.SirCopText3
                 Else
-                    If qAasA(2 + HeaderState.nHedSir1).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir1) &= LocalWork.qSirPer1
-                    If qAasA(2 + HeaderState.nHedSir2).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir2) &= LocalWork.qSirPer2
-                    If qAasA(2 + HeaderState.nHedSir3).TrimEnd <> "" Then qAasA(2 + HeaderState.nHedSir3) &= LocalWork.qSirPer3
+                    If qAasA(2 + HeaderState.SirColumn1).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn1) &= LocalWork.SirPerText1
+                    If qAasA(2 + HeaderState.SirColumn2).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn2) &= LocalWork.SirPerText2
+                    If qAasA(2 + HeaderState.SirColumn3).TrimEnd <> "" Then qAasA(2 + HeaderState.SirColumn3) &= LocalWork.SirPerText3
                 End If
             Catch oErr As Exception
             End Try
@@ -2444,7 +2444,7 @@ Module PrintPreviewHelper
                 Case 73
                     qKbn = "一般バーコード"
                     ' nHedBcd chooses which data column the general barcode encodes.
-                    nX1 = 2 + HeaderState.nHedBcd
+                    nX1 = 2 + HeaderState.BarcodeColumn
 
                 Case 74
                     qKbn = "郵便バーコード"
@@ -2481,7 +2481,7 @@ Module PrintPreviewHelper
 
                 ' 一般バーコード
                 Case "一般バーコード"
-                    If Features.bBcdG = True And LocalWork.nCboBcd <> 0 And qAasA(nX1) <> "" Then
+                    If Features.BarcodeGenerate = True And LocalWork.BcdComboIndex <> 0 And qAasA(nX1) <> "" Then
 
                         i_img = Nothing
                         i_img = oZzp_PrfBcdGImg(qAasA(nX1))
@@ -2490,16 +2490,16 @@ Module PrintPreviewHelper
                         If Not i_img Is Nothing Then
 
                             If bXta_PrfGet(qKbn) = True Then
-                                If ParseBoolText(CurrentProfile.qDat) = True Then
+                                If ParseBoolText(CurrentProfile.Data) = True Then
                                     ' The tack offset is added into CurrentProfile itself, so the
                                     ' position used to render is relative to the label.
-                                    CurrentProfile.sCoL += sCoX
-                                    CurrentProfile.sCoT += sCoY
-                                    CurrentProfile.sCoR += sCoX
-                                    CurrentProfile.sCoB += sCoY
+                                    CurrentProfile.CoordLeft += sCoX
+                                    CurrentProfile.CoordTop += sCoY
+                                    CurrentProfile.CoordRight += sCoX
+                                    CurrentProfile.CoordBottom += sCoY
 
-                                    DummyFlag = RenderImageObject(oXpd, i_img, s2SttLft + CurrentProfile.sCoL, s2SttTop + CurrentProfile.sCoT _
-                                                  , Math.Abs(CurrentProfile.sCoR - CurrentProfile.sCoL), Math.Abs(CurrentProfile.sCoB - CurrentProfile.sCoT), True)
+                                    DummyFlag = RenderImageObject(oXpd, i_img, s2SttLft + CurrentProfile.CoordLeft, s2SttTop + CurrentProfile.CoordTop _
+                                                  , Math.Abs(CurrentProfile.CoordRight - CurrentProfile.CoordLeft), Math.Abs(CurrentProfile.CoordBottom - CurrentProfile.CoordTop), True)
                                 End If
                             End If
                         End If
@@ -2509,7 +2509,7 @@ Module PrintPreviewHelper
 
                 Case "郵便バーコード"
                     ' 郵便バーコード確認
-                    If Features.bBcdP = True Then
+                    If Features.BarcodePrint = True Then
                         qPctZip = qZzp_PostBcd(qAasA)
                         If qPctZip.TrimEnd <> "" Then
                             i_img = Nothing
@@ -2518,14 +2518,14 @@ Module PrintPreviewHelper
                             If Not i_img Is Nothing Then
 
                                 If bXta_PrfGet(qKbn) = True Then
-                                    If ParseBoolText(CurrentProfile.qDat) = True Then
-                                        CurrentProfile.sCoL += sCoX
-                                        CurrentProfile.sCoT += sCoY
-                                        CurrentProfile.sCoR += sCoX
-                                        CurrentProfile.sCoB += sCoY
+                                    If ParseBoolText(CurrentProfile.Data) = True Then
+                                        CurrentProfile.CoordLeft += sCoX
+                                        CurrentProfile.CoordTop += sCoY
+                                        CurrentProfile.CoordRight += sCoX
+                                        CurrentProfile.CoordBottom += sCoY
 
-                                        DummyFlag = RenderImageObject(oXpd, i_img, s2SttLft + CurrentProfile.sCoL, s2SttTop + CurrentProfile.sCoT _
-                                         , Math.Abs(CurrentProfile.sCoR - CurrentProfile.sCoL), Math.Abs(CurrentProfile.sCoB - CurrentProfile.sCoT), True)
+                                        DummyFlag = RenderImageObject(oXpd, i_img, s2SttLft + CurrentProfile.CoordLeft, s2SttTop + CurrentProfile.CoordTop _
+                                         , Math.Abs(CurrentProfile.CoordRight - CurrentProfile.CoordLeft), Math.Abs(CurrentProfile.CoordBottom - CurrentProfile.CoordTop), True)
                                     End If
                                 End If
                             End If
@@ -2540,7 +2540,7 @@ Module PrintPreviewHelper
                     If nX9 = HeaderState.nHedZip Then
                         ' The split-postcode path is checked only for the item at nHedZip. The
                         ' flag is cleared after use, so no other item takes it.
-                        If bXta_PrfGet("郵便番号") = True Then bHagaki = ParseBoolText(CurrentProfile.qDat)
+                        If bXta_PrfGet("郵便番号") = True Then bHagaki = ParseBoolText(CurrentProfile.Data)
                     End If
 
                     ' 郵便番号を枠に分けて表示
@@ -2555,10 +2555,10 @@ Module PrintPreviewHelper
                         ' and applies its own on/off checks.
                         If bXta_PrfGet(qKbn) = True Then
                             ' X/Y座標にタック位置を付加する。
-                            CurrentProfile.sCoL += sCoX
-                            CurrentProfile.sCoT += sCoY
-                            CurrentProfile.sCoR += sCoX
-                            CurrentProfile.sCoB += sCoY
+                            CurrentProfile.CoordLeft += sCoX
+                            CurrentProfile.CoordTop += sCoY
+                            CurrentProfile.CoordRight += sCoX
+                            CurrentProfile.CoordBottom += sCoY
                         End If
 
                         ' 項目が行の指定なのか、その他なのかを判別
@@ -2566,10 +2566,10 @@ Module PrintPreviewHelper
                             Case "行"
                                 ' bSizNmb is passed as the right-align flag, so numeric items are
                                 ' anchored at the item's right edge.
-                                Call aZzp_OutTxt(oXpd, True, 0, bSizNmb, CurrentProfile.bPge1V, "【 " & nAasRow.ToString & " 】")
+                                Call aZzp_OutTxt(oXpd, True, 0, bSizNmb, CurrentProfile.ShowOnFirstPage, "【 " & nAasRow.ToString & " 】")
 
                             Case Else           ' 行以外は中身を書き込み
-                                Call aZzp_OutTxt(oXpd, True, 0, bSizNmb, CurrentProfile.bPge1V, qAasA(nX1))
+                                Call aZzp_OutTxt(oXpd, True, 0, bSizNmb, CurrentProfile.ShowOnFirstPage, qAasA(nX1))
                         End Select
                     End If
             End Select
@@ -2595,7 +2595,7 @@ Module PrintPreviewHelper
         ' 郵便切手風枠
         If bXta_PrfGet("郵便切手等") = True Then
             ' Only an explicit false setting hides the stamp. A missing key still draws it.
-            If ParseBoolText(CurrentProfile.qDat) = True Then
+            If ParseBoolText(CurrentProfile.Data) = True Then
             Else
                 Exit Sub
             End If
@@ -2631,11 +2631,11 @@ Module PrintPreviewHelper
 
         ' 枠の印刷有無（無い場合終了）
         If bXta_PrfGet("タック枠") = True Then
-            If ParseBoolText(CurrentProfile.qDat) = False Then
+            If ParseBoolText(CurrentProfile.Data) = False Then
                 Exit Sub
             End If
             ' When "タック枠" is missing, the frame is still drawn and nFrm stays 0.
-            nFrm = ParseRgbColor(CurrentProfile.qClr)
+            nFrm = ParseRgbColor(CurrentProfile.ColorCode)
         End If
 
         ' タック位置のX座標
@@ -2679,14 +2679,14 @@ Module PrintPreviewHelper
         If bXta_PrfGet("郵便番号前３桁枠") = True Then
             ' A false 3-digit setting returns from the whole routine, so the 4-digit frames are
             ' skipped too.
-            If ParseBoolText(CurrentProfile.qDat) = False Then Exit Sub
+            If ParseBoolText(CurrentProfile.Data) = False Then Exit Sub
 
-            sX = CurrentProfile.sCoL
-            sY = CurrentProfile.sCoT
-            sBot = CurrentProfile.sCoR
-            [sTop] = CurrentProfile.sCoB
-            nSiz = CurrentProfile.sSiz
-            nFrm = ParseRgbColor(CurrentProfile.qClr)
+            sX = CurrentProfile.CoordLeft
+            sY = CurrentProfile.CoordTop
+            sBot = CurrentProfile.CoordRight
+            [sTop] = CurrentProfile.CoordBottom
+            nSiz = CurrentProfile.Size
+            nFrm = ParseRgbColor(CurrentProfile.ColorCode)
 
             ' Two gaps are taken out before splitting into three. A 30 mm span gives (30 − 1.8) /
             ' 3 = 9.4 mm per box.
@@ -2704,12 +2704,12 @@ Module PrintPreviewHelper
 
         ' 郵便番号後４桁枠
         If bXta_PrfGet("郵便番号後４桁枠") = True Then
-            sX = CurrentProfile.sCoL
-            sY = CurrentProfile.sCoT
-            sBot = CurrentProfile.sCoR
-            [sTop] = CurrentProfile.sCoB
-            nSiz = CurrentProfile.sSiz
-            nFrm = ParseRgbColor(CurrentProfile.qClr)
+            sX = CurrentProfile.CoordLeft
+            sY = CurrentProfile.CoordTop
+            sBot = CurrentProfile.CoordRight
+            [sTop] = CurrentProfile.CoordBottom
+            nSiz = CurrentProfile.Size
+            nFrm = ParseRgbColor(CurrentProfile.ColorCode)
 
             sWid = sBot - sX
             ' Three gaps are taken out before splitting into four. A 40 mm span gives (40 − 2.7) /
@@ -2792,32 +2792,32 @@ Module PrintPreviewHelper
         ' フォント等をセット
         If bXta_PrfGet(qHed) = True Then
 
-            If CurrentProfile.qFntNme <> "" Then
-                qFrmFnt = CurrentProfile.qFntNme
+            If CurrentProfile.FontName <> "" Then
+                qFrmFnt = CurrentProfile.FontName
             Else
                 qFrmFnt = q2FntNme
             End If
 
             ' 文字サイズ
-            If CurrentProfile.sFntSiz > 0 Then
-                sSiz = CurrentProfile.sFntSiz
+            If CurrentProfile.FontSize > 0 Then
+                sSiz = CurrentProfile.FontSize
             Else
                 sSiz = 10
             End If
 
             ' 文字色
-            nColCur = ParseRgbColor(CurrentProfile.qClr)
-            bFnt_B = CurrentProfile.bFntB
-            bFnt_U = CurrentProfile.bFntU
-            bFnt_I = CurrentProfile.bFntI
+            nColCur = ParseRgbColor(CurrentProfile.ColorCode)
+            bFnt_B = CurrentProfile.FontBold
+            bFnt_U = CurrentProfile.FontUnderline
+            bFnt_I = CurrentProfile.FontItalic
         End If
 
         ' 前半３桁
         If bXta_PrfGet("郵便番号前３桁枠") = True Then
-            sCoX = CurrentProfile.sCoL
-            sCoY = CurrentProfile.sCoT
-            sCoR = CurrentProfile.sCoR
-            sCoB = CurrentProfile.sCoB
+            sCoX = CurrentProfile.CoordLeft
+            sCoY = CurrentProfile.CoordTop
+            sCoR = CurrentProfile.CoordRight
+            sCoB = CurrentProfile.CoordBottom
 
             ' The first three digits use slots 1–3 and the rest use slots 4–7.
             sZipWid = sCoR - sCoX
@@ -2843,10 +2843,10 @@ Module PrintPreviewHelper
 
         ' 後半４桁
         If bXta_PrfGet("郵便番号後４桁枠") = True Then
-            sCoX = CurrentProfile.sCoL
-            sCoY = CurrentProfile.sCoT
-            sCoR = CurrentProfile.sCoR
-            sCoB = CurrentProfile.sCoB
+            sCoX = CurrentProfile.CoordLeft
+            sCoY = CurrentProfile.CoordTop
+            sCoR = CurrentProfile.CoordRight
+            sCoB = CurrentProfile.CoordBottom
 
             sZipWid = sCoR - sCoX
             sZipWid = sZipWid / 4
@@ -3228,7 +3228,7 @@ Module PrintPreviewHelper
         nSttL = n_Cchg(s_FromMmToPix(AppData.s1DpiX, s2SttLft).ToString)
 
 
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
 
             ' タイトル（行ヘッダー）の幅
             nTitW = .RowHeaders.GetColumn(0).Width
@@ -3331,7 +3331,7 @@ Module PrintPreviewHelper
 
         ' Only values 1–8 make an image. Any other value returns Nothing, and the caller skips the
         ' barcode.
-        Select Case LocalWork.nCboBcd
+        Select Case LocalWork.BcdComboIndex
             Case 1
                 oBcd.Type = GrapeCity.Win.ElTabelleSheet.Editors.BarType.Code93Extended
             Case 2
@@ -3353,7 +3353,7 @@ Module PrintPreviewHelper
         End Select
 
         oBcd.AutoStretch = True
-        oBcd.CheckDigit = LocalSettings.bChkBcdCD
+        oBcd.CheckDigit = LocalSettings.BcdCdChecked
         oBcd.Message = False
         oBcd.Value = qDat
 
@@ -3407,9 +3407,9 @@ Module PrintPreviewHelper
             ' Fields with a header index of 0 stay empty. The three address parts are always
             ' joined with single spaces.
             If HeaderState.nHedZip > 0 Then qPst = qAasA(HeaderState.nHedZip)
-            If HeaderState.nHedAdr1 > 0 Then qSir1 = qAasA(HeaderState.nHedAdr1)
-            If HeaderState.nHedAdr2 > 0 Then qSir2 = qAasA(HeaderState.nHedAdr2)
-            If HeaderState.nHedAdr3 > 0 Then qSir3 = qAasA(HeaderState.nHedAdr3)
+            If HeaderState.AddressColumn1 > 0 Then qSir1 = qAasA(HeaderState.AddressColumn1)
+            If HeaderState.AddressColumn2 > 0 Then qSir2 = qAasA(HeaderState.AddressColumn2)
+            If HeaderState.AddressColumn3 > 0 Then qSir3 = qAasA(HeaderState.AddressColumn3)
             ' 住所１＋住所２＋住所３
             qWrk = qSir1 & " " & qSir2 & " " & qSir3
 
@@ -3432,7 +3432,7 @@ Module PrintPreviewHelper
         If bXta_PrfGet("用紙") = True Then
             ' Code 3 and unknown codes give A4 portrait. Codes 11 and 12 switch aZzp_Prf to
             ' postcard mode.
-            Select Case n_Cchg(CurrentProfile.qDat)
+            Select Case n_Cchg(CurrentProfile.Data)
                 Case 1 : qRet = "Ａ５縦"
                 Case 2 : qRet = "Ａ５横"
                 Case 4 : qRet = "Ａ４横"

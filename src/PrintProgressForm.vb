@@ -24,7 +24,7 @@ Public Class PrintProgressForm
         Call PrintPreviewHelper.PrintPages(Me.PreviewControl, Me.ReportDocument) '基本印刷
 
         ' Other modes get only the base print above.
-        Select Case PrintPreviewHelper.Settings.nKndFlw
+        Select Case PrintPreviewHelper.Settings.FlowKind
             Case 11
                 Call SheetHelpers.aZzc_PrnPdf(Me.PreviewControl, Me.ReportDocument, 1)
                 '**********
@@ -48,7 +48,7 @@ Public Class PrintProgressForm
         Dim sPrn1 As String = ""
 
         ' Only mode 13 is labelled PDF; keep this in step with the Select in StartupTimer_Tick.
-        Select Case PrintPreviewHelper.Settings.nKndFlw
+        Select Case PrintPreviewHelper.Settings.FlowKind
             Case 13
                 sPrn1 = "ＰＤＦ処理"
             Case Else

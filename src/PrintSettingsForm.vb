@@ -708,19 +708,19 @@ Public Class PrintSettingsForm
       '
       ' 未対応 && 不要行を非表示
       '
-      If SheetHelpers.Features.bSir = False Then
+      If SheetHelpers.Features.SirEnabled = False Then
         For n = 1 To 6
           .Rows(n - 1).Hidden = True
         Next
       End If
       .Rows(7).Hidden = Not SheetHelpers.Features.bPdf
-      .Rows(8).Hidden = Not SheetHelpers.Features.bBcdG
+      .Rows(8).Hidden = Not SheetHelpers.Features.BarcodeGenerate
     End With
     '
     ' 項目を利用するかしないか
     '
     With FormatSheet
-      .Rows(90).Hidden = Not SheetHelpers.Features.bBcdP
+      .Rows(90).Hidden = Not SheetHelpers.Features.BarcodePrint
     End With
   End Sub
   ''' <summary>
@@ -735,7 +735,7 @@ Public Class PrintSettingsForm
     BtnRst1.Enabled = (nTab <> 1)
     BtnInn1.Enabled = (nTab <> 1)
     BtnOut1.Enabled = (nTab <> 1)
-    If SheetHelpers.o1Max.nPrfS > 1 Then
+    If SheetHelpers.o1Max.MaxPrefectures > 1 Then
       CopyButton.Enabled = (nTab = 2)
       BtnPst1.Enabled = (nTab = 2)
     End If
@@ -793,7 +793,7 @@ Public Class PrintSettingsForm
     '
     ' 変数設定
     '
-    nMaxPrfS = DialogLauncher.SplashWindow.XtaAas1.MaxRows
+    nMaxPrfS = DialogLauncher.SplashWindow.GridSheet.MaxRows
     '
     ' Ｆｏｒｍ設定
     '
@@ -805,10 +805,10 @@ Public Class PrintSettingsForm
     With PreviewSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = False
+      SheetHelper.CurrentSettings.CellEditEnabled = False
       SheetHelper.CurrentSettings.bResizeCol = False
       SheetHelper.CurrentSettings.nScrBar = 0
-      SheetHelper.CurrentSettings.nBdrSty = 0
+      SheetHelper.CurrentSettings.BorderStyleIndex = 0
       SheetHelper.CurrentSettings.nRowHei = -1
       Call SheetHelper.InitializeSheet(PreviewSheet)
       '
@@ -824,10 +824,10 @@ Public Class PrintSettingsForm
     With LocalSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = True
+      SheetHelper.CurrentSettings.CellEditEnabled = True
       SheetHelper.CurrentSettings.bResizeCol = True
       SheetHelper.CurrentSettings.nScrBar = 5
-      SheetHelper.CurrentSettings.nBdrSty = 2
+      SheetHelper.CurrentSettings.BorderStyleIndex = 2
       Call SheetHelper.InitializeSheet(LocalSheet)
       '
       '  表題設定
@@ -843,12 +843,12 @@ Public Class PrintSettingsForm
     With SelectorSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = False
+      SheetHelper.CurrentSettings.CellEditEnabled = False
       SheetHelper.CurrentSettings.bResizeCol = False
       SheetHelper.CurrentSettings.nScrBar = 2
-      SheetHelper.CurrentSettings.nBdrSty = 2
+      SheetHelper.CurrentSettings.BorderStyleIndex = 2
       SheetHelper.CurrentSettings.nRowHei = 30
-      SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.nPrfS
+      SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.MaxPrefectures
       Call SheetHelper.InitializeSheet(SelectorSheet)
       '
       ' フォント設定
@@ -888,10 +888,10 @@ Public Class PrintSettingsForm
     With FormatSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = True
+      SheetHelper.CurrentSettings.CellEditEnabled = True
       SheetHelper.CurrentSettings.bResizeCol = True
       SheetHelper.CurrentSettings.nScrBar = 5
-      SheetHelper.CurrentSettings.nBdrSty = 2
+      SheetHelper.CurrentSettings.BorderStyleIndex = 2
       Call SheetHelper.InitializeSheet(FormatSheet)
       '
       ' 書式設定１
@@ -913,10 +913,10 @@ Public Class PrintSettingsForm
     With ListSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = True
+      SheetHelper.CurrentSettings.CellEditEnabled = True
       SheetHelper.CurrentSettings.bResizeCol = True
       SheetHelper.CurrentSettings.nScrBar = 5
-      SheetHelper.CurrentSettings.nBdrSty = 2
+      SheetHelper.CurrentSettings.BorderStyleIndex = 2
       Call SheetHelper.InitializeSheet(ListSheet)
       Call SheetHelper.aXta_FmtTxt(ListSheet, 1, 2, True, 60, False)
       Call SheetHelper.aXta_FmtTxt(ListSheet, 1, 3, True, 60, False)
@@ -932,10 +932,10 @@ Public Class PrintSettingsForm
     With InfoSheet
       Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
       SheetHelper.CurrentSettings.nOprMod = 11
-      SheetHelper.CurrentSettings.bCelEdt = True
+      SheetHelper.CurrentSettings.CellEditEnabled = True
       SheetHelper.CurrentSettings.bResizeCol = True
       SheetHelper.CurrentSettings.nScrBar = 5
-      SheetHelper.CurrentSettings.nBdrSty = 2
+      SheetHelper.CurrentSettings.BorderStyleIndex = 2
       Call SheetHelper.InitializeSheet(InfoSheet)
       Call SheetHelper.aXta_FmtTxt(InfoSheet, 1, 2, True, 60, False)
       Call SheetHelper.aXta_FmtTxt(InfoSheet, 1, 3, True, 60, False)
@@ -973,7 +973,7 @@ Public Class PrintSettingsForm
     '
     ' 変数クリア
     '
-    nPrfS = DialogLauncher.SplashWindow.XtaAas1.MaxRows
+    nPrfS = DialogLauncher.SplashWindow.GridSheet.MaxRows
     '
     ' データ設定
     '
@@ -1091,7 +1091,7 @@ Public Class PrintSettingsForm
     '
     ' 現在行（Big）と最大行数（Big）設定
     '
-    With DialogLauncher.SplashWindow.XtaAas1
+    With DialogLauncher.SplashWindow.GridSheet
       ' Despite its name, col holds the 1-based active row of the main list. It becomes both the
       ' start and the end of the preview range, so by default the preview covers the current row
       ' only.
@@ -1126,13 +1126,13 @@ Public Class PrintSettingsForm
       nRow5 = 16
       ' Row header captions 17 to 88 take the 72 entries of qHedA, in order.
       For nRow = 1 To 72
-        .RowHeaders(nRow5 + nRow).Caption = SheetHelpers.HeaderState.qHedA(nRow)
+        .RowHeaders(nRow5 + nRow).Caption = SheetHelpers.HeaderState.HeaderNames(nRow)
       Next
     End With
     '
     ' ローカルバックアップ
     '
-    For nRow = 1 To SheetHelpers.o1Max.nPrfS
+    For nRow = 1 To SheetHelpers.o1Max.MaxPrefectures
       Select Case nRow
         Case 1
           q2PrfNmeA(nRow) = DataLoader.NameValues.Name01

@@ -41,7 +41,7 @@ Public Class ProductKeyForm
         qApn = TxtApn1.Text.Trim
 
         If bApn_ApnChk(qApn) = True Then
-            SheetHelpers.o1App.qApn = qApn
+            SheetHelpers.o1App.ApnCode = qApn
 
             AppData.aZza_RegSet(61)             'レジストリの設定
 
@@ -60,11 +60,11 @@ Public Class ProductKeyForm
     End Sub
     Private Sub aApn_SetCon()
         With TxtApn1
-            .Text = SheetHelpers.o1App.qApn
+            .Text = SheetHelpers.o1App.ApnCode
             .SelectionStart = .TextLength
         End With
 
-        If SheetHelpers.o1App.qApn <> "" Then
+        If SheetHelpers.o1App.ApnCode <> "" Then
             InstructionLabel.Visible = False
             BtnSit1.Visible = False
             Me.Height = Me.Height - (InstructionLabel.Height + 33)   'フォームの高さを調整

@@ -152,13 +152,13 @@ Public Class RangeSelectionForm
         '   ｴﾃﾞｨｯﾄﾓｰﾄﾞ設定
         CurrentSettings.nOprMod = 11
         '   セル編集可否
-        CurrentSettings.bCelEdt = True
+        CurrentSettings.CellEditEnabled = True
         '   列幅変更の可否
         CurrentSettings.bResizeCol = False
         ' スクロールバー設定
         CurrentSettings.nScrBar = 0
         '   枠の表示
-        CurrentSettings.nBdrSty = 0
+        CurrentSettings.BorderStyleIndex = 0
         '   ｼｰﾄ初期化                                     
         InitializeSheet(RangeSheet)
         '   ﾒｯｾｰｼﾞの表示
@@ -174,7 +174,7 @@ Public Class RangeSelectionForm
 
         ' The allowed range is 1 to the row count of SplashWindow.XtaAas1, read each time the
         ' dialog is shown.
-        N_RowNum = SplashWindow.XtaAas1.MaxRows
+        N_RowNum = SplashWindow.GridSheet.MaxRows
         ' Digit count of the row count, e.g. 12345 rows gives 5. It is passed with N_RowNum to the
         ' numeric format below, so the entry width follows the list size.
         N_len = N_RowNum.ToString.Length

@@ -233,9 +233,9 @@ Public Class SelectionForm
             End With
 
             With SheetHelpers.SelectionState
-                .bEnt = True                        '決定フラグセット
-                .nSel = n1Sel                       '選択番号セット
-                .qSel = q1Sel                       '選択文言セット
+                .Entered = True                        '決定フラグセット
+                .Selected = n1Sel                       '選択番号セット
+                .SelectedText = q1Sel                       '選択文言セット
             End With
 
         Catch ex As Exception
@@ -260,10 +260,10 @@ Public Class SelectionForm
 
         With SheetHelper.CurrentSettings
             .nOprMod = 21               '操作モード
-            .bCelEdt = False            'セルの編集不可
+            .CellEditEnabled = False            'セルの編集不可
             .bResizeCol = True          '列幅再調整実施有り
             .nScrBar = 5                'スクロールバー無し
-            .nBdrSty = 2                '罫線スタイルＢを使用
+            .BorderStyleIndex = 2                '罫線スタイルＢを使用
             .nColS = 1                  '選択可能列数
             .nRowHei = -1               '行高さ標準採用
         End With
@@ -290,7 +290,7 @@ Public Class SelectionForm
     Private Sub aSel_SetCon()
 
         ' An unknown kind sets no flag, so the timer tick shows the error and closes the form.
-        Select Case (SheetHelpers.SelectionState.qKnd)
+        Select Case (SheetHelpers.SelectionState.Kind)
 
             Case "cla"                      'クラスの場合
                 b2Suc = bSel_Cla()          '成功フラグセット
@@ -324,7 +324,7 @@ Public Class SelectionForm
 
             ' There is one row per class. With bAll, an extra all-classes row goes last, so 5
             ' classes give 6 rows and choosing the extra row returns nSel 6.
-            .MaxRows = SheetHelpers.o1Max.nClaS     '最大行数セット
+            .MaxRows = SheetHelpers.o1Max.MaxClasses     '最大行数セット
             If (SheetHelpers.SelectionState.bAll = True) Then   '全選択有りなら
                 .MaxRows += 1                           '最大行数＋１
             End If
@@ -332,7 +332,7 @@ Public Class SelectionForm
             .Rows.SetAllRowsHeight(21)              '全行の高さを統一
             .ColumnHeaders(0).Caption = "クラス名"  'タイトル
 
-            For n1Add = 1 To SheetHelpers.o1Max.nClaS   'クラスの数だけ繰り返し
+            For n1Add = 1 To SheetHelpers.o1Max.MaxClasses   'クラスの数だけ繰り返し
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, n1Add - 1)   'セル座標セット
                 ' q1ClaA is read from index 1 and goes into row n1Add - 1.
                 .CellText = AppData.q1ClaA(n1Add)   'クラスセット
@@ -345,7 +345,7 @@ Public Class SelectionForm
             End If
 
             ' The caller's previous nSel (1-based) is preselected in column 1.
-            SheetHelper.MoveActive(SelectionSheet, 1, SheetHelpers.SelectionState.nSel)   '移動
+            SheetHelper.MoveActive(SelectionSheet, 1, SheetHelpers.SelectionState.Selected)   '移動
             .Focus()                                'フォーカスセット
 
         End With
@@ -482,22 +482,22 @@ Public Class SelectionForm
         With SelectionSheet
 
             .MaxColumns = 2             '最大列数セット
-            .MaxRows = SheetHelpers.o1Max.nGrpS     '最大行数セット
+            .MaxRows = SheetHelpers.o1Max.MaxGroups     '最大行数セット
             .Rows.SetAllRowsHeight(21)  '全行の高さを統一
             .ColumnHeaders(0).Caption = "クラス名"      'タイトル
             .ColumnHeaders(1).Caption = "グループ名"    'タイトル
 
-            For n1Add = 1 To SheetHelpers.o1Max.nGrpS   'グループの数だけ繰り返し
+            For n1Add = 1 To SheetHelpers.o1Max.MaxGroups   'グループの数だけ繰り返し
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, n1Add - 1)   'セル座標セット
                 ' nCla indexes q1ClaA, so each group row shows the name of its class.
-                .CellText = AppData.q1ClaA(SheetHelpers.Groups(n1Add).nCla)     'クラスセット
+                .CellText = AppData.q1ClaA(SheetHelpers.Groups(n1Add).ClassNumber)     'クラスセット
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(1, n1Add - 1)   'セル座標セット
-                .CellText = SheetHelpers.Groups(n1Add).qGrp                     'グループセット
+                .CellText = SheetHelpers.Groups(n1Add).GroupName                     'グループセット
             Next
 
             ' With one class or none, the class column is hidden and the group column takes the
             ' full 600 width.
-            Select Case SheetHelpers.o1Max.nClaS        'クラス数で場合分け
+            Select Case SheetHelpers.o1Max.MaxClasses        'クラス数で場合分け
                 Case Is > 1                                 '２以上の場合
                     .Columns(0).Width = 300                     'クラス列幅セット
                     .Columns(1).Width = 300                     'グループ列幅セット
@@ -507,7 +507,7 @@ Public Class SelectionForm
             End Select
 
             ' Column 2 is used because column 1 may be hidden.
-            SheetHelper.MoveActive(SelectionSheet, 2, SheetHelpers.SelectionState.nSel)    '移動
+            SheetHelper.MoveActive(SelectionSheet, 2, SheetHelpers.SelectionState.Selected)    '移動
             .Focus()                                    'フォーカスセット
 
         End With
@@ -534,13 +534,13 @@ Public Class SelectionForm
             ' rows 73 to 79 end at 覚書予備; with it they run to 86. An nMyn of 2 or more sets 87
             ' whatever bSchMag is, which adds the マイナンバー row. The returned nSel is this row
             ' number, so callers depend on the row order below.
-            If (SheetHelpers.Features.bSchMag = True) Then
+            If (SheetHelpers.Features.SearchMagnify = True) Then
                 .MaxRows = 73 + 13                  '最大行数セット(+13)
             Else
                 .MaxRows = 73 + 6                   '最大行数セット(+6)
             End If
 
-            If (SheetHelpers.Features.nMyn >= 2) Then   '２以上ならば
+            If (SheetHelpers.Features.MynumberKind >= 2) Then   '２以上ならば
                 .MaxRows = 73 + 14                  '最大行数セット(+14)
             End If
 
@@ -550,7 +550,7 @@ Public Class SelectionForm
 
             For n1Hed = 1 To 72                     '全項目分繰り返し
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, n1Hed - 1)   'セル座標セット
-                .CellText = SheetHelpers.HeaderState.qHedA(n1Hed)  '項目セット
+                .CellText = SheetHelpers.HeaderState.HeaderNames(n1Hed)  '項目セット
             Next
 
             ' MaxRows never goes above 73 + 14, so every row here matches one of the cases.
@@ -572,26 +572,26 @@ Public Class SelectionForm
                     Case 73 + 6                     '覚書予備
                         q1Sch = "覚書予備"
                     Case 73 + 7                     '２（履歴）日付
-                        q1Sch = "履歴日付（" + SheetHelpers.HeaderState.qAahHedA(2) + "）一括"
+                        q1Sch = "履歴日付（" + SheetHelpers.HeaderState.AahHeaderNames(2) + "）一括"
                     Case 73 + 8                     '２（履歴）文字１
-                        q1Sch = "履歴文字１（" + SheetHelpers.HeaderState.qAahHedA(3) + "）一括"
+                        q1Sch = "履歴文字１（" + SheetHelpers.HeaderState.AahHeaderNames(3) + "）一括"
                     Case 73 + 9                     '２（履歴）文字２
-                        q1Sch = "履歴文字２（" + SheetHelpers.HeaderState.qAahHedA(4) + "）一括"
+                        q1Sch = "履歴文字２（" + SheetHelpers.HeaderState.AahHeaderNames(4) + "）一括"
                     Case 73 + 10                     '２（履歴）文字３
-                        q1Sch = "履歴文字３（" + SheetHelpers.HeaderState.qAahHedA(5) + "）一括"
+                        q1Sch = "履歴文字３（" + SheetHelpers.HeaderState.AahHeaderNames(5) + "）一括"
                     Case 73 + 11                     '２（履歴）文字４
-                        q1Sch = "履歴文字４（" + SheetHelpers.HeaderState.qAahHedA(6) + "）一括"
+                        q1Sch = "履歴文字４（" + SheetHelpers.HeaderState.AahHeaderNames(6) + "）一括"
                     Case 73 + 12                    '拡張文字
-                        q1Sch = "拡張文字（" + SheetHelpers.HeaderState.qXpdHedA(1) + "）一括"
+                        q1Sch = "拡張文字（" + SheetHelpers.HeaderState.ExportHeaderNames(1) + "）一括"
                     Case 73 + 13                    '拡張日付
-                        q1Sch = "拡張日付（" + SheetHelpers.HeaderState.qXpdHedA(2) + "）一括"
+                        q1Sch = "拡張日付（" + SheetHelpers.HeaderState.ExportHeaderNames(2) + "）一括"
                     Case 73 + 14                    'マイナンバー
                         q1Sch = "マイナンバー一括"
                 End Select
                 .CellText = q1Sch                  '条件検索項目セット
             Next
 
-            SheetHelper.MoveActive(SelectionSheet, 1, SheetHelpers.SelectionState.nSel)   '移動
+            SheetHelper.MoveActive(SelectionSheet, 1, SheetHelpers.SelectionState.Selected)   '移動
             .Focus()                                'フォーカスセット
 
         End With
@@ -613,10 +613,10 @@ Public Class SelectionForm
 
             ' The row count comes from nSelS, and rows 1 to nSelS of column 1 are filled from
             ' qClp.
-            .MaxRows = SheetHelpers.SelectionState.nSelS    '最大行数セット
+            .MaxRows = SheetHelpers.SelectionState.SelectionCount    '最大行数セット
             .Rows.SetAllRowsHeight(21)              '全行の高さを統一
             .ColumnHeaders(0).Caption = "郵便番号住所変換データ"    'タイトル
-            SheetHelper.aXta_SetClpFlx(SelectionSheet, 1, 1, 1, SheetHelpers.SelectionState.nSelS, SheetHelpers.SelectionState.qClp, 1, False) '郵便番号住所変換データセット
+            SheetHelper.aXta_SetClpFlx(SelectionSheet, 1, 1, 1, SheetHelpers.SelectionState.SelectionCount, SheetHelpers.SelectionState.ClipText, 1, False) '郵便番号住所変換データセット
             .Focus()                                'フォーカスセット
 
         End With

@@ -121,10 +121,10 @@ Public Class ServiceCodeForm
         ' データー入力タブレット　初期設定
         aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         CurrentSettings.nOprMod = 11
-        CurrentSettings.bCelEdt = True
+        CurrentSettings.CellEditEnabled = True
         CurrentSettings.bResizeCol = False
         CurrentSettings.nScrBar = 0
-        CurrentSettings.nBdrSty = 0
+        CurrentSettings.BorderStyleIndex = 0
         InitializeSheet(CustomerSheet)
         ' １列目タイトル
         Dim bFmt As Boolean = False

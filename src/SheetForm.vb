@@ -5,7 +5,7 @@ Public Class SheetForm
         ' The column layout is written back through qClpAahCW only if the grid ever received
         ' focus. A form closed without focus skips it.
         If b2Use Then
-            SheetHelper.aXta_ColFil(Grid, 2, DataLoader.LocalSettings.qClpAahCW)
+            SheetHelper.aXta_ColFil(Grid, 2, DataLoader.LocalSettings.ClipboardAahWidth)
         End If
     End Sub
 
@@ -16,7 +16,7 @@ Public Class SheetForm
         ' The grid stays hidden until all settings and headers are applied.
         Grid.Visible = False
         Call aAah_Prp()
-        SheetHelper.aXta_ColFil(Grid, 1, DataLoader.LocalSettings.qClpAahCW)
+        SheetHelper.aXta_ColFil(Grid, 1, DataLoader.LocalSettings.ClipboardAahWidth)
         SheetHelpers.FormatHeaders("aah")
         SheetHelpers.aZzc_KeyCelMve(2)
         Grid.Visible = True
@@ -96,14 +96,14 @@ Public Class SheetForm
         SheetHelper.CurrentSettings.nOprMod = 11    ' 更新モード(Update) ※黄土色
 
         '2008.05.05[モードを閲覧（View）にしても選択される]
-        SheetHelper.CurrentSettings.bCelEdt = False    ' 閲覧モード
+        SheetHelper.CurrentSettings.CellEditEnabled = False    ' 閲覧モード
         '2008.05.05[列幅はユーザー変更可]----------------------
         SheetHelper.CurrentSettings.bResizeCol = True     ' 列幅変更可
         '------------------------------------------------------
 
         SheetHelper.CurrentSettings.nScrBar = 2      ' ｽｸﾛｰﾙﾊﾞｰ設定
-        SheetHelper.CurrentSettings.nBdrSty = 2      ' セル枠線
-        SheetHelper.CurrentSettings.nCelBakClr = -1  ' ｾﾙ背景色(-1)※クリア-1
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2      ' セル枠線
+        SheetHelper.CurrentSettings.CellBackColorMode = -1  ' ｾﾙ背景色(-1)※クリア-1
 
         SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.nAahRowS   'システムの上限
 

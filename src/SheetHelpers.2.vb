@@ -489,8 +489,8 @@ Msg:
 
         oFrm = Nothing
 
-        If bFnd = True And DataLoader.LocalSettings.bBcfAab Then
-            DialogLauncher.MainWindow.aAaa_Aaa("aab")
+        If bFnd = True And DataLoader.LocalSettings.BcfAabEnabled Then
+            DialogLauncher.MainWindow.ResolveCategory("aab")
         End If
 
         If bFnd = False Then

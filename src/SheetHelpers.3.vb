@@ -20,7 +20,7 @@ Partial Friend Module SheetHelpers
         Dim qArg(0) As String
 
         'クリップ区分
-        AppUtilities.a_ClpAryRow(DataLoader.IniData.qClpCla, nFld, qArg)
+        AppUtilities.a_ClpAryRow(DataLoader.IniData.ClipboardClass, nFld, qArg)
         ' A field count of -1 means the row gave nothing, and the defaults stay as they are.
         ' Fields are read from qArg(1), and the loop stops at MaxClasses so AppData.q1ClaA is
         ' never indexed past its limit.
@@ -33,7 +33,7 @@ Partial Friend Module SheetHelpers
 
         'グループ種別
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.IniData.qClpGrpCla, nFld, qArg)
+        AppUtilities.a_ClpAryRow(DataLoader.IniData.ClipboardGroupClass, nFld, qArg)
         If nFld <> -1 Then
             For iGrp = 1 To nFld
                 If iGrp > o1Max.MaxGroups Then Exit For
@@ -51,7 +51,7 @@ Partial Friend Module SheetHelpers
 
         'グループ名
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.IniData.qClpGrpNme, nFld, qArg)
+        AppUtilities.a_ClpAryRow(DataLoader.IniData.ClipboardGroupName, nFld, qArg)
         If nFld <> -1 Then
             For iGrp = 1 To nFld
                 If iGrp > o1Max.MaxGroups Then Exit For
@@ -76,7 +76,7 @@ Partial Friend Module SheetHelpers
         ReDim HeaderState.AahCommaEnabled(9)                    'ＡＡＨカンマ編集
         ReDim HeaderState.ExportHeaderNames(5)                  '見出し文字列
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAas1, nFld, qArg) 'ＡＡＳ１行目
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAas1, nFld, qArg) 'ＡＡＳ１行目
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 36 Then Exit For
@@ -84,7 +84,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAas2, nFld, qArg) 'ＡＡＳ２行目
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAas2, nFld, qArg) 'ＡＡＳ２行目
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 36 Then Exit For
@@ -94,7 +94,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpHed1, nFld, qArg) '見出し文字列１行目
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardHed1, nFld, qArg) '見出し文字列１行目
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 36 Then Exit For
@@ -102,7 +102,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpHed2, nFld, qArg) '見出し文字列２行目
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardHed2, nFld, qArg) '見出し文字列２行目
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 36 Then Exit For
@@ -110,7 +110,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpIme, nFld, qArg) 'ＩＭＥモード
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardIme, nFld, qArg) 'ＩＭＥモード
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 36 Then Exit For
@@ -118,7 +118,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpNumKta, nFld, qArg) '数字編集欄小数点桁数
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardNumKta, nFld, qArg) '数字編集欄小数点桁数
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 12 Then Exit For
@@ -139,7 +139,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpNumCma, nFld, qArg) '数字編集欄カンマ編集
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardNumCma, nFld, qArg) '数字編集欄カンマ編集
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 12 Then Exit For
@@ -147,7 +147,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAahDsp, nFld, qArg)  'ＡＡＨ表示
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAahDsp, nFld, qArg)  'ＡＡＨ表示
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -155,7 +155,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAahHed, nFld, qArg)  'ＡＡＨ見出し文字列
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAahHed, nFld, qArg)  'ＡＡＨ見出し文字列
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -163,7 +163,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAahIme, nFld, qArg)  'ＡＡＨ見出しＩＭＥモード
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAahIme, nFld, qArg)  'ＡＡＨ見出しＩＭＥモード
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -171,7 +171,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAahKta, nFld, qArg)  'ＡＡＨ小数点桁数
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAahKta, nFld, qArg)  'ＡＡＨ小数点桁数
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -190,7 +190,7 @@ Partial Friend Module SheetHelpers
             Next
         End If
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpAahCma, nFld, qArg)  'ＡＡＨカンマ編集
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAahCma, nFld, qArg)  'ＡＡＨカンマ編集
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -199,7 +199,7 @@ Partial Friend Module SheetHelpers
         End If
         '添付用見出し文字列
         ReDim qArg(0)
-        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).qClpXpdHed, nFld, qArg)  '添付用見出し文字列
+        AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardXpdHed, nFld, qArg)  '添付用見出し文字列
         If nFld <> -1 Then
             For nX = 1 To nFld
                 If nX > 8 Then Exit For
@@ -207,30 +207,30 @@ Partial Friend Module SheetHelpers
             Next
         End If
         '添付用
-        HeaderState.ExportImeEnabled = DataLoader.Headers(nClaA).bXpdIme
-        HeaderState.ExportKeta = DataLoader.Headers(nClaA).nXpdKta
-        HeaderState.ExportCommaEnabled = DataLoader.Headers(nClaA).bXpdCma
+        HeaderState.ExportImeEnabled = DataLoader.Headers(nClaA).XpdImeEnabled
+        HeaderState.ExportKeta = DataLoader.Headers(nClaA).XpdKtaCount
+        HeaderState.ExportCommaEnabled = DataLoader.Headers(nClaA).XpdCmaEnabled
         '数字共通
         HeaderState.bNumZero = DataLoader.Headers(nClaA).bNumZero
-        HeaderState.SirCopy = DataLoader.Headers(nClaA).bSirCop
-        HeaderState.AahAasLinked = DataLoader.Headers(nClaA).bAahAas
+        HeaderState.SirCopy = DataLoader.Headers(nClaA).SirCopEnabled
+        HeaderState.AahAasLinked = DataLoader.Headers(nClaA).AahAasEnabled
         '数字編集欄
         HeaderState.nHedNot = DataLoader.Headers(nClaA).nHedNot
         HeaderState.nHedNotX = DataLoader.Headers(nClaA).nHedNotX
-        HeaderState.BarcodeColumn = DataLoader.Headers(nClaA).nHedBcd
-        HeaderState.BarcodeColumnExtra = DataLoader.Headers(nClaA).nHedBcdX
+        HeaderState.BarcodeColumn = DataLoader.Headers(nClaA).HedBcdCount
+        HeaderState.BarcodeColumnExtra = DataLoader.Headers(nClaA).HedBcdXCount
         HeaderState.nHedZip = DataLoader.Headers(nClaA).nHedZip
-        HeaderState.AddressColumn = DataLoader.Headers(nClaA).nHedAdr
-        HeaderState.SirColumn1 = DataLoader.Headers(nClaA).nHedSir1
-        HeaderState.SirColumn2 = DataLoader.Headers(nClaA).nHedSir2
-        HeaderState.SirColumn3 = DataLoader.Headers(nClaA).nHedSir3
-        HeaderState.CityColumn = DataLoader.Headers(nClaA).nHedCti
-        HeaderState.MailColumn = DataLoader.Headers(nClaA).nHedMal
-        HeaderState.MailColumnExtra = DataLoader.Headers(nClaA).nHedMalX
+        HeaderState.AddressColumn = DataLoader.Headers(nClaA).HedAdrCount
+        HeaderState.SirColumn1 = DataLoader.Headers(nClaA).HedSir1Count
+        HeaderState.SirColumn2 = DataLoader.Headers(nClaA).HedSir2Count
+        HeaderState.SirColumn3 = DataLoader.Headers(nClaA).HedSir3Count
+        HeaderState.CityColumn = DataLoader.Headers(nClaA).HedCtiCount
+        HeaderState.MailColumn = DataLoader.Headers(nClaA).HedMalCount
+        HeaderState.MailColumnExtra = DataLoader.Headers(nClaA).HedMalXCount
         HeaderState.nHedUrl = DataLoader.Headers(nClaA).nHedUrl
-        HeaderState.AddressColumn1 = DataLoader.Headers(nClaA).nHedAdr1
-        HeaderState.AddressColumn2 = DataLoader.Headers(nClaA).nHedAdr2
-        HeaderState.AddressColumn3 = DataLoader.Headers(nClaA).nHedAdr3
+        HeaderState.AddressColumn1 = DataLoader.Headers(nClaA).HedAdr1Count
+        HeaderState.AddressColumn2 = DataLoader.Headers(nClaA).HedAdr2Count
+        HeaderState.AddressColumn3 = DataLoader.Headers(nClaA).HedAdr3Count
         '数字連動欄
         HeaderState.nHedAge = DataLoader.Headers(nClaA).nHedAge
         HeaderState.nHedYearS = DataLoader.Headers(nClaA).nHedYearS
@@ -275,7 +275,7 @@ Partial Friend Module SheetHelpers
         If DialogState.Entered = False Then Exit Sub            '処理をキャンセル
         aZzc_Msg(True, "ファイル処理中です・・・")                          'メッセージ表示
         ' Any setting other than 2 to 5 uses a tab as the field delimiter.
-        Select Case DataLoader.LocalSettings.nCboMrkFld
+        Select Case DataLoader.LocalSettings.MarkFieldComboIndex
             Case 2
                 qMrkFld = ","                               'カンマ
             Case 3
@@ -288,7 +288,7 @@ Partial Friend Module SheetHelpers
             Case Else
                 qMrkFld = Chr(9)                            'タブ文字
         End Select
-        Select Case DataLoader.LocalSettings.nCboMrkDat
+        Select Case DataLoader.LocalSettings.MarkDataComboIndex
             Case 2
                 qMrkDat = """"                              'ダブルクォーテーション
             Case 3

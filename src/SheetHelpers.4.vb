@@ -96,7 +96,7 @@ Partial Module SheetHelpers
                 End With
                 With oXta.Columns(nCol + nIdx - 1)
                     .Editor = cEdi
-                    .Font = New System.Drawing.Font("MS UI Gothic", SheetHelper.CurrentSettings.sCelFntSiz + 1, System.Drawing.FontStyle.Regular)
+                    .Font = New System.Drawing.Font("MS UI Gothic", SheetHelper.CurrentSettings.CellFontSize + 1, System.Drawing.FontStyle.Regular)
                 End With
             Next
         Catch ex As Exception
@@ -306,15 +306,15 @@ Partial Module SheetHelpers
     End Sub
 
     Public Sub ResetPrintState()
-        PrintPreviewHelper.Settings.bExe = False
-        PrintPreviewHelper.Settings.bScf = False
-        PrintPreviewHelper.Settings.nKndFlw = 0
+        PrintPreviewHelper.Settings.IsStandalone = False
+        PrintPreviewHelper.Settings.UseScannedData = False
+        PrintPreviewHelper.Settings.FlowKind = 0
         PrintPreviewHelper.Settings.nKndOut = 0
-        PrintPreviewHelper.Settings.nStt = 0
+        PrintPreviewHelper.Settings.StartRow = 0
         PrintPreviewHelper.Settings.nEnd = 99999
-        PrintPreviewHelper.Settings.nCpyS = 1
+        PrintPreviewHelper.Settings.CopySheets = 1
         PrintPreviewHelper.Settings.nPos = 1
-        PrintPreviewHelper.Settings.qClp = ""
+        PrintPreviewHelper.Settings.ClipboardText = ""
 
     End Sub
 
@@ -394,7 +394,7 @@ Partial Module SheetHelpers
 
         ' Header numbers map to q1AasA columns with an offset of 2, the same offset used for the
         ' mail and name columns.
-        nCol = DataLoader.LocalSettings.nIpfHed + 2
+        nCol = DataLoader.LocalSettings.IpfHedIndex + 2
         nRow = nRowS
 
 ' The active row is checked last. The scan starts one row below it, wraps from MaxRows to row 1
@@ -406,7 +406,7 @@ Loop1:
             nRow = 1
         End If
 
-        If AppUtilities.n_Instr(AppData.q1AasA(nCol, nRow), InputFormState.Term1, DataLoader.LocalSettings.bIpfFzy, 1) > 0 Then
+        If AppUtilities.n_Instr(AppData.q1AasA(nCol, nRow), InputFormState.Term1, DataLoader.LocalSettings.IpfFuzzy, 1) > 0 Then
 
             With oAas1
                 SheetHelper.MoveActive(.GridSheet, nCol, nRow)
@@ -424,9 +424,9 @@ Loop1:
 Proc_E:
         oAas1 = Nothing
 
-        If bFnd = True And DataLoader.LocalSettings.bIpfAab = True Then
+        If bFnd = True And DataLoader.LocalSettings.IpfAabEnabled = True Then
             '一覧
-            DialogLauncher.MainWindow.aAaa_Aaa("aab")
+            DialogLauncher.MainWindow.ResolveCategory("aab")
         End If
         If bFnd = False Then
             '確認メッセージ

@@ -214,7 +214,7 @@ L_Exit:
         '固定ローカル変数定義
         ConfirmSaveChanges = False
 
-        DialogLauncher.MainWindow.XpnLft1.Focus()
+        DialogLauncher.MainWindow.LeftExpander.Focus()
 
         '変更あり
         If b1Chg = True Then
@@ -254,7 +254,7 @@ L_Exit:
         '備考：
         GetBackColor = False
 
-        Select Case DataLoader.LocalSettings.nCboConBak
+        Select Case DataLoader.LocalSettings.ConsoleBackupComboIndex
             Case 2
                 oRetClr = o1ClrBak1
             Case 3

@@ -326,7 +326,7 @@ EndSection:
 
         Call aZzc_Msg(True, "しばらくお待ちください…")
 
-        MainWindow.LblGrp1.Text = Groups(o1App.nGrpNow).GroupName
+        MainWindow.GroupLabel.Text = Groups(o1App.nGrpNow).GroupName
 
         ' The group password is asked before any rows are loaded, so a wrong or missing password
         ' never shows the grid.
@@ -427,7 +427,7 @@ EndSection:
             ' When the replacement list cannot be loaded, the screen falls back to the "aas" list
             ' unless it is already showing it.
             If AppData.q1AaaKnd <> "aas" Then
-                Call MainWindow.aAaa_Aaa("aas")
+                Call MainWindow.ResolveCategory("aas")
 
                 q0Msg = "ファイルエラーのため処理できません。" & vbCrLf & vbCrLf & _
                         "安全のために「一覧選択」画面に移ります。" & vbCrLf & vbCrLf & _

@@ -164,7 +164,7 @@ Partial Module SheetHelpers
         Try
             ' Grid rows are 0-based and q1AasA rows 1-based, hence + 1. Any exception here returns
             ' "".
-            GetCurrentId = AppData.q1AasA(86, DialogLauncher.SplashWindow.XtaAas1.ActivePosition.Row + 1)
+            GetCurrentId = AppData.q1AasA(86, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1)
         Catch ex As Exception
 
         End Try
@@ -324,7 +324,7 @@ ExportRetry:
 
             Try
                 ' False overwrites the file, and each retry rewrites the full text.
-                Using writer As New System.IO.StreamWriter(DataLoader.LocalSettings.qFilDio, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                Using writer As New System.IO.StreamWriter(DataLoader.LocalSettings.FileDio, False, System.Text.Encoding.GetEncoding("shift_jis"))
                     writer.Write(qRowBak)
                 End Using
 
@@ -366,7 +366,7 @@ FncExit:
         '　インポートしますか？
         '------------------------------------------------------------------------------------
 
-        q0Msg = "「" & DataLoader.LocalSettings.qFilDio & "」ファイルより、履歴データをインポートします。" & vbNewLine & vbNewLine & "よろしいですか？"
+        q0Msg = "「" & DataLoader.LocalSettings.FileDio & "」ファイルより、履歴データをインポートします。" & vbNewLine & vbNewLine & "よろしいですか？"
         q0Ttl = "■ インポート ■"
 
         ' Only answer 1 continues. Any other answer leaves without touching the sheet.
@@ -379,7 +379,7 @@ FncExit:
         '------------------------------------------------------------------------------------
 ReadFile:
         Try
-            Using reader As New System.IO.StreamReader(DataLoader.LocalSettings.qFilDio, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using reader As New System.IO.StreamReader(DataLoader.LocalSettings.FileDio, System.Text.Encoding.GetEncoding("shift_jis"))
                 qRowBak = reader.ReadToEnd()
             End Using
         Catch ex As Exception
@@ -700,7 +700,7 @@ ExitFnc:
 ExportRetry:
 
         Try
-            Using writer As New System.IO.StreamWriter(DataLoader.LocalSettings.qFilDio, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using writer As New System.IO.StreamWriter(DataLoader.LocalSettings.FileDio, False, System.Text.Encoding.GetEncoding("shift_jis"))
                 writer.Write(qRowBak)
             End Using
 

@@ -371,7 +371,7 @@ Partial Module SheetHelpers
         Dim qFldA() As String = New String() {""}
         Dim qSplR() As String = New String() {""}
 
-        AppUtilities.a_ClpAryRow(DataLoader.LocalSettings.qClpImpCbo, nFldS, qFldA)
+        AppUtilities.a_ClpAryRow(DataLoader.LocalSettings.ClipboardImportCombo, nFldS, qFldA)
         ReDim nFldCch(nFldS + 1)
 
         For nRow = 1 To nFldS
@@ -379,7 +379,7 @@ Partial Module SheetHelpers
         Next
 
         'メッセージ表示
-        AppUtilities.q0Msg = "「" & DataLoader.LocalSettings.qFilDio & "」ファイルより、顧客データをインポートします。" & vbCrLf & vbCrLf & _
+        AppUtilities.q0Msg = "「" & DataLoader.LocalSettings.FileDio & "」ファイルより、顧客データをインポートします。" & vbCrLf & vbCrLf & _
              "よろしいですか？"
         AppUtilities.q0Ttl = "■ インポート ■"
         ' Any answer other than 1 goes to ErrTxt with bErr False, which only clears the wait
@@ -393,7 +393,7 @@ RtrTxt:
         ' A failed read asks whether to retry, and a retry reads the whole file again from the
         ' start. Declining leaves with bErr still False, so no import error message follows.
         Try
-            Using o1Rdr As New StreamReader(DataLoader.LocalSettings.qFilDio, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using o1Rdr As New StreamReader(DataLoader.LocalSettings.FileDio, System.Text.Encoding.GetEncoding("shift_jis"))
                 qFileTxt = o1Rdr.ReadToEnd()
             End Using
         Catch ex As Exception
@@ -513,19 +513,19 @@ ErrTxt:
         If o1Max.MaxClasses > 1 Then                                'クラス数が２以上なら
             ResetSelectionState()                                       'グループ選択の初期処理
             SelectionState.Kind = "cla"                                'クラス選択フラグ
-            SelectionState.Selected = DataLoader.MasterData.nCla                       '現在のクラスナンバー（内部管理用）
+            SelectionState.Selected = DataLoader.MasterData.MasterClass                       '現在のクラスナンバー（内部管理用）
             ' Only the call-up sets bAll here. A returned value of o1Max.MaxClasses + 1 is stored
             ' as nCla -1, meaning all classes.
             SelectionState.bAll = True
             DialogLauncher.RunCommand("sel1", "")                               'セレクト画面へ
             If SelectionState.Entered = False Then : GoTo ExitSub__ : End If
             If SelectionState.Selected = o1Max.MaxClasses + 1 Then
-                DataLoader.MasterData.nCla = -1                   'マスタ呼出時クラス　全クラスは-1
-            Else : DataLoader.MasterData.nCla = SelectionState.Selected            'マスタ呼出クラスナンバー
+                DataLoader.MasterData.MasterClass = -1                   'マスタ呼出時クラス　全クラスは-1
+            Else : DataLoader.MasterData.MasterClass = SelectionState.Selected            'マスタ呼出クラスナンバー
             End If
         End If
         ' This also asks when nCla is already -1 from an earlier call and no selection was shown.
-        If DataLoader.MasterData.nCla = -1 Then                          '●全クラス選択
+        If DataLoader.MasterData.MasterClass = -1 Then                          '●全クラス選択
             AppUtilities.q0Msg = "＜全クラス＞選択は、長時間要する場合があります。" & vbCrLf & vbCrLf & _
                 "全クラス選択で、よろしいですか？"
             AppUtilities.q0Ttl = "■ 全クラス選択 ■"
@@ -540,7 +540,7 @@ ErrTxt:
         Else
             '■入力ウインドウへ
             If DataLoader.MasterData.nRowS = 0 Then                    'タイトルのみで件数0の場合
-                AppUtilities.q0Msg = "マスタ呼出する " & DataLoader.MasterData.qHed & " のデータがありません。"
+                AppUtilities.q0Msg = "マスタ呼出する " & DataLoader.MasterData.MasterHeader & " のデータがありません。"
                 AppUtilities.q0Ttl = "■ マスタ呼出 ■"
                 AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)
             Else : DialogLauncher.RunCommand("mas1", "")                              '■入力
@@ -558,11 +558,11 @@ ExitSub__:
         If o1Max.MaxClasses > 1 Then                               'クラス数が２以上なら
             ResetSelectionState()                                       'グループ選択の初期処理
             SelectionState.Kind = "cla"                                'クラス選択フラグ
-            SelectionState.Selected = DataLoader.MasterData.nCla                       '現在のクラスナンバー（内部管理用）
+            SelectionState.Selected = DataLoader.MasterData.MasterClass                       '現在のクラスナンバー（内部管理用）
             DialogLauncher.RunCommand("sel1", "")                                  'セレクト画面へ
             If SelectionState.Entered = False Then : GoTo ExitSub__ : End If
             ' Unlike the call-up, the selection is stored as is, with no all-classes value.
-            DataLoader.MasterData.nCla = SelectionState.Selected
+            DataLoader.MasterData.MasterClass = SelectionState.Selected
         End If
 
         aZzc_Msg(True, "しばらくお待ちください…")                '念のため処理時間がかかる場合に構える
@@ -591,10 +591,10 @@ ExitSub__:
         If o1Max.MaxClasses > 1 Then                               'クラス数が２以上なら
             ResetSelectionState()                                       'グループ選択の初期処理
             SelectionState.Kind = "cla"                                'クラス選択フラグ
-            SelectionState.Selected = DataLoader.MasterData.nCla                       '現在のクラスナンバー（内部管理用）
+            SelectionState.Selected = DataLoader.MasterData.MasterClass                       '現在のクラスナンバー（内部管理用）
             DialogLauncher.RunCommand("sel1", "")                               'セレクト画面へ
             If SelectionState.Entered = False Then : GoTo ExitSub__ : End If
-            DataLoader.MasterData.nCla = SelectionState.Selected
+            DataLoader.MasterData.MasterClass = SelectionState.Selected
         End If
 
         aZzc_Msg(True, "しばらくお待ちください…")
@@ -618,7 +618,7 @@ ExitSub__:
         With oStrBld
             ' The new line goes in front of the old text. With nCla 2 and qReg "ABC", qClpAll
             ' becomes "2", tab, "ABC", CRLF, then the previous qClpAll.
-            .Append(DataLoader.MasterData.nCla.ToString & vbTab & qReg & vbCrLf)
+            .Append(DataLoader.MasterData.MasterClass.ToString & vbTab & qReg & vbCrLf)
             .Append(DataLoader.MasterData.qClpAll)
             DataLoader.MasterData.qClpAll = .ToString
         End With
@@ -630,7 +630,7 @@ ExitSub__:
         If nDBRet = False Then : GoTo ExitSub__ : End If
 
         'ダイアログ終化
-        If DataLoader.LocalSettings.bChkDiaFin = True Then
+        If DataLoader.LocalSettings.DiaFinishChecked = True Then
             AppUtilities.q0Msg = "マスタ登録いたしました。"
             AppUtilities.q0Ttl = "■ マスタ登録 ■"
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 10, True)
@@ -694,7 +694,7 @@ ExitSub__:
                     .Grid.CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(nCg - 1, nRow - 1)  '現在のセルの値
                     qVal = .Grid.CellText
                     ' Only Term1 is looked for, and a match is a result above 0 from position 1.
-                    If AppUtilities.n_Instr(qVal, FindState.Term1, DataLoader.LocalSettings.bFndFzy, 1) > 0 Then
+                    If AppUtilities.n_Instr(qVal, FindState.Term1, DataLoader.LocalSettings.FindFuzzy, 1) > 0 Then
                         SheetHelper.MoveActive(.Grid, nCg, nRow)                          '●移動処理
                         bFnd = True
                         Exit Do
@@ -746,7 +746,7 @@ ExitSub__:
                     ' q1AasA columns 3 to 85 are tested, not the sheet cells, for rows up to the
                     ' sheet's MaxRows. On a match the cursor keeps its current column and only
                     ' changes row, whichever field matched.
-                    If AppUtilities.n_Instr(AppData.q1AasA(nCg, nRow), FindState.Term1, DataLoader.LocalSettings.bFndFzy, 1) > 0 Then               'シートを先にしては検索不可
+                    If AppUtilities.n_Instr(AppData.q1AasA(nCg, nRow), FindState.Term1, DataLoader.LocalSettings.FindFuzzy, 1) > 0 Then               'シートを先にしては検索不可
                         '<検索一致行へ移動>
                         SheetHelper.MoveActive(.GridSheet, nColNow, nRow)                          '●移動処理
                         bFnd = True

@@ -229,7 +229,7 @@ Partial Module SheetHelpers
             Exit Sub
         End If
 
-        Select Case DataLoader.LocalSettings.nCboAabMal
+        Select Case DataLoader.LocalSettings.AabMailComboIndex
             Case 2
                 ' ReDim without Preserve discards earlier entries and creates indices 0 to 2. Only
                 ' index 1 is filled, and the mailer reads that entry.
@@ -364,7 +364,7 @@ Partial Module SheetHelpers
                         n1Gyo = .ActivePosition.Row + 1 '1Jig
                         ' A confirmation is asked for only when the ChkDlh1 check box is on.
                         ' Otherwise the row is removed at once.
-                        If DialogLauncher.MainWindow.ChkDlh1.Checked = True Then
+                        If DialogLauncher.MainWindow.DeleteHeaderCheckBox.Checked = True Then
                             AppUtilities.q0Msg = "現在の履歴行（" & n1Gyo.ToString & "行目）を削除します。" & vbCrLf & vbCrLf &
                                     "行削除を実行してよろしいですか？"
                             AppUtilities.q0Ttl = "■ 履歴行削除 ■"
@@ -460,7 +460,7 @@ Partial Module SheetHelpers
                     '行切り取り（削除）
                     With DialogLauncher.HelpWindow.Grid
                         n1Gyo = .ActivePosition.Row + 1 '1Jig
-                        If DialogLauncher.MainWindow.ChkDlh1.Checked = True Then
+                        If DialogLauncher.MainWindow.DeleteHeaderCheckBox.Checked = True Then
                             AppUtilities.q0Msg = "現在の履歴行（" & n1Gyo.ToString & "行目）を切り取り、行クリップボードにコピーします。" & vbCrLf & vbCrLf &
                                     "履歴行を切り取ってよろしいですか？"
                             AppUtilities.q0Ttl = "■ 履歴行切り取り ■"
@@ -648,7 +648,7 @@ Partial Module SheetHelpers
         Dim q1Rsl1 As String = ""
         Dim q1Rsl2 As String = ""
 
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
             .Redraw = False
 
             n1Rows = .MaxRows

@@ -11,14 +11,14 @@ Public Class SheetPrintForm
         ' Any code other than prf, iti or jho fills no sheet.
         Select Case AppUtilities.LinkText
             Case "prf"
-                Call SheetHelper.aXta_SetClpFlx(XtaPrf1, 1, 1, XtaPrf1.MaxColumns, XtaPrf1.MaxRows, PrintPreviewHelper.Settings.qClp, 1, False)
-                Call SheetHelper.aXta_PrfSet(XtaPrf1, PrintPreviewHelper.Settings.qClp)
+                Call SheetHelper.aXta_SetClpFlx(XtaPrf1, 1, 1, XtaPrf1.MaxColumns, XtaPrf1.MaxRows, PrintPreviewHelper.Settings.ClipboardText, 1, False)
+                Call SheetHelper.aXta_PrfSet(XtaPrf1, PrintPreviewHelper.Settings.ClipboardText)
             Case "iti"
-                Call SheetHelper.aXta_SetClpFlx(XtaIti1, 1, 1, XtaIti1.MaxColumns, XtaIti1.MaxRows, PrintPreviewHelper.Settings.qClp, 1, False)
-                Call SheetHelper.aXta_PrfSet(XtaIti1, PrintPreviewHelper.Settings.qClp)
+                Call SheetHelper.aXta_SetClpFlx(XtaIti1, 1, 1, XtaIti1.MaxColumns, XtaIti1.MaxRows, PrintPreviewHelper.Settings.ClipboardText, 1, False)
+                Call SheetHelper.aXta_PrfSet(XtaIti1, PrintPreviewHelper.Settings.ClipboardText)
             Case "jho"
-                Call SheetHelper.aXta_SetClpFlx(XtaJho1, 1, 1, XtaJho1.MaxColumns, XtaJho1.MaxRows, PrintPreviewHelper.Settings.qClp, 1, False)
-                Call SheetHelper.aXta_PrfSet(XtaJho1, PrintPreviewHelper.Settings.qClp)
+                Call SheetHelper.aXta_SetClpFlx(XtaJho1, 1, 1, XtaJho1.MaxColumns, XtaJho1.MaxRows, PrintPreviewHelper.Settings.ClipboardText, 1, False)
+                Call SheetHelper.aXta_PrfSet(XtaJho1, PrintPreviewHelper.Settings.ClipboardText)
         End Select
 
     End Sub

@@ -146,61 +146,61 @@ Public Class ShippingPrintForm
     ''' </summary>
     Private Sub aPra_Nxt(ByVal nKndFlw As Integer)
         ' 出力種類表の行より印刷種類を設定する。
-        SheetHelpers.o1App.nPrnKnd = CInt(KindSheet.ActivePosition.Row + 1)
+        SheetHelpers.o1App.PrintKind = CInt(KindSheet.ActivePosition.Row + 1)
         PrintPreviewHelper.Settings.IsStandalone = True
         PrintPreviewHelper.Settings.FlowKind = nKndFlw
         ' Kinds 21 and 22 get their own output mode and clipboard text. Every other kind uses
         ' output mode 1. Any kind outside 2 to 20 falls back to qClp01.
-        Select Case SheetHelpers.o1App.nPrnKnd
+        Select Case SheetHelpers.o1App.PrintKind
             Case 21
                 PrintPreviewHelper.Settings.nKndOut = 2
-                PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClpIti
+                PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardItiName
             Case 22
                 PrintPreviewHelper.Settings.nKndOut = 3
-                PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClpJho
+                PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardJhoName
             Case Else
                 PrintPreviewHelper.Settings.nKndOut = 1
-                Select Case SheetHelpers.o1App.nPrnKnd
+                Select Case SheetHelpers.o1App.PrintKind
                     Case 2
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp02
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName02
                     Case 3
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp03
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName03
                     Case 4
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp04
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName04
                     Case 5
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp05
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName05
                     Case 6
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp06
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName06
                     Case 7
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp07
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName07
                     Case 8
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp08
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName08
                     Case 9
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp09
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName09
                     Case 10
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp10
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName10
                     Case 11
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp11
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName11
                     Case 12
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp12
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName12
                     Case 13
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp13
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName13
                     Case 14
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp14
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName14
                     Case 15
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp15
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName15
                     Case 16
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp16
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName16
                     Case 17
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp17
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName17
                     Case 18
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp18
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName18
                     Case 19
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp19
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName19
                     Case 20
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp20
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName20
                     Case Else
-                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.qClp01
+                        PrintPreviewHelper.Settings.ClipboardText = DataLoader.NameValues.ClipboardName01
                 End Select
         End Select
 
@@ -234,10 +234,10 @@ Public Class ShippingPrintForm
         ' 出力種類
         Call SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         SheetHelper.CurrentSettings.nOprMod = 21
-        SheetHelper.CurrentSettings.bCelEdt = False
+        SheetHelper.CurrentSettings.CellEditEnabled = False
         SheetHelper.CurrentSettings.bResizeCol = False
         SheetHelper.CurrentSettings.nScrBar = 0
-        SheetHelper.CurrentSettings.nBdrSty = 0
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0
         SheetHelper.CurrentSettings.nRowHei = 25
         Call SheetHelper.InitializeSheet(KindSheet)
         Call SheetHelper.aXta_RowClr(KindSheet, o1ClrSel1, o1ClrSel2)
@@ -246,7 +246,7 @@ Public Class ShippingPrintForm
             Call SheetHelper.ClearColors(KindSheet, 1, .MaxRows - 1, Color.Black, Color.PaleGoldenrod, False)
             Call SheetHelper.ClearColors(KindSheet, 1, .MaxRows, Color.Black, Color.PeachPuff, False)
 
-            If SheetHelpers.o1Max.nPrfS <= 8 Then
+            If SheetHelpers.o1Max.MaxPrefectures <= 8 Then
                 .Width = .Width - 18
             End If
         End With
@@ -258,10 +258,10 @@ Public Class ShippingPrintForm
         ' 印刷範囲
         Call SheetHelper.aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         SheetHelper.CurrentSettings.nOprMod = 11
-        SheetHelper.CurrentSettings.bCelEdt = True
+        SheetHelper.CurrentSettings.CellEditEnabled = True
         SheetHelper.CurrentSettings.bResizeCol = False
         SheetHelper.CurrentSettings.nScrBar = 0
-        SheetHelper.CurrentSettings.nBdrSty = 0
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0
         SheetHelper.CurrentSettings.nRowHei = 23
         Call SheetHelper.InitializeSheet(XtaNum1)
         ' These are provisional limits: 0 to 99999 for start and end, 1 to 999 for copies and
@@ -278,7 +278,7 @@ Public Class ShippingPrintForm
             Case "prinodex"
                 ' Label printing is offered only for "prinodex", and only while the search holds no
                 ' SQL text.
-                If SheetHelpers.SearchState.qSql = "" Then ShippingGroup.Visible = True
+                If SheetHelpers.SearchState.Sql = "" Then ShippingGroup.Visible = True
         End Select
     End Sub
     Private Sub aPra_SetCon()
@@ -289,12 +289,12 @@ Public Class ShippingPrintForm
         Dim nSttRow, nEndRow, nCntRow, nAasRow As Integer
         nSttRow = 0 : nEndRow = 0 : nCntRow = 0 : nAasRow = 0
         strPrnKnd = ""
-        Dim qRsl As String = SheetHelpers.Screens(2).qRsl
+        Dim qRsl As String = SheetHelpers.Screens(2).Result
 
         ' With scanned data, the range covers only the q1AasA rows whose first column equals the
         ' current qRsl. Otherwise it runs from the active row of XtaAas1 to its last row. Example:
         ' active row index 4 with 250 rows gives a range of 5 to 250.
-        With DialogLauncher.SplashWindow.XtaAas1
+        With DialogLauncher.SplashWindow.GridSheet
             If PrintPreviewHelper.Settings.UseScannedData Then
                 For nAasRow = 1 To .MaxRows
                     If q1AasA(1, nAasRow) = qRsl Then
@@ -310,33 +310,33 @@ Public Class ShippingPrintForm
         End With
 
         ' 出力種類をセットする。
-        Call SheetHelper.MoveActive(KindSheet, 1, SheetHelpers.o1App.nPrnKnd)
+        Call SheetHelper.MoveActive(KindSheet, 1, SheetHelpers.o1App.PrintKind)
 
         With KindSheet
             ' Only 20 names are written. Kinds 21 and 22, which aPra_Nxt handles, get no text
             ' here. Position takes column 0 and a zero-based row.
             For nAasRow = 1 To 20
                 Select Case nAasRow
-                    Case 1 : strPrnKnd = DataLoader.NameValues.qNme01
-                    Case 2 : strPrnKnd = DataLoader.NameValues.qNme02
-                    Case 3 : strPrnKnd = DataLoader.NameValues.qNme03
-                    Case 4 : strPrnKnd = DataLoader.NameValues.qNme04
-                    Case 5 : strPrnKnd = DataLoader.NameValues.qNme05
-                    Case 6 : strPrnKnd = DataLoader.NameValues.qNme06
-                    Case 7 : strPrnKnd = DataLoader.NameValues.qNme07
-                    Case 8 : strPrnKnd = DataLoader.NameValues.qNme08
-                    Case 9 : strPrnKnd = DataLoader.NameValues.qNme09
-                    Case 10 : strPrnKnd = DataLoader.NameValues.qNme10
-                    Case 11 : strPrnKnd = DataLoader.NameValues.qNme11
-                    Case 12 : strPrnKnd = DataLoader.NameValues.qNme12
-                    Case 13 : strPrnKnd = DataLoader.NameValues.qNme13
-                    Case 14 : strPrnKnd = DataLoader.NameValues.qNme14
-                    Case 15 : strPrnKnd = DataLoader.NameValues.qNme15
-                    Case 16 : strPrnKnd = DataLoader.NameValues.qNme16
-                    Case 17 : strPrnKnd = DataLoader.NameValues.qNme17
-                    Case 18 : strPrnKnd = DataLoader.NameValues.qNme18
-                    Case 19 : strPrnKnd = DataLoader.NameValues.qNme19
-                    Case 20 : strPrnKnd = DataLoader.NameValues.qNme20
+                    Case 1 : strPrnKnd = DataLoader.NameValues.Name01
+                    Case 2 : strPrnKnd = DataLoader.NameValues.Name02
+                    Case 3 : strPrnKnd = DataLoader.NameValues.Name03
+                    Case 4 : strPrnKnd = DataLoader.NameValues.Name04
+                    Case 5 : strPrnKnd = DataLoader.NameValues.Name05
+                    Case 6 : strPrnKnd = DataLoader.NameValues.Name06
+                    Case 7 : strPrnKnd = DataLoader.NameValues.Name07
+                    Case 8 : strPrnKnd = DataLoader.NameValues.Name08
+                    Case 9 : strPrnKnd = DataLoader.NameValues.Name09
+                    Case 10 : strPrnKnd = DataLoader.NameValues.Name10
+                    Case 11 : strPrnKnd = DataLoader.NameValues.Name11
+                    Case 12 : strPrnKnd = DataLoader.NameValues.Name12
+                    Case 13 : strPrnKnd = DataLoader.NameValues.Name13
+                    Case 14 : strPrnKnd = DataLoader.NameValues.Name14
+                    Case 15 : strPrnKnd = DataLoader.NameValues.Name15
+                    Case 16 : strPrnKnd = DataLoader.NameValues.Name16
+                    Case 17 : strPrnKnd = DataLoader.NameValues.Name17
+                    Case 18 : strPrnKnd = DataLoader.NameValues.Name18
+                    Case 19 : strPrnKnd = DataLoader.NameValues.Name19
+                    Case 20 : strPrnKnd = DataLoader.NameValues.Name20
                 End Select
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, nAasRow - 1)
                 .CellText = strPrnKnd

@@ -88,7 +88,7 @@ Public Class SortForm
         ' is subtracted. An order of 2 becomes sort-order value 0; any other value becomes 1.
         Dim srtItm As New GrapeCity.Win.ElTabelleSheet.SortItem(LocalSettings.AahFieldIndex - 1, False, CType(nSort, GrapeCity.Win.ElTabelleSheet.SortOrder))
         srtCriteria(0) = srtItm
-        HelpWindow.XtaAah1.Sort(srtCriteria)
+        HelpWindow.Grid.Sort(srtCriteria)
         aZzc_AahSum()
         b1Chg = True
     End Sub
@@ -121,10 +121,10 @@ Public Class SortForm
         aXta_IniStr(o1XtaClrA(1), o1XtaClrA(2), o1XtaClrA(3))
         With CurrentSettings
             .nOprMod = 11
-            .bCelEdt = False
+            .CellEditEnabled = False
             .bResizeCol = False
             .nScrBar = 0
-            .nBdrSty = 0
+            .BorderStyleIndex = 0
         End With
         InitializeSheet(DataSheet)
 
@@ -366,7 +366,7 @@ Public Class SortForm
         Dim nColMax As Integer = 0
         Dim nColIdx As Integer = 0
 
-        With HelpWindow.XtaAah1
+        With HelpWindow.Grid
             ' Sized from MaxColumns so that every possible entry fits. Only columns 1–8 are ever
             ' offered.
             nColMax = .MaxColumns + 1 + 1
@@ -399,7 +399,7 @@ Public Class SortForm
         Dim nColMax As Integer = 0
         Dim nColIdx As Integer = 0
 
-        With SplashWindow.XtaAas1
+        With SplashWindow.GridSheet
             nColMax = 1 + 1 + .MaxColumns + 1
             ReDim nRetColA(nColMax)
             ReDim qRetHedA(nColMax)

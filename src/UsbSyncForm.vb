@@ -342,7 +342,7 @@ Public Class UsbSyncForm
         '該当のグループインデックスをセット
         nGrp = 0
         ' Rows outside 1..nGrpS map to group 0, whose index is "000".
-        If nRow >= 1 AndAlso nRow <= SheetHelpers.o1Max.nGrpS Then nGrp = nRow      'グループ番号がただしいか確認
+        If nRow >= 1 AndAlso nRow <= SheetHelpers.o1Max.MaxGroups Then nGrp = nRow      'グループ番号がただしいか確認
         ' Left-pads to three digits: 7 → "0007" → "007", 12 → "00012" → "012".
         sInx = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)          'グループコード
         '
@@ -360,7 +360,7 @@ Public Class UsbSyncForm
 
                 'ＤＢをコピーする
                 sFrm = AppData.q1FilA(nGrp)      'コピー元
-                sTo = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"      'コピー先
+                sTo = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"      'コピー先
 
                 'コピー元の日付を取得する
                 sCpy = SheetHelper.qXta_Get(GroupSheet, 3, nRow, 1, False)
@@ -382,7 +382,7 @@ Public Class UsbSyncForm
                 If SheetHelper.qXta_Get(GroupSheet, 4, nRow, 1, False) = "●" Then        '「顧客番」が新しい
                     'ＤＢをコピーする
                     sFrm = AppData.q1FilA(nGrp)
-                    sTo = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"      'コピー先
+                    sTo = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"      'コピー先
 
                     'コピー元の日付を取得する
                     sCpy = SheetHelper.qXta_Get(GroupSheet, 3, nRow, 1, False)
@@ -392,7 +392,7 @@ Public Class UsbSyncForm
                     If nGrp > 0 Then Call aDko_UpdImg(nGrp, True)
                 ElseIf SheetHelper.qXta_Get(GroupSheet, 8, nRow, 1, False) = "●" Then    'ＵＳＢが新しい
                     'ＤＢをコピーする
-                    sFrm = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"
+                    sFrm = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"
                     sTo = AppData.q1FilA(nGrp) 'コピー先
 
                     'コピー元の日付を取得する
@@ -418,7 +418,7 @@ Public Class UsbSyncForm
                 If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, False) <> 1 Then Exit Sub
 
                 'ＤＢをコピーする
-                sFrm = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"
+                sFrm = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"
                 sTo = AppData.q1FilA(nGrp) 'コピー先
 
                 'コピー元の日付を取得する
@@ -496,7 +496,7 @@ Public Class UsbSyncForm
             With My.Computer.FileSystem
                 ' Sizes start from group 0, which is not in the grid but still goes to the USB
                 ' through aDko_MasSet. A group whose file is missing or unreadable adds nothing.
-                For nGrp = 0 To SheetHelpers.o1Max.nGrpS         'すべてのグループを対象とする
+                For nGrp = 0 To SheetHelpers.o1Max.MaxGroups         'すべてのグループを対象とする
                     Try
                         oFil1 = .GetFileInfo(AppData.q1FilA(nGrp))
                         nFre += oFil1.Length
@@ -519,17 +519,17 @@ Public Class UsbSyncForm
             End Select
 
             'ＵＳＢメモリの空き容量を得る
-            If AppUtilities.TryGetDriveInfo(AppUtilities.q_StrLft(SheetHelpers.o1App.qDkoPth, 2, 0), nDmy, "", "", "", nDkF, 0L, 0, "") Then
+            If AppUtilities.TryGetDriveInfo(AppUtilities.q_StrLft(SheetHelpers.o1App.DkoPath, 2, 0), nDmy, "", "", "", nDkF, 0L, 0, "") Then
 
                 'ＵＳＢのＤＢサイズを加える
                 '-------------------------------------
                 With My.Computer.FileSystem
                     ' The existing USB copies are added to the free space, because the update
                     ' overwrites them and their room is reused.
-                    For nGrp = 0 To SheetHelpers.o1Max.nGrpS         'すべてのグループを対象とする
+                    For nGrp = 0 To SheetHelpers.o1Max.MaxGroups         'すべてのグループを対象とする
                         Try
                             sInx = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)            'グループコード
-                            oFil1 = .GetFileInfo(SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb")
+                            oFil1 = .GetFileInfo(SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb")
                             nDkF += oFil1.Length
                         Catch ex As Exception
 
@@ -598,13 +598,13 @@ Public Class UsbSyncForm
         '
         With XtaUse1
             .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(0, 0)      'セルのポジションを設定する
-            .CellText = AppUtilities.q_StrLft(SheetHelpers.o1App.qDkoPth, 2, 0)      'ＵＳＢドライブ
+            .CellText = AppUtilities.q_StrLft(SheetHelpers.o1App.DkoPath, 2, 0)      'ＵＳＢドライブ
             .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(1, 0)      'セルのポジションを設定する
             .CellText = AppUtilities.FormatDate(SheetHelpers.o1App.nDkoUse, False, 23) & "まで"             'サービス期間
             .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(2, 0)      'セルのポジションを設定する
             .CellText = "（あと" & nDaS.ToString & "日）"              'サービス残日数
             .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(3, 0)      'セルのポジションを設定する
-            .CellText = SheetHelpers.o1App.nDkoUsrS.ToString & "ユーザまで利用可能"
+            .CellText = SheetHelpers.o1App.DkoUserCount.ToString & "ユーザまで利用可能"
             '
         End With
         '
@@ -658,8 +658,8 @@ Public Class UsbSyncForm
         Dim sMsk As String = ""                                                                 'コピーファイルマスク
         '
         'コピー先のフォルダを作成する
-        AppUtilities.DummyFlag = AppUtilities.b_FolMak(SheetHelpers.o1App.qDkoPth, 0, "")
-        AppUtilities.DummyFlag = AppUtilities.b_FolMak(SheetHelpers.o1App.qDkoPth & "img\", 0, "")
+        AppUtilities.DummyFlag = AppUtilities.b_FolMak(SheetHelpers.o1App.DkoPath, 0, "")
+        AppUtilities.DummyFlag = AppUtilities.b_FolMak(SheetHelpers.o1App.DkoPath & "img\", 0, "")
         ' Seven file patterns are copied from the program folder to the USB root, one pattern per
         ' pass.
         For nKnd = 1 To 7
@@ -679,16 +679,16 @@ Public Class UsbSyncForm
                 Case Is = 7
                     sMsk = "*.glo"
             End Select
-            AppUtilities.DummyFlag = AppUtilities.TryCopyFilesByPattern(True, AppUtilities.q_AppPth(True), sMsk, SheetHelpers.o1App.qDkoPth, 0, "")       '自アプリケーションのフォルダより指定されたファイルをコピーする
+            AppUtilities.DummyFlag = AppUtilities.TryCopyFilesByPattern(True, AppUtilities.q_AppPth(True), sMsk, SheetHelpers.o1App.DkoPath, 0, "")       '自アプリケーションのフォルダより指定されたファイルをコピーする
         Next
 
         'DKO1.lic情報反映
-        sEND = AppUtilities.q_StrLft(SheetHelpers.o1App.qEdi, 1, 0).ToUpper                   'line設定
-        sMsk = SheetHelpers.o1App.qDkoPth & "dko1.lic"                                          'DKO
+        sEND = AppUtilities.q_StrLft(SheetHelpers.o1App.Edition, 1, 0).ToUpper                   'line設定
+        sMsk = SheetHelpers.o1App.DkoPath & "dko1.lic"                                          'DKO
         AppUtilities.DummyFlag = AppUtilities.TrySaveEncoded(sEND, SheetHelpers.o1App.nDkoUse, sMsk, 0, "")
 
         Try
-            sPar2 = AppUtilities.q_AppPth(True) & " " & AppUtilities.q_StrLft(SheetHelpers.o1App.qDkoPth, 2, 0) & "\ usbk.exe"
+            sPar2 = AppUtilities.q_AppPth(True) & " " & AppUtilities.q_StrLft(SheetHelpers.o1App.DkoPath, 2, 0) & "\ usbk.exe"
             ' A failure to start cpy2.exe is ignored, and the form carries on.
             Call System.Diagnostics.Process.Start(AppUtilities.q_AppPth(True) & sFil, sPar2)       '自動処理＞コピー先フォルダ作成
         Catch ex As Exception
@@ -712,10 +712,10 @@ Public Class UsbSyncForm
         If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, False) <> 1 Then Exit Sub        'はいでなければ処理を中止する
 
         'msxファイルをコピーする
-        AppUtilities.DummyFlag = AppUtilities.TryCopyFilesByPattern(True, AppUtilities.q_AddYen(SheetHelpers.o1App.qNtfMdb), "*.msx", SheetHelpers.o1App.qDkoPth, 0, "")
+        AppUtilities.DummyFlag = AppUtilities.TryCopyFilesByPattern(True, AppUtilities.q_AddYen(SheetHelpers.o1App.NotifyDatabase), "*.msx", SheetHelpers.o1App.DkoPath, 0, "")
 
         'DBをコピーする
-        sDkf = SheetHelpers.o1App.qDkoPth & "kob5x000.mdb"
+        sDkf = SheetHelpers.o1App.DkoPath & "kob5x000.mdb"
         ' The backup and copy results are not checked, and the completion message appears
         ' regardless.
         AppUtilities.DummyFlag = AppUtilities.TryCopyFile(True, sDkf, sDkf & ".bkd", 0, "")       'バックアップを取る
@@ -747,10 +747,10 @@ Public Class UsbSyncForm
         ' CurrentSettings is shared by both sheets. Each sheet's values must be set after
         ' aXta_IniStr and before that sheet's own InitializeSheet.
         SheetHelper.CurrentSettings.nOprMod = 12                            '参照モード
-        SheetHelper.CurrentSettings.bCelEdt = False                         'セル内編集不可
+        SheetHelper.CurrentSettings.CellEditEnabled = False                         'セル内編集不可
         SheetHelper.CurrentSettings.bResizeCol = False                      '列幅調整
         SheetHelper.CurrentSettings.nScrBar = 0                             'スクロールバーなし×なし
-        SheetHelper.CurrentSettings.nBdrSty = 0                             '罫線スタイル
+        SheetHelper.CurrentSettings.BorderStyleIndex = 0                             '罫線スタイル
         '
         Call SheetHelper.InitializeSheet(XtaUse1)                           '初期化する
         'シートの表示カラーを設定する
@@ -764,12 +764,12 @@ Public Class UsbSyncForm
         Call SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))
         'プロパティをセット
         SheetHelper.CurrentSettings.nOprMod = 11                            '更新モード
-        SheetHelper.CurrentSettings.bCelEdt = False                         'セル内編集不可
+        SheetHelper.CurrentSettings.CellEditEnabled = False                         'セル内編集不可
         SheetHelper.CurrentSettings.bResizeCol = True                       '列幅調整　了承
         SheetHelper.CurrentSettings.nScrBar = 5                             '垂直バー　横はなし
-        SheetHelper.CurrentSettings.nBdrSty = 2                             '罫線スタイル・・・群境界線を濃色太線に
+        SheetHelper.CurrentSettings.BorderStyleIndex = 2                             '罫線スタイル・・・群境界線を濃色太線に
         ' The grid has one row per group 1..nGrpS, with group n on row n.
-        SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.nGrpS        '行数
+        SheetHelper.CurrentSettings.nRowS = SheetHelpers.o1Max.MaxGroups        '行数
         '
         Call SheetHelper.InitializeSheet(GroupSheet)                                         '初期化する
         Call SheetHelper.aXta_RowClr(GroupSheet, AppData.o1ClrSel1, AppData.o1ClrSel2)       'セル行カラーをセットする
@@ -823,13 +823,13 @@ Public Class UsbSyncForm
         'グリッドにセットする
         With GroupSheet
             'インデックス順に参照して表示グリッドにセットする
-            For nGrp = 1 To SheetHelpers.o1Max.nGrpS
+            For nGrp = 1 To SheetHelpers.o1Max.MaxGroups
                 '各ファイルのタイムスタンプを取得する
                 sInx = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)                              'グループコード
                 ' Groups is indexed from 1 here, matching q1FilA(nGrp) and the sheet row.
-                sGrp = SheetHelpers.Groups(nGrp).qGrp                                                   'グループ名
+                sGrp = SheetHelpers.Groups(nGrp).GroupName                                                   'グループ名
                 sFil = AppData.q1FilA(nGrp)                                                             '「顧客番」ファイル名
-                sDkoF = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"                            'ＵＳＢのファイル名
+                sDkoF = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"                            'ＵＳＢのファイル名
                 '
                 'シートセッティングをする
                 .CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(1, nGrp - 1)      'セルのポジションを設定する
@@ -991,7 +991,7 @@ Public Class UsbSyncForm
                     bFil = True
                     Select Case nRow
                         ' Group n sits on sheet row n, so rows beyond nGrpS fall back to group 0.
-                        Case 1 To SheetHelpers.o1Max.nGrpS
+                        Case 1 To SheetHelpers.o1Max.MaxGroups
                             nGrp = nRow                 'どのグループかを取得する
                         Case Else                       'マックス行数を超える行
                             nGrp = 0
@@ -1001,7 +1001,7 @@ Public Class UsbSyncForm
                     Select Case nKnd
                         Case Is = 1  'ＵＳＢへ
                             sFrm = AppData.q1FilA(nGrp)      'コピー元
-                            sTo = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"         'コピー先
+                            sTo = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"         'コピー先
 
                             'コピー元の日付を取得する
                             sCpy = SheetHelper.qXta_Get(GroupSheet, 3, nRow, 1, False)        '顧客番の更新日付
@@ -1014,7 +1014,7 @@ Public Class UsbSyncForm
                             '画像等も更新する
                             If nGrp > 0 Then Call aDko_UpdImg(nGrp, True)
                         Case Is = 3    'ＵＳＢから
-                            sFrm = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"      'コピー元
+                            sFrm = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"      'コピー元
                             sTo = AppData.q1FilA(nGrp)      'コピー先
 
                             'コピー元の日付を取得する
@@ -1029,7 +1029,7 @@ Public Class UsbSyncForm
                             If SheetHelper.qXta_Get(GroupSheet, 4, nRow, 1, False) = "●" Then       '「顧客番」が新しい
                                 'ＤＢをコピーする
                                 sFrm = AppData.q1FilA(nGrp)          'コピー元
-                                sTo = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"     'コピー先
+                                sTo = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"     'コピー先
 
                                 'コピー元の日付を取得する
                                 sCpy = SheetHelper.qXta_Get(GroupSheet, 3, nRow, 1, False)        '顧客番の更新日付
@@ -1039,7 +1039,7 @@ Public Class UsbSyncForm
                                 If nGrp > 0 Then Call aDko_UpdImg(nGrp, True)
                             ElseIf SheetHelper.qXta_Get(GroupSheet, 8, nRow, 1, False) = "●" Then   'ＵＳＢが新しい
                                 'ＤＢをコピーする
-                                sFrm = SheetHelpers.o1App.qDkoPth & "kob5x" & sInx & ".mdb"
+                                sFrm = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"
                                 sTo = AppData.q1FilA(nGrp)          'コピー先
 
                                 'コピー元の日付を取得する
@@ -1117,12 +1117,12 @@ Public Class UsbSyncForm
         If Not ChkImg1.Checked Then Exit Sub
         Select Case bToUsb
             Case Is = True          'ＵＳＢへコピーする
-                sIMG = SheetHelpers.o1App.qNtfMdb & "img\"          'コピー元
-                sFIF = SheetHelpers.o1App.qDkoPth & "img\"          'コピー先
+                sIMG = SheetHelpers.o1App.NotifyDatabase & "img\"          'コピー元
+                sFIF = SheetHelpers.o1App.DkoPath & "img\"          'コピー先
 
             Case Else               'ＵＳＢから更新
-                sIMG = SheetHelpers.o1App.qDkoPth & "img\"          'コピー元
-                sFIF = SheetHelpers.o1App.qNtfMdb & "img\"          'コピー先
+                sIMG = SheetHelpers.o1App.DkoPath & "img\"          'コピー元
+                sFIF = SheetHelpers.o1App.NotifyDatabase & "img\"          'コピー先
         End Select
 
         If DataLoader.RunDataOperation("idz", nGrp, nFil) Then

@@ -1,0 +1,678 @@
+' Stand-in for GrapeCity ElTabelleSheet: the on-screen part of a Sheet.
+' A DataGridView in virtual mode shows the Sheet's cell model: it scrolls, selects, resizes
+' columns and moves the current cell; every cell and header is painted here from the model
+' (check boxes, buttons, images, several header rows). Editing is the Sheet's own edit box.
+Imports GrapeCity.Win.ElTabelleSheet.Editors
+
+Namespace GrapeCity.Win.ElTabelleSheet
+
+    Friend Class SheetGrid
+        Inherits DataGridView
+
+        Friend ReadOnly oSheet As Sheet
+        Friend oGridLine As GridLine
+        Friend oHighlight As Color = Color.Empty
+        Friend eSelectionType As SelectionType
+        Private nSyncing As Integer
+        Private bBulk As Boolean
+
+        Friend Sub New(ByVal sheet As Sheet)
+            oSheet = sheet
+            DoubleBuffered = True
+            VirtualMode = True
+            Me.ReadOnly = True
+            EditMode = DataGridViewEditMode.EditProgrammatically
+            AllowUserToAddRows = False
+            AllowUserToDeleteRows = False
+            AllowUserToResizeRows = False
+            AllowUserToOrderColumns = False
+            RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing
+            ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+            SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
+            MultiSelect = True
+            StandardTab = True
+            ShowCellToolTips = False
+            BackgroundColor = SystemColors.AppWorkspace
+            RowTemplate.Height = sheet.nDefaultRowHeight
+            EnableHeadersVisualStyles = False
+        End Sub
+
+        ' ------------------------------------------------------------
+        ' Structure
+        ' ------------------------------------------------------------
+        Friend Sub SyncColumns()
+            nSyncing += 1
+            Try
+                Dim n = oSheet.MaxColumns
+                If n = 0 Then
+                    Rows.Clear()
+                    Columns.Clear()
+                Else
+                    Do While Columns.Count > n
+                        Columns.RemoveAt(Columns.Count - 1)
+                    Loop
+                    Do While Columns.Count < n
+                        Dim c As New DataGridViewTextBoxColumn()
+                        c.SortMode = DataGridViewColumnSortMode.NotSortable
+                        c.MinimumWidth = 2
+                        Columns.Add(c)
+                    Loop
+                    For i = 0 To n - 1
+                        SyncColumn(i)
+                    Next
+                End If
+            Finally
+                nSyncing -= 1
+            End Try
+            SyncRowCount(RowCount)
+        End Sub
+
+        Friend Sub SyncColumn(ByVal i As Integer)
+            If i < 0 OrElse i >= Columns.Count Then Return
+            nSyncing += 1
+            Try
+                Dim m = oSheet.ColumnList(i)
+                Dim c = Columns(i)
+                If m.nWidth >= 2 AndAlso c.Width <> m.nWidth Then c.Width = m.nWidth
+                Dim bVisible = Not m.bHidden AndAlso m.nWidth >= 2
+                If c.Visible <> bVisible Then
+                    Try
+                        c.Visible = bVisible
+                    Catch ex As InvalidOperationException
+                        CurrentCell = Nothing
+                        c.Visible = bVisible
+                    End Try
+                End If
+            Finally
+                nSyncing -= 1
+            End Try
+            oSheet.PlaceEditBox()
+        End Sub
+
+        Friend Sub SyncRowCount(ByVal nOld As Integer)
+            If Columns.Count = 0 Then Return
+            nSyncing += 1
+            Try
+                Dim n = oSheet.MaxRows
+                RowTemplate.Height = Math.Max(2, oSheet.nDefaultRowHeight)
+                If RowCount <> n Then
+                    If n < RowCount AndAlso CurrentCellAddress.Y >= n Then CurrentCell = Nothing
+                    RowCount = n
+                End If
+                ' rows that are not plain get their height / visibility
+                Dim nFrom = Math.Min(nOld, n)
+                For r = nFrom To n - 1
+                    Dim m = oSheet.RowList(r)
+                    If m.bHidden OrElse m.nHeight <> RowTemplate.Height Then SyncRow(r)
+                Next
+            Finally
+                nSyncing -= 1
+            End Try
+            Invalidate()
+        End Sub
+
+        Friend Sub SyncRowLayout(ByVal r1 As Integer, ByVal r2 As Integer)
+            If Columns.Count = 0 Then Return
+            nSyncing += 1
+            Try
+                For r = Math.Max(0, r1) To Math.Min(r2, RowCount - 1)
+                    SyncRow(r)
+                Next
+            Finally
+                nSyncing -= 1
+            End Try
+            If Not bBulk Then Invalidate()
+            oSheet.PlaceEditBox()
+        End Sub
+
+        Private Sub SyncRow(ByVal r As Integer)
+            Dim m = oSheet.RowList(r)
+            Dim gr = Rows(r)
+            Dim h = Math.Max(2, m.nHeight)
+            If gr.Height <> h Then gr.Height = h
+            Dim bVisible = Not m.bHidden AndAlso m.nHeight >= 2
+            If gr.Visible <> bVisible Then
+                Try
+                    gr.Visible = bVisible
+                Catch ex As InvalidOperationException
+                    CurrentCell = Nothing
+                    gr.Visible = bVisible
+                End Try
+            End If
+        End Sub
+
+        Friend Sub SyncHeaders()
+            nSyncing += 1
+            Try
+                Dim w = 0
+                For Each hc In oSheet.oRowHeadCols
+                    w += hc.Width
+                Next
+                RowHeadersVisible = oSheet.bRowHeadVisible AndAlso w >= 4
+                If w >= 4 Then RowHeadersWidth = w
+                Dim h = If(oSheet.nColHeadTotal > 0, oSheet.nColHeadTotal, oSheet.nColHeadRows * oSheet.nColHeadRowHeight)
+                ColumnHeadersVisible = oSheet.bColHeadVisible AndAlso h >= 4
+                If h >= 4 Then ColumnHeadersHeight = h
+                AllowUserToResizeColumns = oSheet.ColumnHeaders.AllowResize
+            Finally
+                nSyncing -= 1
+            End Try
+            Invalidate()
+        End Sub
+
+        ' ------------------------------------------------------------
+        ' Current cell, selection, scrolling
+        ' ------------------------------------------------------------
+        Friend Sub ShowCurrent(ByVal c As Integer, ByVal r As Integer)
+            If c < 0 OrElse r < 0 OrElse c >= Columns.Count OrElse r >= RowCount Then Return
+            nSyncing += 1
+            Try
+                If Columns(c).Visible AndAlso Rows(r).Visible Then
+                    If CurrentCellAddress.X <> c OrElse CurrentCellAddress.Y <> r Then CurrentCell = Rows(r).Cells(c)
+                End If
+            Catch ex As Exception
+            Finally
+                nSyncing -= 1
+            End Try
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
+            MyBase.OnCurrentCellChanged(e)
+            If nSyncing > 0 Then Return
+            Dim p = CurrentCellAddress
+            If p.X >= 0 AndAlso p.Y >= 0 Then oSheet.OnGridCurrentMoved(p.X, p.Y)
+            Invalidate()
+        End Sub
+
+        Friend Function TopLeftCell() As Position
+            Return New Position(Math.Max(0, FirstDisplayedScrollingColumnIndex), Math.Max(0, FirstDisplayedScrollingRowIndex))
+        End Function
+
+        Friend Sub SetTopLeft(ByVal c As Integer, ByVal r As Integer)
+            Try
+                If r >= 0 AndAlso r < RowCount AndAlso Rows(r).Visible Then FirstDisplayedScrollingRowIndex = r
+            Catch ex As Exception
+            End Try
+            Try
+                If c >= 0 AndAlso c < Columns.Count AndAlso Columns(c).Visible Then FirstDisplayedScrollingColumnIndex = c
+            Catch ex As Exception
+            End Try
+        End Sub
+
+        Friend Function BottomRightCell() As Position
+            Dim tl = TopLeftCell()
+            Dim nRows = 0, nCols = 0
+            Try
+                nRows = DisplayedRowCount(False)
+                nCols = DisplayedColumnCount(False)
+            Catch ex As Exception
+            End Try
+            Dim r = tl.Row, k = 0
+            Do While r < RowCount - 1 AndAlso k < nRows - 1
+                r += 1
+                If Rows(r).Visible Then k += 1
+            Loop
+            Dim c = tl.Column
+            k = 0
+            Do While c < Columns.Count - 1 AndAlso k < nCols - 1
+                c += 1
+                If Columns(c).Visible Then k += 1
+            Loop
+            Return New Position(c, r)
+        End Function
+
+        Friend Sub AddSelection(ByVal rg As Range)
+            Dim nVisible = 0, nCovered = 0
+            For c = 0 To Columns.Count - 1
+                If Columns(c).Visible Then
+                    nVisible += 1
+                    If c >= rg.FirstColumn AndAlso c <= rg.LastColumn Then nCovered += 1
+                End If
+            Next
+            ' a range over (nearly) every visible column picks whole rows
+            Dim bWhole = nCovered > 0 AndAlso nCovered >= nVisible - 2 AndAlso nCovered * 2 > nVisible
+            For r = Math.Max(0, rg.FirstRow) To Math.Min(rg.LastRow, RowCount - 1)
+                If bWhole Then
+                    Rows(r).Selected = True
+                Else
+                    For c = Math.Max(0, rg.FirstColumn) To Math.Min(rg.LastColumn, Columns.Count - 1)
+                        Rows(r).Cells(c).Selected = True
+                    Next
+                End If
+            Next
+        End Sub
+
+        Friend Sub ClearAllSelection()
+            ClearSelection()
+        End Sub
+
+        Friend Function IsRowSelected(ByVal r As Integer) As Boolean
+            If r < 0 OrElse r >= RowCount Then Return False
+            Dim gr = Rows(r)
+            If gr.Selected Then Return True
+            For Each c As DataGridViewCell In gr.Cells
+                If c.Selected Then Return True
+            Next
+            Return False
+        End Function
+
+        Friend Function CellRect(ByVal c As Integer, ByVal r As Integer) As Rectangle
+            If c < 0 OrElse r < 0 OrElse c >= Columns.Count OrElse r >= RowCount Then Return Rectangle.Empty
+            If Not Columns(c).Visible OrElse Not Rows(r).Visible Then Return Rectangle.Empty
+            Return GetCellDisplayRectangle(c, r, False)
+        End Function
+
+        Friend Sub BeginBulk()
+            bBulk = True
+        End Sub
+
+        Friend Sub EndBulk()
+            bBulk = False
+            Invalidate()
+        End Sub
+
+        Friend Sub InvalidateModelCell(ByVal c As Integer, ByVal r As Integer)
+            If bBulk Then Return
+            If c >= 0 AndAlso r >= 0 AndAlso c < Columns.Count AndAlso r < RowCount Then InvalidateCell(c, r)
+        End Sub
+
+        Friend Sub InvalidateModelRow(ByVal r As Integer)
+            If bBulk Then Return
+            If r >= 0 AndAlso r < RowCount Then InvalidateRow(r)
+        End Sub
+
+        ' ------------------------------------------------------------
+        ' Values (virtual mode) and painting
+        ' ------------------------------------------------------------
+        Protected Overrides Sub OnCellValueNeeded(e As DataGridViewCellValueEventArgs)
+            If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex < oSheet.MaxColumns AndAlso e.RowIndex < oSheet.MaxRows Then
+                e.Value = oSheet.DisplayText(e.ColumnIndex, e.RowIndex)
+            End If
+            MyBase.OnCellValueNeeded(e)
+        End Sub
+
+        Friend Function CellAlignment(ByVal c As Integer, ByVal r As Integer, ByVal ed As Editor) As DataGridViewContentAlignment
+            Dim a = oSheet.ColumnList(c).eAlign
+            Select Case a
+                Case AlignHorizontal.Center
+                    Return DataGridViewContentAlignment.MiddleCenter
+                Case AlignHorizontal.Far, AlignHorizontal.Right
+                    Return DataGridViewContentAlignment.MiddleRight
+                Case AlignHorizontal.Near
+                    Return DataGridViewContentAlignment.MiddleLeft
+            End Select
+            If TypeOf ed Is NumberEditor Then Return DataGridViewContentAlignment.MiddleRight
+            If TypeOf ed Is CheckBoxEditor OrElse TypeOf ed Is ButtonEditor Then Return DataGridViewContentAlignment.MiddleCenter
+            Return DataGridViewContentAlignment.MiddleLeft
+        End Function
+
+        Private Shared Function TextFlags(ByVal a As DataGridViewContentAlignment, ByVal bWrap As Boolean) As TextFormatFlags
+            Dim f = TextFormatFlags.NoPrefix Or TextFormatFlags.VerticalCenter
+            If bWrap Then f = f Or TextFormatFlags.WordBreak Else f = f Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis
+            Select Case a
+                Case DataGridViewContentAlignment.MiddleRight
+                    f = f Or TextFormatFlags.Right
+                Case DataGridViewContentAlignment.MiddleCenter
+                    f = f Or TextFormatFlags.HorizontalCenter
+                Case Else
+                    f = f Or TextFormatFlags.Left
+            End Select
+            Return f
+        End Function
+
+        Private ReadOnly Property LineColor As Color
+            Get
+                If oGridLine IsNot Nothing AndAlso Not oGridLine.Color.IsEmpty Then Return oGridLine.Color
+                Return Color.Silver
+            End Get
+        End Property
+
+        Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            If e.Handled Then Return
+            Try
+                If e.RowIndex < 0 AndAlso e.ColumnIndex >= 0 Then
+                    PaintColumnHeader(e.Graphics, e.CellBounds, e.ColumnIndex)
+                ElseIf e.ColumnIndex < 0 AndAlso e.RowIndex >= 0 Then
+                    PaintRowHeader(e.Graphics, e.CellBounds, e.RowIndex)
+                ElseIf e.ColumnIndex < 0 AndAlso e.RowIndex < 0 Then
+                    PaintHeaderBox(e.Graphics, e.CellBounds, "", Color.Empty, Color.Empty, TextFormatFlags.HorizontalCenter, Font)
+                Else
+                    PaintCell(e.Graphics, e.CellBounds, e.ColumnIndex, e.RowIndex, (e.State And DataGridViewElementStates.Selected) <> 0)
+                End If
+                e.Handled = True
+            Catch ex As Exception
+                ' leave it to the grid
+            End Try
+        End Sub
+
+        Private Sub PaintHeaderBox(ByVal g As Graphics, ByVal rc As Rectangle, ByVal text As String, ByVal back As Color, ByVal fore As Color, ByVal align As TextFormatFlags, ByVal fnt As Font)
+            Using b As New SolidBrush(If(back.IsEmpty, SystemColors.Control, back))
+                g.FillRectangle(b, rc)
+            End Using
+            Using p As New Pen(SystemColors.ControlDark)
+                g.DrawLine(p, rc.Right - 1, rc.Top, rc.Right - 1, rc.Bottom - 1)
+                g.DrawLine(p, rc.Left, rc.Bottom - 1, rc.Right - 1, rc.Bottom - 1)
+            End Using
+            If text <> "" Then
+                Dim t = New Rectangle(rc.X + 2, rc.Y + 1, Math.Max(0, rc.Width - 4), Math.Max(0, rc.Height - 2))
+                TextRenderer.DrawText(g, text, fnt, t, If(fore.IsEmpty, SystemColors.ControlText, fore), align Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPrefix Or TextFormatFlags.WordBreak)
+            End If
+        End Sub
+
+        Private Shared Function AlignFlags(ByVal a As AlignHorizontal, ByVal dflt As TextFormatFlags) As TextFormatFlags
+            Select Case a
+                Case AlignHorizontal.Near
+                    Return TextFormatFlags.Left
+                Case AlignHorizontal.Center
+                    Return TextFormatFlags.HorizontalCenter
+                Case AlignHorizontal.Far, AlignHorizontal.Right
+                    Return TextFormatFlags.Right
+            End Select
+            Return dflt
+        End Function
+
+        Private Sub PaintColumnHeader(ByVal g As Graphics, ByVal rc As Rectangle, ByVal c As Integer)
+            Dim n = Math.Max(1, oSheet.nColHeadRows)
+            Dim m = oSheet.ColumnList(c)
+            Dim fnt = If(oSheet.ColumnHeaders.Font, Font)
+            Dim dflt = AlignFlags(oSheet.ColumnHeaders.AlignHorizontal, TextFormatFlags.HorizontalCenter)
+            Dim y = rc.Y
+            For i = 0 To n - 1
+                Dim h = If(i = n - 1, rc.Bottom - y, rc.Height \ n)
+                Dim hc As HeaderCell = If(i < m.oHeads.Count, m.oHeads(i), Nothing)
+                Dim text As String
+                If hc IsNot Nothing AndAlso hc.HasCaption Then
+                    text = hc.Caption
+                ElseIf i = n - 1 AndAlso Not m.oHeads.Exists(Function(oHc) oHc.HasCaption) Then
+                    text = (c + 1).ToString()
+                Else
+                    text = ""
+                End If
+                Dim back = If(hc Is Nothing, Color.Empty, hc.BackColor)
+                Dim fore = If(hc Is Nothing, Color.Empty, hc.ForeColor)
+                Dim al = AlignFlags(If(hc Is Nothing, AlignHorizontal.NotSet, hc.AlignHorizontal), dflt)
+                PaintHeaderBox(g, New Rectangle(rc.X, y, rc.Width, h), text, back, fore, al, fnt)
+                y += h
+            Next
+        End Sub
+
+        Private Sub PaintRowHeader(ByVal g As Graphics, ByVal rc As Rectangle, ByVal r As Integer)
+            Dim m = oSheet.RowList(r)
+            Dim fnt = If(oSheet.RowHeaders.Font, Font)
+            Dim dflt = AlignFlags(oSheet.RowHeaders.AlignHorizontal, TextFormatFlags.HorizontalCenter)
+            Dim x = rc.X
+            Dim n = oSheet.oRowHeadCols.Count
+            For i = 0 To n - 1
+                Dim w = If(i = n - 1, rc.Right - x, oSheet.oRowHeadCols(i).Width)
+                Dim hc As HeaderCell = If(m.oHeads IsNot Nothing AndAlso i < m.oHeads.Count, m.oHeads(i), Nothing)
+                Dim text As String
+                If hc IsNot Nothing AndAlso hc.HasCaption Then
+                    text = hc.Caption
+                ElseIf i = n - 1 AndAlso (m.oHeads Is Nothing OrElse Not m.oHeads.Exists(Function(oHc) oHc.HasCaption)) Then
+                    text = (r + 1).ToString()
+                Else
+                    text = ""
+                End If
+                Dim back = If(hc Is Nothing, Color.Empty, hc.BackColor)
+                Dim fore = If(hc Is Nothing, Color.Empty, hc.ForeColor)
+                Dim al = AlignFlags(If(hc Is Nothing, AlignHorizontal.NotSet, hc.AlignHorizontal), dflt)
+                If Rows(r).Selected Then back = SystemColors.ControlDark
+                PaintHeaderBox(g, New Rectangle(x, rc.Y, Math.Max(0, w), rc.Height), text, back, fore, al, fnt)
+                x += w
+            Next
+        End Sub
+
+        Private Sub PaintCell(ByVal g As Graphics, ByVal rc As Rectangle, ByVal c As Integer, ByVal r As Integer, ByVal bSelected As Boolean)
+            If c >= oSheet.MaxColumns OrElse r >= oSheet.MaxRows Then Return
+            Dim ed = oSheet.EffectiveEditor(c, r)
+            Dim bActive = (c = oSheet.ActiveColumnIndex AndAlso r = oSheet.ActiveRowIndex)
+            Dim bEnabled = oSheet.IsEnabled(c, r)
+            Dim back = oSheet.EffectiveBackColor(c, r)
+            If back.IsEmpty Then back = SystemColors.Window
+            Dim fore = oSheet.EffectiveForeColor(c, r)
+            If fore.IsEmpty Then fore = SystemColors.WindowText
+            If Not bEnabled Then fore = SystemColors.GrayText
+            If bSelected AndAlso Not bActive Then
+                Dim hl = If(oHighlight.IsEmpty, SystemColors.Highlight, oHighlight)
+                If oHighlight.IsEmpty Then
+                    back = Color.FromArgb((back.R + hl.R * 2) \ 3, (back.G + hl.G * 2) \ 3, (back.B + hl.B * 2) \ 3)
+                    fore = SystemColors.HighlightText
+                Else
+                    back = hl
+                End If
+            End If
+            Using b As New SolidBrush(back)
+                g.FillRectangle(b, rc)
+            End Using
+            Dim inner = New Rectangle(rc.X + 2, rc.Y + 1, Math.Max(0, rc.Width - 5), Math.Max(0, rc.Height - 3))
+            Dim fnt = oSheet.EffectiveFont(c, r)
+            Dim kind = If(ed Is Nothing, CellKind.Text, ed.Kind)
+            Dim bEditingHere = oSheet.IsEditingCell(c, r)
+            Select Case kind
+                Case CellKind.Check
+                    Dim v = oSheet.DisplayValue(c, r)
+                    Dim bOn = v IsNot Nothing AndAlso TypeOf v Is Boolean AndAlso CBool(v)
+                    Dim sz = Math.Min(13, Math.Min(inner.Width, inner.Height))
+                    If sz > 3 Then
+                        Dim al = CellAlignment(c, r, ed)
+                        Dim x As Integer
+                        If al = DataGridViewContentAlignment.MiddleLeft Then
+                            x = inner.X
+                        ElseIf al = DataGridViewContentAlignment.MiddleRight Then
+                            x = inner.Right - sz
+                        Else
+                            x = inner.X + (inner.Width - sz) \ 2
+                        End If
+                        Dim st = ButtonState.Flat Or If(bOn, ButtonState.Checked, ButtonState.Normal)
+                        If Not bEnabled Then st = st Or ButtonState.Inactive
+                        ControlPaint.DrawCheckBox(g, New Rectangle(x, inner.Y + (inner.Height - sz) \ 2, sz, sz), st)
+                    End If
+                Case CellKind.Button
+                    Dim btn = New Rectangle(rc.X + 1, rc.Y + 1, Math.Max(0, rc.Width - 3), Math.Max(0, rc.Height - 3))
+                    If btn.Width > 2 AndAlso btn.Height > 2 Then
+                        ControlPaint.DrawButton(g, btn, If(bEnabled, ButtonState.Normal, ButtonState.Inactive))
+                        Dim cap = DirectCast(ed, ButtonEditor).Text
+                        If cap = "" Then cap = oSheet.DisplayText(c, r)
+                        TextRenderer.DrawText(g, cap, fnt, btn, If(bEnabled, SystemColors.ControlText, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.NoPrefix)
+                    End If
+                Case CellKind.Image
+                    Dim ie = TryCast(ed, ImageEditor)
+                    If ie IsNot Nothing AndAlso ie.Image IsNot Nothing Then
+                        DrawImage(g, ie.Image, inner, ie.DisplayMode = ImageDisplayMode.Stretch, ie.MaintainScale)
+                    End If
+                Case Else
+                    If Not bEditingHere Then
+                        Dim bc = TryCast(ed, BarCodeEditor)
+                        Dim s = oSheet.DisplayText(c, r)
+                        If bc IsNot Nothing AndAlso s <> "" Then
+                            bc.Value = s
+                            Try
+                                Using bmp = bc.CreateBitmap(96)
+                                    DrawImage(g, bmp, inner, True, True)
+                                End Using
+                            Catch ex As Exception
+                            End Try
+                        ElseIf s <> "" Then
+                            Dim bWrap = s.Contains(vbLf) OrElse rc.Height > fnt.Height * 2
+                            TextRenderer.DrawText(g, s, fnt, inner, fore, TextFlags(CellAlignment(c, r, ed), bWrap))
+                        End If
+                        If kind = CellKind.Combo AndAlso bActive AndAlso inner.Width > 16 Then
+                            Dim arrow = New Rectangle(rc.Right - 16, rc.Y + 1, 15, Math.Max(0, rc.Height - 3))
+                            ControlPaint.DrawComboButton(g, arrow, If(oSheet.CanEdit(c, r), ButtonState.Normal, ButtonState.Inactive))
+                        End If
+                    End If
+            End Select
+            ' grid lines
+            Using p As New Pen(LineColor)
+                If oGridLine IsNot Nothing AndAlso oGridLine.Style = GridLineStyle.Dotted Then p.DashStyle = Drawing2D.DashStyle.Dot
+                g.DrawLine(p, rc.Right - 1, rc.Top, rc.Right - 1, rc.Bottom - 1)
+                g.DrawLine(p, rc.Left, rc.Bottom - 1, rc.Right - 1, rc.Bottom - 1)
+            End Using
+            ' the active cell's frame
+            If bActive Then
+                Dim col = If(oSheet.ActiveBorder IsNot Nothing AndAlso Not oSheet.ActiveBorder.Color.IsEmpty, oSheet.ActiveBorder.Color, Color.Black)
+                Using p As New Pen(col, 2)
+                    If Not Focused AndAlso Not ContainsFocus Then p.DashStyle = Drawing2D.DashStyle.Dot
+                    g.DrawRectangle(p, rc.X + 1, rc.Y + 1, rc.Width - 3, rc.Height - 3)
+                End Using
+            End If
+        End Sub
+
+        Private Shared Sub DrawImage(ByVal g As Graphics, ByVal img As Image, ByVal rc As Rectangle, ByVal bStretch As Boolean, ByVal bKeepScale As Boolean)
+            If rc.Width <= 0 OrElse rc.Height <= 0 Then Return
+            Dim w = img.Width, h = img.Height
+            If bStretch AndAlso Not bKeepScale Then
+                g.DrawImage(img, rc)
+                Return
+            End If
+            If bStretch OrElse w > rc.Width OrElse h > rc.Height Then
+                Dim k = Math.Min(rc.Width / CDbl(w), rc.Height / CDbl(h))
+                w = CInt(w * k) : h = CInt(h * k)
+            End If
+            g.DrawImage(img, New Rectangle(rc.X + (rc.Width - w) \ 2, rc.Y + (rc.Height - h) \ 2, w, h))
+        End Sub
+
+        ' ------------------------------------------------------------
+        ' Mouse
+        ' ------------------------------------------------------------
+        Protected Overrides Sub OnCellMouseClick(e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseClick(e)
+            If e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            If e.ColumnIndex >= oSheet.MaxColumns OrElse e.RowIndex >= oSheet.MaxRows Then Return
+            If e.ColumnIndex <> oSheet.ActiveColumnIndex OrElse e.RowIndex <> oSheet.ActiveRowIndex Then Return
+            Dim ed = oSheet.EffectiveEditor(e.ColumnIndex, e.RowIndex)
+            Dim kind = If(ed Is Nothing, CellKind.Text, ed.Kind)
+            If kind = CellKind.Check OrElse kind = CellKind.Button Then
+                oSheet.ActivateCell(e.ColumnIndex, e.RowIndex)
+            End If
+            oSheet.RaiseCellClick(e.ColumnIndex, e.RowIndex)
+            If kind = CellKind.Combo AndAlso oSheet.CanEdit(e.ColumnIndex, e.RowIndex) Then
+                oSheet.BeginEdit(Nothing)
+            ElseIf oSheet.EditType = EditType.SingleClick AndAlso kind = CellKind.Text AndAlso ModifierKeys = Keys.None Then
+                oSheet.BeginEdit(Nothing)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnCellMouseDoubleClick(e As DataGridViewCellMouseEventArgs)
+            MyBase.OnCellMouseDoubleClick(e)
+            If e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
+            If e.ColumnIndex >= oSheet.MaxColumns OrElse e.RowIndex >= oSheet.MaxRows Then Return
+            oSheet.RaiseCellDoubleClick(e.ColumnIndex, e.RowIndex)
+            oSheet.BeginEdit(Nothing)
+        End Sub
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            MyBase.OnClick(e)
+            oSheet.GridClick(e)
+        End Sub
+
+        Protected Overrides Sub OnColumnWidthChanged(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnWidthChanged(e)
+            If nSyncing > 0 Then Return
+            Dim i = e.Column.Index
+            If i >= 0 AndAlso i < oSheet.MaxColumns Then
+                oSheet.ColumnList(i).nWidth = e.Column.Width
+                oSheet.PlaceEditBox()
+                oSheet.RaiseColumnWidthChanged(i)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnScroll(e As ScrollEventArgs)
+            MyBase.OnScroll(e)
+            oSheet.PlaceEditBox()
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            If oSheet IsNot Nothing Then oSheet.PlaceEditBox()
+        End Sub
+
+        ' ------------------------------------------------------------
+        ' Keys: the Sheet's handlers first, then its shortcuts, then the grid's own moves
+        ' ------------------------------------------------------------
+        Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
+            Select Case keyData And Keys.KeyCode
+                Case Keys.Enter, Keys.Escape, Keys.Up, Keys.Down, Keys.Left, Keys.Right
+                    Return True
+                Case Keys.Tab
+                    Return oSheet.ProcessTabKey
+            End Select
+            Return MyBase.IsInputKey(keyData)
+        End Function
+
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            Select Case keyData And Keys.KeyCode
+                Case Keys.Enter, Keys.Escape
+                    Dim e As New KeyEventArgs(keyData)
+                    OnKeyDown(e)
+                    If e.Handled Then Return True
+                Case Keys.Tab
+                    If oSheet.ProcessTabKey Then
+                        Dim e As New KeyEventArgs(keyData)
+                        OnKeyDown(e)
+                        Return True
+                    End If
+                    oSheet.CommitEdit(False)
+                    Return MyBase.ProcessDialogKey(keyData)
+            End Select
+            Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            ' the grid's own handling of keys the sheet has not taken
+            Select Case e.KeyCode
+                Case Keys.Enter, Keys.Tab, Keys.Escape, Keys.Delete, Keys.F2, Keys.Space
+                    Return True
+            End Select
+            Return MyBase.ProcessDataGridViewKey(e)
+        End Function
+
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            oSheet.GridKeyDown(e)
+            If e.Handled Then Return
+            If oSheet.ProcessSheetKey(e.KeyData) Then
+                e.Handled = True
+                Return
+            End If
+            MyBase.OnKeyDown(e)
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+            oSheet.GridKeyPress(e)
+            If e.Handled Then Return
+            If Not Char.IsControl(e.KeyChar) AndAlso e.KeyChar <> " "c OrElse (e.KeyChar = " "c AndAlso oSheet.CanEdit(oSheet.ActiveColumnIndex, oSheet.ActiveRowIndex) AndAlso Not IsSpaceKind()) Then
+                If oSheet.BeginEdit(e.KeyChar.ToString()) Then
+                    e.Handled = True
+                    Return
+                End If
+            End If
+            MyBase.OnKeyPress(e)
+        End Sub
+
+        Private Function IsSpaceKind() As Boolean
+            Dim c = oSheet.ActiveColumnIndex, r = oSheet.ActiveRowIndex
+            If c >= oSheet.MaxColumns OrElse r >= oSheet.MaxRows Then Return True
+            Dim ed = oSheet.EffectiveEditor(c, r)
+            Return ed IsNot Nothing AndAlso (ed.Kind = CellKind.Check OrElse ed.Kind = CellKind.Button)
+        End Function
+
+        Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
+            oSheet.GridKeyUp(e)
+            If e.Handled Then Return
+            MyBase.OnKeyUp(e)
+        End Sub
+
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Invalidate()
+        End Sub
+    End Class
+
+End Namespace
