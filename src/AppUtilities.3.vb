@@ -667,8 +667,8 @@ Partial Module AppUtilities
     Function b_FilDiv(qPthFil As String,
                       ByRef qRetPth As String,
                       ByRef qRetFil As String,
-                      ByRef qRetNme As String,
-                      ByRef qRetExt As String,
+                      Optional ByRef qRetNme As String = "",
+                      Optional ByRef qRetExt As String = "",
                       Optional ByRef nRetErr As Integer = 0,
                       Optional ByRef qRetErr As String = "") As Boolean
 

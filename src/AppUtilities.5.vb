@@ -329,7 +329,7 @@ Partial Module AppUtilities
     ''' </summary>
     ''' <param name="jRetVer">返却 オペレーティングバージョン</param>
     ''' <returns>オペレーティングシステム</returns>
-    Public Function GetWindowsVersion(ByRef jRetVer As Decimal) As String
+    Public Function GetWindowsVersion(Optional ByRef jRetVer As Decimal = 0) As String
 
         Dim oVer As Version
         Dim qRet As String = ""

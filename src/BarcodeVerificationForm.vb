@@ -136,7 +136,7 @@ Public Class BarcodeVerificationForm
     '******************************************************************************
     Private Sub XtaSet1_CellNotify(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelleSheet.CellNotifyEventArgs) Handles XtaSet1.CellNotify
 
-        Call SheetHelper.OnCellNotify(XtaSet1, e, 1)
+        Call SheetHelper.OnCellNotify(XtaSet1, e, 1, False, False, False)
 
     End Sub
 
@@ -169,7 +169,7 @@ Public Class BarcodeVerificationForm
     '******************************************************************************
     Private Sub XtaSet1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles XtaSet1.KeyDown
 
-        Call SheetHelper.aXta_KeyDwn(XtaSet1, e, 11)
+        Call SheetHelper.aXta_KeyDwn(XtaSet1, e, 11, False, False)
 
     End Sub
 
@@ -180,7 +180,7 @@ Public Class BarcodeVerificationForm
     '******************************************************************************
     Private Sub XtaSet1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles XtaSet1.KeyPress
 
-        Call SheetHelper.aXta_KeyPrs(e)
+        Call SheetHelper.aXta_KeyPrs(e, False)
 
     End Sub
 

@@ -635,8 +635,8 @@ Public Class ClassSettingsForm
             .ClipboardXpdHed = SheetHelper.GetClipboardText(ExtendedSheet, 1, 1, 1, 4, 1)
             .XpdImeEnabled = SheetHelper.bXta_Get(ExtendedSheet, 2, 1)
             ' Combo item 1 becomes a stored 0.
-            .XpdKtaCount = SheetHelper.GetComboIndex(ExtendedSheet, 3, 2) - 1
-            .XpdCmaEnabled = SheetHelper.bXta_Get(ExtendedSheet, 4, 2)
+            .XpdKtaCount = SheetHelper.GetComboIndex(ExtendedSheet, 3, 3) - 1
+            .XpdCmaEnabled = SheetHelper.bXta_Get(ExtendedSheet, 4, 3)
 
             .bNumZero = SheetHelper.bXta_Get(XtaGen1, 1, 1)
             .SirCopEnabled = SheetHelper.bXta_Get(XtaGen1, 1, 2)

@@ -47,7 +47,7 @@ Partial Module DataLoader
     '             ExistsMatch()  : 資格１グリッドの作成
     '             LoadSearchResults()  : 資格ヘッダーファイルの作成
     '             LoadSchedule()  : 資格データファイルの作成
-    Public Function RunDataOperation(ByVal qKnd As String, ByVal nCtl As Integer, ByRef nRetNum As Integer) As Boolean
+    Public Function RunDataOperation(ByVal qKnd As String, ByVal nCtl As Integer, Optional ByRef nRetNum As Integer = 0) As Boolean
         RunDataOperation = False
 
         Dim nErr As Integer = 0

@@ -95,10 +95,10 @@ Module DocumentRenderHelpers
         ByRef oXpv As C1.Win.C1Preview.C1PrintPreviewControl, _
         ByRef sRetMarL As Single, _
         ByRef sRetMarT As Single, _
-        ByRef sRetMarR As Single, _
-        ByRef sRetMarB As Single, _
-        ByRef sRetWid As Single, _
-        ByRef sRetHei As Single _
+        Optional ByRef sRetMarR As Single = 0, _
+        Optional ByRef sRetMarB As Single = 0, _
+        Optional ByRef sRetWid As Single = 0, _
+        Optional ByRef sRetHei As Single = 0 _
         )
         '
         '               Control Printer Margin Get (Unit:mm).

@@ -154,7 +154,7 @@ Public Class ExtractionForm
  (ByVal sender As Object, ByVal e As System.EventArgs _
  ) Handles DataSheet.GotFocus
 
-        OnGotFocus(DataSheet)                                           'AAS 得フォ
+        SheetHelper.OnGotFocus(DataSheet)                                           'AAS 得フォ
 
     End Sub
     Private Sub DataSheet_KeyDown _

@@ -52,7 +52,7 @@ Public Class GroupPasswordForm
         aXta_ColWid(PasswordSheet)
     End Sub
     Private Sub XtaCHk1_GotFocus(sender As Object, e As EventArgs) Handles PasswordSheet.GotFocus                                                                 'GotFocus
-        OnGotFocus(PasswordSheet)
+        SheetHelper.OnGotFocus(PasswordSheet)
     End Sub
     Private Sub XtaCHk1_KeyDown(sender As Object, e As KeyEventArgs) Handles PasswordSheet.KeyDown                                                                'キー押
         Dim xEkc As Boolean = False         'エンターキー押されたか？(true=押された)
@@ -140,7 +140,7 @@ Public Class GroupPasswordForm
         End With
         InitializeSheet(PasswordSheet)                                          'スプレッドセルの初期化
 
-        aXta_FmtTxt(PasswordSheet, 1, 1, False, 60, True)                       'セルのテキスト形式
+        aXta_FmtTxt(PasswordSheet, 1, 2, False, 60, True)                       'セルのテキスト形式
         ClearColors(PasswordSheet, 1, 1, Color.Black, Color.Gainsboro, False)   '見出しクリア
         ClearColors(PasswordSheet, 1, 2, Color.Black, AppData.o1ClrEdt1, False) '入力欄クリア
 

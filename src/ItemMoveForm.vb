@@ -161,7 +161,7 @@ Public Class ItemMoveForm
     Handles ItemSheet.GotFocus
         'フォーカス設定時
 
-        Call OnGotFocus(Me.ItemSheet)                    '行選択色設定
+        Call SheetHelper.OnGotFocus(Me.ItemSheet)                    '行選択色設定
 
     End Sub
 

@@ -873,7 +873,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub XtaAaa1_GotFocus(sender As Object, e As EventArgs) Handles MainSheet.GotFocus
-        OnGotFocus(MainSheet)
+        SheetHelper.OnGotFocus(MainSheet)
     End Sub
     Private Sub XtaAaa1_KeyDown(sender As Object, e As KeyEventArgs) Handles MainSheet.KeyDown
         Dim zChgOk As Boolean
@@ -938,7 +938,7 @@ Partial Public Class MainForm
     Private Sub XtaNav1_ColumnWidthChanged(sender As Object, e As ResizedEventArgs) Handles XtaNav1.ColumnWidthChanged
     End Sub
     Private Sub XtaNav1_GotFocus(sender As Object, e As EventArgs) Handles XtaNav1.GotFocus
-        OnGotFocus(XtaNav1)
+        SheetHelper.OnGotFocus(XtaNav1)
     End Sub
     Private Sub XtaNav1_KeyDown(sender As Object, e As KeyEventArgs) Handles XtaNav1.KeyDown
         Dim bChgOk As Boolean

@@ -86,7 +86,7 @@ Public Class RangeSelectionForm
     '/*  Xta1  GotFocusイベント処理                                                */
     '/*----------------------------------------------------------------------------*/
     Private Sub XtaRge1_GotFocus(sender As Object, e As EventArgs) Handles RangeSheet.GotFocus
-        OnGotFocus(RangeSheet)
+        SheetHelper.OnGotFocus(RangeSheet)
     End Sub
     '/*----------------------------------------------------------------------------*/
     '/*  Xta1  KeyDownイベント処理                                                 */

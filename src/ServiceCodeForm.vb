@@ -45,7 +45,7 @@ Public Class ServiceCodeForm
     End Sub
     Private Sub XtaDko1_GotFocus1(sender As System.Object, e As System.EventArgs) Handles CustomerSheet.GotFocus
         ' CustomerSheetフォーカス取得時
-        OnGotFocus(CustomerSheet)
+        SheetHelper.OnGotFocus(CustomerSheet)
     End Sub
     Private Sub XtaDko1_KeyDown1(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles CustomerSheet.KeyDown
         ' 【キーダウン】→ Tabキー（[決定],[取消]へ）

@@ -493,7 +493,7 @@ Partial Friend Module SheetHelpers
                             ByVal qDteAge As String,
                             ByVal qDteYearS As String,
                             ByRef qRetAge As String,
-                            ByRef qRetYearS As String)
+                            Optional ByRef qRetYearS As String = "")
 
         Dim qY As Long = 0
         qRetAge = "－"

@@ -45,7 +45,7 @@ Public Class SortForm
     End Sub
 
     Private Sub DataSheet_GotFocus(sender As Object, e As System.EventArgs) Handles DataSheet.GotFocus
-        OnGotFocus(DataSheet)
+        SheetHelper.OnGotFocus(DataSheet)
     End Sub
 
     Private Sub DataSheet_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles DataSheet.KeyDown

@@ -68,21 +68,11 @@ Namespace C1.C1Preview
             If TypeOf oVal Is String Then
                 Dim qVal As String = CStr(oVal).Trim()
                 If qVal = "" Then Return Single.NaN
-                Dim sMul As Single = 1
-                Dim qLow As String = qVal.ToLowerInvariant()
-                If qLow.EndsWith("mm") Then
-                    qVal = qVal.Substring(0, qVal.Length - 2)
-                ElseIf qLow.EndsWith("cm") Then
-                    qVal = qVal.Substring(0, qVal.Length - 2) : sMul = 10
-                ElseIf qLow.EndsWith("in") Then
-                    qVal = qVal.Substring(0, qVal.Length - 2) : sMul = MmPerInch
-                ElseIf qLow.EndsWith("pt") Then
-                    qVal = qVal.Substring(0, qVal.Length - 2) : sMul = MmPerInch / 72
-                End If
+                If qVal.EndsWith("mm", StringComparison.OrdinalIgnoreCase) Then qVal = qVal.Substring(0, qVal.Length - 2)
                 Dim dVal As Double
                 If Double.TryParse(qVal, NumberStyles.Float, CultureInfo.InvariantCulture, dVal) OrElse
                    Double.TryParse(qVal, NumberStyles.Float, CultureInfo.CurrentCulture, dVal) Then
-                    Return CSng(dVal) * sMul
+                    Return CSng(dVal)
                 End If
                 Return Single.NaN
             End If
@@ -138,7 +128,6 @@ Namespace C1.C1Preview
                     Case PaperKind.B4 : sPprW = 257 : sPprH = 364      ' JIS B4
                     Case PaperKind.B5 : sPprW = 182 : sPprH = 257      ' JIS B5
                     Case PaperKind.JapanesePostcard : sPprW = 100 : sPprH = 148
-                    Case PaperKind.Letter : sPprW = 215.9F : sPprH = 279.4F
                     Case PaperKind.Custom                              ' Width/Height で決める
                 End Select
             End Set

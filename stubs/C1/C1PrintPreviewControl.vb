@@ -359,6 +359,16 @@ Namespace C1.Win.C1Preview
             Me.Controls.Add(oBar)
         End Sub
 
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                ' 画面に載せていない部品
+                PreviewOutlineView.Dispose()
+                PreviewTextSearchPanel.Dispose()
+                PreviewThumbnailView.Dispose()
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 

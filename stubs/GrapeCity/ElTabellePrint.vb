@@ -182,9 +182,12 @@ Namespace GrapeCity.Win.ElTabelleSheet.Editors
                     If s <> "" AndAlso "ABCDabcd".IndexOf(s(0)) < 0 Then s = "A" & s & "A"
             End Select
             Dim scale = Math.Max(1, CInt(Math.Round(dpi / 96.0)))
+            ' one module = 2 dots at 96 dpi (about 0.5 mm at any dpi)
             Dim w As New ZXing.BarcodeWriter()
             w.Format = fmt
-            w.Options = New ZXing.Common.EncodingOptions() With {.Margin = 4 * scale, .PureBarcode = Not message, .Height = Math.Max(20, dpi \ 2), .Width = 1}
+            w.Options = New ZXing.Common.EncodingOptions() With {.Margin = 4, .PureBarcode = True, .Height = 1, .Width = 1}
+            Dim nModules = w.Encode(s).Width
+            w.Options = New ZXing.Common.EncodingOptions() With {.Margin = 8 * scale, .PureBarcode = Not message, .Height = Math.Max(20, dpi \ 2), .Width = nModules * 2 * scale}
             Dim bmp = w.Write(s)
             bmp.SetResolution(dpi, dpi)
             Return bmp

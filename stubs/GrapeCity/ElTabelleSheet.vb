@@ -12,7 +12,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
     <ToolboxItem(True)>
     Public Class Sheet
-        Inherits Control
+        Inherits ContainerControl
         Implements ISupportInitialize
 
         ' ---- model ----
@@ -428,12 +428,9 @@ Namespace GrapeCity.Win.ElTabelleSheet
                         c1 = 0 : c2 = ColumnList.Count - 1
                         r1 = 0 : r2 = RowList.Count - 1
                 End Select
+                ' the part of the range inside the grid (an empty range changes nothing)
                 c1 = Math.Max(0, c1) : r1 = Math.Max(0, r1)
                 c2 = Math.Min(c2, ColumnList.Count - 1) : r2 = Math.Min(r2, RowList.Count - 1)
-                If c1 > c2 OrElse r1 > r2 Then
-                    ' out of the grid: let the single-cell check throw
-                    CellAt(oCellRange.FirstColumn, oCellRange.FirstRow, False)
-                End If
             Else
                 c1 = oCellPos.Column : r1 = oCellPos.Row
                 c2 = c1 : r2 = r1
@@ -590,14 +587,15 @@ Namespace GrapeCity.Win.ElTabelleSheet
         ' ================================================================
         ' Blocks
         ' ================================================================
-        ' Writes texts at CellRange's top-left cell; outer index = column, inner = row.
+        ' Writes texts at CellRange's top-left cell: one inner array per row (outer index = row,
+        ' inner = column), the shape aXta_SetClpFlx builds from clipboard lines.
         Public WriteOnly Property TextBlock As String()()
             Set(value As String()())
                 WriteBlock(value, True)
             End Set
         End Property
 
-        ' Writes values at CellRange's top-left cell; outer index = column, inner = row.
+        ' Writes values at CellRange's top-left cell, shaped as TextBlock.
         Public WriteOnly Property ValueBlock As Object()()
             Set(value As Object()())
                 WriteBlock(value, False)
@@ -611,13 +609,13 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Dim r0 = oCellRange.FirstRow
             For i = 0 To a.Length - 1
                 Dim inner = TryCast(a(i), Object())
-                If inner Is Nothing OrElse c0 + i >= ColumnList.Count Then Continue For
+                If inner Is Nothing OrElse r0 + i >= RowList.Count Then Continue For
                 For j = 0 To inner.Length - 1
-                    If r0 + j >= RowList.Count Then Exit For
+                    If c0 + j >= ColumnList.Count Then Exit For
                     If bText Then
-                        SetCellText(c0 + i, r0 + j, If(inner(j) Is Nothing, "", CStr(inner(j))), False)
+                        SetCellText(c0 + j, r0 + i, If(inner(j) Is Nothing, "", CStr(inner(j))), False)
                     Else
-                        SetCellValue(c0 + i, r0 + j, inner(j), False)
+                        SetCellValue(c0 + j, r0 + i, inner(j), False)
                     End If
                 Next
             Next
@@ -697,10 +695,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                     If dc < 0 OrElse dr < 0 OrElse dc >= ColumnList.Count OrElse dr >= RowList.Count Then Continue For
                     Dim s = buf(i, j)
                     Dim d = CellAt(dc, dr, s IsNot Nothing)
-                    If d Is Nothing Then
-                        If mode <> DataTransferMode.Format Then Continue For
-                        Continue For
-                    End If
+                    If d Is Nothing Then Continue For       ' empty onto empty
                     If mode = DataTransferMode.Value OrElse mode = DataTransferMode.All Then d.Value = If(s Is Nothing, Nothing, s.Value)
                     If mode = DataTransferMode.Format OrElse mode = DataTransferMode.All Then
                         If s Is Nothing Then d.ClearFormat() Else d.CopyFormatFrom(s)
@@ -1118,6 +1113,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                     AddHandler oTextBox.KeyDown, AddressOf EditBox_KeyDown
                     AddHandler oTextBox.KeyPress, AddressOf EditBox_KeyPress
                     AddHandler oTextBox.KeyUp, AddressOf EditBox_KeyUp
+                    AddHandler oTextBox.MouseDown, AddressOf EditBox_MouseDown
                     oTextBox.Visible = False
                     oGrid.Controls.Add(oTextBox)
                 End If
@@ -1323,6 +1319,17 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Return n
         End Function
 
+        ' The first click of a double click opened the edit box; the second lands in it.
+        Friend dLastCellClick As DateTime = DateTime.MinValue
+
+        Private Sub EditBox_MouseDown(sender As Object, e As MouseEventArgs)
+            If e.Button <> MouseButtons.Left OrElse Not IsEditing Then Return
+            If (DateTime.Now - dLastCellClick).TotalMilliseconds <= SystemInformation.DoubleClickTime Then
+                dLastCellClick = DateTime.MinValue
+                RaiseCellDoubleClick(nEditCol, nEditRow)
+            End If
+        End Sub
+
         Private Sub EditBox_KeyUp(sender As Object, e As KeyEventArgs)
             OnKeyUp(e)
         End Sub
@@ -1470,7 +1477,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
             End Set
         End Property
 
-        Public Property ProcessTabKey As Boolean
+        Public Shadows Property ProcessTabKey As Boolean
         Public Property HighlightEditText As Boolean
         Public Property EditType As EditType = ElTabelleSheet.EditType.SingleClick
         Public Property ViewMode As ViewMode = ElTabelleSheet.ViewMode.Normal
@@ -1523,12 +1530,17 @@ Namespace GrapeCity.Win.ElTabelleSheet
             End Set
         End Property
 
+        ' RowHeader: a click picks the whole row.
         Public Property SelectionType As SelectionType
             Get
                 Return oGrid.eSelectionType
             End Get
             Set(value As SelectionType)
                 oGrid.eSelectionType = value
+                Try
+                    oGrid.SelectionMode = If(value = ElTabelleSheet.SelectionType.RowHeader, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
+                Catch ex As Exception
+                End Try
             End Set
         End Property
 

@@ -231,31 +231,31 @@ Namespace GrapeCity.Win.ElTabelleSheet
             eStyle = style
         End Sub
 
-        Public ReadOnly Property FirstColumn As Integer
+        Friend ReadOnly Property FirstColumn As Integer
             Get
                 Return nCol1
             End Get
         End Property
 
-        Public ReadOnly Property FirstRow As Integer
+        Friend ReadOnly Property FirstRow As Integer
             Get
                 Return nRow1
             End Get
         End Property
 
-        Public ReadOnly Property LastColumn As Integer
+        Friend ReadOnly Property LastColumn As Integer
             Get
                 Return nCol2
             End Get
         End Property
 
-        Public ReadOnly Property LastRow As Integer
+        Friend ReadOnly Property LastRow As Integer
             Get
                 Return nRow2
             End Get
         End Property
 
-        Public ReadOnly Property Style As RangeStyle
+        Friend ReadOnly Property Style As RangeStyle
             Get
                 Return eStyle
             End Get
@@ -266,8 +266,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
     ' Looks only (kept, not drawn)
     ' ------------------------------------------------------------------
     Public Class BorderLine
-        Public ReadOnly Property Color As Color
-        Public ReadOnly Property Style As BorderLineStyle
+        Friend ReadOnly Property Color As Color
+        Friend ReadOnly Property Style As BorderLineStyle
 
         Public Sub New(ByVal c As Color, ByVal s As BorderLineStyle)
             Color = c
@@ -276,8 +276,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
     End Class
 
     Public Class GridLine
-        Public ReadOnly Property Style As GridLineStyle
-        Public ReadOnly Property Color As Color
+        Friend ReadOnly Property Style As GridLineStyle
+        Friend ReadOnly Property Color As Color
 
         Public Sub New(ByVal s As GridLineStyle, ByVal c As Color)
             Style = s
@@ -289,9 +289,9 @@ Namespace GrapeCity.Win.ElTabelleSheet
     ' Sort / shortcuts
     ' ------------------------------------------------------------------
     Public Class SortItem
-        Public ReadOnly Property Index As Integer
-        Public ReadOnly Property CaseSensitive As Boolean
-        Public ReadOnly Property Order As SortOrder
+        Friend ReadOnly Property Index As Integer
+        Friend ReadOnly Property CaseSensitive As Boolean
+        Friend ReadOnly Property Order As SortOrder
 
         Public Sub New(ByVal index As Integer, ByVal caseSensitive As Boolean, ByVal order As SortOrder)
             Me.Index = index
@@ -301,8 +301,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
     End Class
 
     Public Class ShortCut
-        Public ReadOnly Property Key As Keys
-        Public ReadOnly Property Actions As KeyAction()
+        Friend ReadOnly Property Key As Keys
+        Friend ReadOnly Property Actions As KeyAction()
 
         Public Sub New(ByVal key As Keys, ByVal actions As KeyAction())
             Me.Key = key
@@ -353,7 +353,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Public ReadOnly Property Position As Position
         Public ReadOnly Property CellEvent As EventArgs
 
-        Public Sub New(ByVal name As CellNotifyEvents, ByVal position As Position, ByVal cellEvent As EventArgs)
+        Friend Sub New(ByVal name As CellNotifyEvents, ByVal position As Position, ByVal cellEvent As EventArgs)
             Me.Name = name
             Me.Position = position
             Me.CellEvent = cellEvent
@@ -365,7 +365,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Public ReadOnly Property Position As Position
         Public Property Value As Object
 
-        Public Sub New(ByVal position As Position)
+        Friend Sub New(ByVal position As Position)
             Me.Position = position
         End Sub
     End Class
@@ -374,18 +374,18 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Inherits EventArgs
         Public ReadOnly Property Position As Position
 
-        Public Sub New(ByVal position As Position)
+        Friend Sub New(ByVal position As Position)
             Me.Position = position
         End Sub
     End Class
 
     Public Class LeaveCellEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Position As Position
-        Public ReadOnly Property NewPosition As Position
-        Public Property Cancel As Boolean
+        Friend ReadOnly Property Position As Position
+        Friend ReadOnly Property NewPosition As Position
+        Friend Property Cancel As Boolean
 
-        Public Sub New(ByVal position As Position, ByVal newPosition As Position)
+        Friend Sub New(ByVal position As Position, ByVal newPosition As Position)
             Me.Position = position
             Me.NewPosition = newPosition
         End Sub
@@ -393,9 +393,9 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
     Public Class ResizedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Index As Integer
+        Friend ReadOnly Property Index As Integer
 
-        Public Sub New(ByVal index As Integer)
+        Friend Sub New(ByVal index As Integer)
             Me.Index = index
         End Sub
     End Class
@@ -404,7 +404,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Inherits EventArgs
         Public ReadOnly Property Position As Position
 
-        Public Sub New(ByVal position As Position)
+        Friend Sub New(ByVal position As Position)
             Me.Position = position
         End Sub
     End Class

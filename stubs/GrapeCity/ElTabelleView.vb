@@ -548,6 +548,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 oSheet.ActivateCell(e.ColumnIndex, e.RowIndex)
             End If
             oSheet.RaiseCellClick(e.ColumnIndex, e.RowIndex)
+            oSheet.dLastCellClick = DateTime.Now
             If kind = CellKind.Combo AndAlso oSheet.CanEdit(e.ColumnIndex, e.RowIndex) Then
                 oSheet.BeginEdit(Nothing)
             ElseIf oSheet.EditType = EditType.SingleClick AndAlso kind = CellKind.Text AndAlso ModifierKeys = Keys.None Then
