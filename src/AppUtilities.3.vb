@@ -1054,5 +1054,83 @@ Partial Module AppUtilities
 
     End Function
 
+    '+********************************************************+
+    '| Name  : フォルダ削除                                   |
+    '| Prm   : I/ 削除フォルダパス                            |
+    '|         O/ エラー番号 (0:エラーなし)     省略可        |
+    '|         O/ エラーメッセージ              省略可        |
+    '| Rtn   : 終了コード (True:正常終了 False:異常終了)      |
+    '| Remark:フォルダ下のファイル・フォルダも削除            |
+    '|        フォルダ存否に関係なくtrue                      |
+    '+********************************************************+
+    Function b_FolDel(ByVal qPth As String,
+                      Optional ByRef nRetErr As Integer = 0,
+                      Optional ByRef qRetErr As String = "") As Boolean    'ret True:OK False:NG
+
+        b_FolDel = True
+
+        Try
+            If System.IO.Directory.Exists(qPth) Then
+                System.IO.Directory.Delete(qPth, True)
+            End If
+
+        Catch oExcept As Exception
+            With Err()
+                nRetErr = .Number
+                qRetErr = .Description
+            End With
+            b_FolDel = False
+            Exit Function
+        End Try
+
+    End Function
+
+    '+********************************************************+
+    '| Name  : フォルダ作成                                   |
+    '| Prm   : I/ 作成フォルダパス                            |
+    '|         O/ エラー番号 (0:エラーなし)     省略可        |
+    '|         O/ エラーメッセージ              省略可        |
+    '| Rtn   : 終了コード (True:正常終了 False:異常終了)      |
+    '| Remark:途中のフォルダも作成、既にあればそのままtrue    |
+    '+********************************************************+
+    Function b_FolMak(ByVal qPth As String,
+                      Optional ByRef nRetErr As Integer = 0,
+                      Optional ByRef qRetErr As String = "") As Boolean    'ret True:OK False:NG
+
+        b_FolMak = True
+
+        Try
+            System.IO.Directory.CreateDirectory(qPth)
+
+        Catch oExcept As Exception
+            With Err()
+                nRetErr = .Number
+                qRetErr = .Description
+            End With
+            b_FolMak = False
+            Exit Function
+        End Try
+
+    End Function
+
+    Public Function d_Cchg(ByVal qNum As String) As Double
+        '数値（倍精度）（型判定なし/null時は0）
+
+        Dim dRet As Double = 0 '戻り
+        Try
+            ' Text that CDbl rejects under the current culture also returns 0.
+            Select Case qNum
+                Case "", Nothing
+                Case Else
+                    dRet = CDbl(qNum)
+            End Select
+        Catch ex As Exception
+            '失敗
+        End Try
+
+        Return dRet
+
+    End Function
+
 
 End Module

@@ -1,5 +1,64 @@
 Partial Module AppUtilities
 
+    Public Function n_Cchg(ByVal qNum As String) As Integer
+        '数値（整数）（型判定なし/null時は0）
+
+        Dim nRet As Integer = 0 '戻り
+        Try
+            ' CInt reads the text as a number and rounds it, so "1500.4" gives 1500. Text that
+            ' CInt rejects, or a value outside Integer, returns 0.
+            Select Case qNum
+                Case "", Nothing
+                Case Else
+                    nRet = CInt(qNum)
+            End Select
+        Catch ex As Exception
+            '失敗
+        End Try
+
+        Return nRet
+
+    End Function
+    Public Function n_ClpRowS(ByVal qClp As String) As Integer
+        'クリップボード行数取得（末尾の改行は行に数えない/空白時は0）
+
+        Dim nRet As Integer = 0 '戻り値
+
+        Try
+            If qClp <> "" Then
+                nRet = n_TxtRowS(qClp)
+                If qClp.EndsWith(CrLf) Then nRet -= 1
+            End If
+        Catch ex As Exception
+        End Try
+
+        '戻り値
+        Return nRet
+    End Function
+    Public Function n_Dte(ByVal qDte As String) As Integer
+        '日付取得（返却：0なし、正常（yyyymmdd））
+        'nowの場合は当日。日付として読めない文字列は0
+
+        Dim tme As DateTime
+        Dim nDteRet As Integer = 0 '戻り
+
+        Select Case LCase(qDte)
+            Case "now"
+                tme = Now
+            Case Else
+                ' IsDate and CDate read the text under the current culture ("2017/03/30",
+                ' Date.ToString). Blank or other text returns 0.
+                If IsDate(qDte) = False Then Return nDteRet
+                tme = CDate(qDte)
+        End Select
+
+        '戻り設定
+        nDteRet = tme.Year * 10000 + tme.Month * 100 + tme.Day
+
+        Return nDteRet
+
+    End Function
+
     ''' <summary>
     ''' On success, qRetFolA holds the entries in indices 1 to the returned count, index 0 is
     ''' unused, and the upper bound is count+1. On failure it returns -1 and fills nRetErr and

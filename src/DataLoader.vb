@@ -243,7 +243,7 @@ Partial Module DataLoader
             Select Case qKnd
                 Case "aax"
                     ' Only "aax" is handled. Any other key leaves the result False.
-                    bZzf_New = bZzf_NewAax(qRetDat, nErr, qErr)
+                    bZzf_New = CreateNewRecord(qRetDat, nErr, qErr)
             End Select
             If bZzf_New = True Then Exit Do
             If RetryDialog.b_ErrRetry(nErr, "ファイルエラー", qErr) = False Then Exit Do
@@ -271,7 +271,7 @@ Partial Module DataLoader
         If SheetHelpers.HeaderState.nHedNot = 0 Then bNot = False
         If bNot = True Then
             Do
-                If bZzf_NotChk(bRet, qGet, nErr, qErr) = True Then Exit Do
+                If CheckDuplicateValue(bRet, qGet, nErr, qErr) = True Then Exit Do
                 If RetryDialog.b_ErrRetry(nErr, "ファイルエラー", qErr) = False Then Exit Function
             Loop
             ' When bRet is True, bZzf_NotChk matched an existing value, which comes back in qGet

@@ -444,11 +444,9 @@ Module DocumentRenderHelpers
         Dim oImaa As ImageAlign = Nothing
         qClx = "" : qCly = "" : qWidImg = "" : qHeiImg = ""
         Try
-            ' This replaces whatever the clipboard held with the image. Clipboard calls need an
-            ' STA thread and a clipboard not held by another process; otherwise they throw and the
-            ' function returns False. The image drawn is the copy read back, not oImg itself.
-            Clipboard.SetImage(oImg)
-            qClink = Clipboard.GetImage
+            ' The image object itself is drawn. Passing it through the clipboard (SetImage, then
+            ' GetImage) gave back Nothing under Mono, so the image never reached the page.
+            qClink = oImg
             oImaa = New ImageAlign(ImageAlignHorzEnum.Left, ImageAlignVertEnum.Top, _
                 bStretch, bStretch, bStretch, False, False)
             qClx = CStr(sX)

@@ -506,6 +506,54 @@ ErrTxt:
     End Sub
 
     '**********************************************************
+    '*  共通 : マスタ呼出／登録／編集
+    '*
+    '*  qKnd  : 呼出元（aab:基本入力 aah:履歴入力 chg:一覧変更
+    '*          scc:条件抽出一覧変更 sci:条件検索指定 xpd:拡張入力）
+    '*  nCol, nRow : 呼出元のセル位置（１～）  qVal : セルの値（登録用）
+    '*  処理は呼出元が設定した MasterData.MasterPrice（1:呼出 2:登録 3:編集）
+    '**********************************************************
+    Public Sub aZzc_Mas(ByVal qKnd As String, ByVal nCol As Integer, ByVal nRow As Integer, ByVal qVal As String)
+        Dim nHed As Integer = 0                                     '基本入力の項目番号（1～36）
+
+        With DataLoader.MasterData
+            .MasterEntry = False                                    '選択なし
+            .MasterSelection = ""
+            .nLen = 60                                              '文字項目の桁数
+            ' Master files are kob5xm<kind><class>.msx: kinds 1001-1036 are the 36 text items of
+            ' basic entry, 2001-2004 the text columns 3-6 of history entry (LegacyConverter and
+            ' ExportMasterFiles use the same numbers), 3001 the text column of extended input.
+            Select Case qKnd
+                Case "aab" : nHed = nRow                            '行＝項目
+                Case "chg", "scc" : nHed = nCol - 2                 '3～38列＝項目1～36
+                Case "sci" : nHed = nCol                            '条件項目（1～36）
+                Case "aah"
+                    .MasterKind = 2000 + (nCol - 2)
+                    .MasterHeader = HeaderState.AahHeaderNames(nCol)
+                    .MasterIme = HeaderState.AahImeEnabled(nCol)
+                Case "xpd"
+                    .MasterKind = 3001
+                    .MasterHeader = HeaderState.ExportHeaderNames(1)
+                    .MasterIme = HeaderState.ExportImeEnabled
+            End Select
+            If nHed <> 0 Then
+                If nHed < 1 Or nHed > 36 Then : Exit Sub : End If   '文字項目以外はマスタなし
+                .MasterKind = 1000 + nHed
+                .MasterHeader = HeaderState.HeaderNames(nHed)
+                .MasterIme = HeaderState.ImeEnabled(nHed)
+            End If
+            ' No class chosen yet: start from the class of the current group.
+            If .MasterClass = 0 Then .MasterClass = Groups(o1App.nGrpNow).ClassNumber
+        End With
+
+        Select Case DataLoader.MasterData.MasterPrice
+            Case 1 : CallMaster()                                   'マスタ呼出
+            Case 2 : aZzc_MasReg(qVal)                              'マスタ登録
+            Case 3 : EditMaster()                                   'マスタ編集
+        End Select
+    End Sub
+
+    '**********************************************************
     '*  共通 : マスタ呼出
     '**********************************************************
     Private Sub CallMaster()
@@ -764,6 +812,127 @@ Exi__:
         FindInListSheet = bFnd
     End Function
 
+    '**********************************************************
+    '*  ファイル : グループ変更
+    '**********************************************************
+    Public Sub aZzc_SelGrp()
+
+        '条件検索が掛かっていれば解除
+        If ReleaseSearch("グループ変更") = False Then : Exit Sub : End If
+
+        ResetSelectionState()                                       'グループ選択の初期処理
+        SelectionState.Kind = "grp"                                 'グループ選択フラグ
+        SelectionState.Selected = o1App.nGrpNow                     '現在のグループ
+        DialogLauncher.RunCommand("sel1", "")                       'セレクト画面へ
+        If SelectionState.Entered = False Then : Exit Sub : End If
+        If SelectionState.Selected = o1App.nGrpNow Then : Exit Sub : End If
+
+        o1App.nGrpNow = SelectionState.Selected                     'アプリ内作業グループ
+        ' LoadDataFile asks the new group's password (CheckGroupPassword "chk"). A wrong or missing
+        ' password, like a file error, ends the program there, as at startup.
+        If LoadDataFile() = False Then
+            AppData.q1Flw = "abt" : DialogLauncher.MainWindow.Close()
+        End If
+    End Sub
+
+    '**********************************************************
+    '*  表示 : 最新の情報に更新
+    '*  bMnu : True=メニュ（条件検索が掛かっていれば解除を問い合わせる）
+    '*         False=他の処理の後の再表示
+    '**********************************************************
+    Public Sub aZzc_Rfl(ByVal bMnu As Boolean)
+        Dim qIdz As String = ""
+        Dim nRow As Integer = 0
+        Dim nRowS As Integer = 0
+
+        ' Reloading clears the search marks, so the menu first releases a set condition search.
+        If bMnu = True Then
+            If ReleaseSearch("最新の情報に更新") = False Then : Exit Sub : End If
+        End If
+
+        '現在の顧客
+        qIdz = GetCurrentId()
+        nRow = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1
+
+        If LoadDataFile() = False Then
+            AppData.q1Flw = "abt" : DialogLauncher.MainWindow.Close()
+            Exit Sub
+        End If
+
+        ' The same customer is found by its key. If it is gone, the same row number is kept.
+        With DialogLauncher.SplashWindow.GridSheet
+            nRowS = .MaxRows
+            For n As Integer = 1 To nRowS
+                If AppData.q1AasA(86, n) = qIdz Then : nRow = n : Exit For : End If
+            Next
+            If nRow > nRowS Then nRow = nRowS
+            If nRow < 1 Then nRow = 1
+            SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow)
+        End With
+        aZzc_NavDsp()
+    End Sub
+
+    '**********************************************************
+    '*  表示 : 地図表示
+    '**********************************************************
+    Public Sub aZzc_Map()
+        ' MapForm builds the address from the basic-entry sheet and shows the map.
+        DialogLauncher.RunCommand("map1", "")
+    End Sub
+
+    '**********************************************************
+    '*  ヘルプ : サイト表示
+    '*  bCnf : True=ブラウザ起動前に問い合わせる
+    '**********************************************************
+    Public Sub aZzc_Sit(ByVal bCnf As Boolean, ByVal qUrl As String)
+        Dim nRetErr As Integer = 0
+        Dim qRetErr As String = ""
+
+        If bCnf = True Then
+            AppUtilities.q0Msg = "弊社サイトを表示するため、ブラウザを起動します。" & vbCrLf & vbCrLf & _
+                "ブラウザを起動してよろしいですか？"
+            AppUtilities.q0Ttl = "■ サイト表示 ■"
+            If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then : Exit Sub : End If
+        End If
+
+        ' b_UrlExe catches the failure and returns its number and text.
+        If My.Forms.RetryDialog.b_UrlExe(qUrl, "", nRetErr, qRetErr) = False Then
+            AppUtilities.q0Msg = "ブラウザ起動中にエラーがありました。" & vbCrLf & vbCrLf & _
+                "エラー内容(" & nRetErr.ToString & ")： " & qRetErr & vbCrLf & vbCrLf & _
+                "インターネット接続環境等をご確認ください。"
+            AppUtilities.q0Ttl = "■ ブラウザ起動エラー ■"
+            AppUtilities.DummyCount = AppUtilities.n_MsgBox(4, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+        End If
+    End Sub
+
+    '**********************************************************
+    '*  共通 : [ENTER]／[TAB]キーのセル移動設定
+    '*  nKnd : 0=両方（初期値設定の保存後） 1=基本入力 2=履歴入力
+    '**********************************************************
+    Public Sub aZzc_KeyCelMve(ByVal nKnd As Integer)
+        Dim oXtaA As New List(Of GrapeCity.Win.ElTabelleSheet.Sheet)
+
+        If nKnd = 0 Or nKnd = 1 Then oXtaA.Add(DialogLauncher.AboutWindow.XtaAab1)
+        If nKnd = 0 Or nKnd = 2 Then oXtaA.Add(DialogLauncher.HelpWindow.Grid)
+
+        ' The local settings Tab キーでセル移動 / Enter キーでセル移動 are applied the way
+        ' SheetHelper.InitializeSheet applies bCelTab / CellEnterKey in mode 11.
+        For Each oXta As GrapeCity.Win.ElTabelleSheet.Sheet In oXtaA
+            With oXta
+                .ProcessTabKey = DataLoader.LocalSettings.bChkMveTab
+                If DataLoader.LocalSettings.MoveEntryChecked = True Then
+                    .ShortCuts.Add(New GrapeCity.Win.ElTabelleSheet.ShortCut(Keys.Enter, _
+                                   New GrapeCity.Win.ElTabelleSheet.KeyAction() {GrapeCity.Win.ElTabelleSheet.KeyAction.MoveNextLeft}))
+                    .ShortCuts.Add(New GrapeCity.Win.ElTabelleSheet.ShortCut(Keys.Enter Or Keys.Shift, _
+                                   New GrapeCity.Win.ElTabelleSheet.KeyAction() {GrapeCity.Win.ElTabelleSheet.KeyAction.MovePreviousRight}))
+                Else
+                    .ShortCuts.Remove(Keys.Enter)
+                    .ShortCuts.Remove(Keys.Enter Or Keys.Shift)
+                End If
+            End With
+        Next
+    End Sub
+
 
 #Region "印刷系"
     '**********************************************************
@@ -784,18 +953,130 @@ Exi__:
                 CachedValue = PrintData.PrinterSettings.PrinterName                    '現在のプリンター名保存
 
                 ' Only a failed switch returns False. Call 2 and any other nOdr return True.
-                If AppUtilities.b_PrtChgWMI() = False Then : GoTo Exi__ : End If
+                If SystemHelpers.SelectDefaultPrinterWmi() = False Then : GoTo Exi__ : End If
 
             Case 2
                 ' The restore result is kept in DummyFlag and not checked.
-                AppUtilities.DummyFlag = AppUtilities.b_PrtSetWMI(CachedValue)
+                AppUtilities.DummyFlag = SystemHelpers.bSrt_PrtSetWMI(CachedValue)
         End Select
 
         ChangePrinter = True
 Exi__:
     End Function
 
+    '**********************************************************
+    '*  印刷 :　印刷／ＰＤＦ出力
+    '*  nKnd : 1=印刷 2=ＰＤＦ出力（作成済みの印刷ドキュメントを出力）
+    '**********************************************************
+    Public Sub aZzc_PrnPdf(ByRef oXpv As C1.Win.C1Preview.C1PrintPreviewControl, _
+                           ByRef oXpd As C1.C1Preview.C1PrintDocument, _
+                           ByVal nKnd As Integer)
+        Dim nRetErr As Integer = 0
+        Dim qRetErr As String = ""
+        Dim qFil As String = ""
+
+        Select Case nKnd
+            Case 1                     '印刷
+                Try
+                    With oXpv.PreviewPane
+                        '部数、白黒印刷（印刷前の指定）
+                        .PrinterSettings.Copies = CShort(Math.Max(1, PrintPreviewHelper.Settings.CopySheets))
+                        .PrinterSettings.DefaultPageSettings.Color = Not DataLoader.LocalSettings.bPrnMono
+                        If AppData.b1PrnPrt = True Then
+                            ' 印刷前の「プリンタを選択」: the print dialog picks the printer.
+                            .Print()
+                        Else
+                            oXpd.Print(.PrinterSettings)                    '既定のプリンタ
+                        End If
+                    End With
+                Catch ex As Exception
+                    AppUtilities.q0Msg = "印刷中にエラーがありました。" & vbCrLf & vbCrLf & _
+                        "エラー内容： " & ex.Message & vbCrLf & vbCrLf & _
+                        "プリンタの設定等をご確認ください。"
+                    AppUtilities.q0Ttl = "■ 印刷エラー ■"
+                    AppUtilities.DummyCount = AppUtilities.n_MsgBox(4, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+                End Try
+
+            Case 2                     'ＰＤＦ出力
+                Select Case PrintPreviewHelper.Settings.nKndOut
+                    Case 2 : qFil = "一覧.pdf"
+                    Case 3 : qFil = "情報.pdf"
+                    Case Else : qFil = "宛名.pdf"
+                End Select
+                If AppUtilities.ShowSaveFileDialog(31, DataLoader.LocalSettings.FolderDio, qFil, qFil) = False Then : Exit Sub : End If
+
+                aZzc_Msg(True, "ＰＤＦ出力中です・・・")
+                ' ExportPdf opens the written file afterwards. A failure may be retried.
+                Do While DocumentRenderHelpers.ExportPdf(oXpd, DataLoader.LocalSettings.bChkPdfDetail, qFil, nRetErr, qRetErr) = False
+                    If My.Forms.RetryDialog.b_ErrRetry(nRetErr, "ＰＤＦ出力エラー", qRetErr) = False Then : Exit Do : End If
+                Loop
+                aZzc_Msg(False, "しばらくお待ちください…")
+        End Select
+    End Sub
+
 #End Region
+
+    '*******************************************************
+    '*  Ｎａｖ移動（移動メニュ、ナビゲーション）
+    '*  11:最初 12:前にジャンプ 13:前 21:後 22:後にジャンプ 23:最後
+    '*  31:前の条件検索合致 32:後の条件検索合致
+    '*******************************************************
+    Public Sub aZzc_NavMov(ByVal nKnd As Integer)
+        Dim nRowNow As Integer = 0
+        Dim nRow As Integer = 0
+        Dim nRowS As Integer = 0
+        Dim nJmp As Integer = 0
+        Dim nUse As Integer = 0
+        Dim qKnd As String = AppData.q1AaaKnd
+
+        With DialogLauncher.SplashWindow.GridSheet
+            nRowS = .MaxRows
+            nRowNow = .ActivePosition.Row + 1
+        End With
+        If nRowS = 0 Then : Exit Sub : End If
+
+        'ジャンプ移動の行数（初期値設定）
+        nJmp = DataLoader.LocalSettings.JumpAasIndex
+        If nJmp < 1 Then nJmp = o1Max.MaxJumpAas
+
+        Select Case nKnd
+            Case 11 : nRow = 1
+            Case 12 : nRow = nRowNow - nJmp
+            Case 13 : nRow = nRowNow - 1
+            Case 21 : nRow = nRowNow + 1
+            Case 22 : nRow = nRowNow + nJmp
+            Case 23 : nRow = nRowS
+            Case 31, 32
+                nRow = nZzc_NavMovSch(nKnd, nRowNow)
+                If nRow = 0 Then : Exit Sub : End If           '合致なし（メッセージ表示済）
+            Case Else : Exit Sub
+        End Select
+        If nRow < 1 Then nRow = 1
+        If nRow > nRowS Then nRow = nRowS
+        If nRow = nRowNow Then : Exit Sub : End If
+
+        ' In basic or history entry the current customer is saved (or not) first, and the
+        ' customer on the new row is then locked and loaded as the list's Enter does.
+        If qKnd <> "aas" Then
+            If ConfirmSaveChanges() = False Then : Exit Sub : End If
+            AppUtilities.DummyFlag = DataLoader.HandleUniqueUsage(3, "aax", 0)     '排他解除
+        End If
+
+        With DialogLauncher.SplashWindow.GridSheet
+            SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, .ActivePosition.Column + 1, nRow)
+        End With
+        aZzc_NavDsp()
+
+        If qKnd <> "aas" Then
+            If DataLoader.HandleUniqueUsage(1, "aax", nUse) = False Then nUse = 1
+            If nUse = 1 Then
+                ' The customer is in use elsewhere (or the lock failed): back to the list.
+                DialogLauncher.MainWindow.ResolveCategory("aas")
+            ElseIf LoadAaxFile() = True Then
+                If qKnd = "aah" Then aZzc_AahRow(5) '最後の履歴行の次行に移動
+            End If
+        End If
+    End Sub
 
     '*******************************************************
     '*  Ｎａｖ前後件移動（条件　検索）
