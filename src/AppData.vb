@@ -103,6 +103,10 @@ Module AppData
         '＜グループ・見出し・クラス・画面の配列＞
         Call aZza_IniAry()
 
+        '＜クラス・グループ・見出し・列幅・印刷書式の初期値＞（共通ファイルを新規作成するときは、
+        '　この値で作成する）
+        Call aZza_IniDat()
+
         '＜ファイル＞（パスは PrepareDatabases の先頭の aZzc_SetMdb で設定。共通ファイルが
         '　あれば ini／hed／prs を読み込み、なければ作成して初期値を保存する）
         If DataLoader.PrepareDatabases(New GrapeCity.Win.Buttons.GcLabel) = False Then GoTo EndRtn
@@ -121,6 +125,10 @@ Module AppData
             .ClipboardImportCombo = ""
             .qClpExpChk1 = ""
             .qClpExpChk2 = ""
+            ' 基本入力・履歴入力・拡張入力の列幅（各画面と「情報」印刷が読む。画面の初期幅と同じ）
+            .ClipboardAabWidth = DataLoader.o1ColA(1).AabClipboardWidth
+            .ClipboardAahWidth = DataLoader.o1ColA(1).AahClipboardWidth
+            .ClipboardXpdWidth = DataLoader.o1ColA(1).XpdClipboardWidth
         End With
         If DataLoader.LoadData("lcl") = False Then GoTo EndRtn
         If DataLoader.LoadData("col") = False Then GoTo EndRtn
@@ -326,6 +334,175 @@ EndRtn:
         ReDim q1ImpA(73, 1)
 
     End Sub
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：クラス・グループ・見出し・列幅・印刷書式の初期値
+    '　機能説明：共通ファイル（kob5x000.mdb）がないときは、この値で ini／hed／prs を作成する
+    '　　　　　　（PrepareDatabases）。あるときは、読み込んだ値で置き換わる。
+    '　　　　　　クリップボード形式（１行１項目、行末は vbCrLf）は、aZzc_ClpDiv と
+    '　　　　　　初期値設定（クラス・グループ）・項目設定の各シートが読み書きする形と同じ。
+    '-------------------------------------------------------------------------------
+    Private Sub aZza_IniDat()
+
+        Dim n As Integer = 0
+        Dim nCla As Integer = 0
+        Dim qClp As String = ""
+        Dim qW As String = ""
+        Dim qNmeA(20) As String
+        Dim qClpA(20) As String
+
+        ' クラス名・グループのクラス・グループ名
+        With DataLoader.IniData
+            .ClipboardClass = ""
+            For n = 1 To SheetHelpers.o1Max.MaxClasses
+                .ClipboardClass &= "＜クラス－" & StrConv(n.ToString, VbStrConv.Wide) & "＞" & vbCrLf
+            Next
+            .ClipboardGroupClass = ""
+            .ClipboardGroupName = ""
+            For n = 1 To SheetHelpers.o1Max.MaxGroups
+                .ClipboardGroupClass &= "1" & vbCrLf
+                .ClipboardGroupName &= "＜グループ－" & StrConv(n.ToString, VbStrConv.Wide) & "＞" & vbCrLf
+            Next
+        End With
+
+        ' 見出し（項目設定）：どのクラスも同じ
+        For nCla = 1 To SheetHelpers.o1Max.MaxClasses
+            With DataLoader.Headers(nCla)
+                ' 基本入力：文字１～３６（一覧表示は文字１～１０）
+                .ClipboardAas1 = ""
+                .ClipboardHed1 = ""
+                .ClipboardIme = ""
+                For n = 1 To 36
+                    .ClipboardAas1 &= (n <= 10).ToString & vbCrLf
+                    .ClipboardHed1 &= "文字" & StrConv(n.ToString, VbStrConv.Wide) & vbCrLf
+                    .ClipboardIme &= True.ToString & vbCrLf
+                Next
+                ' 日付１～１２・数値１～１２・チェック１～１２
+                .ClipboardAas2 = ""
+                .ClipboardHed2 = ""
+                For n = 1 To 36
+                    .ClipboardAas2 &= False.ToString & vbCrLf
+                    Select Case n
+                        Case 1 To 12
+                            .ClipboardHed2 &= "日付" & StrConv(n.ToString, VbStrConv.Wide) & vbCrLf
+                        Case 13 To 24
+                            .ClipboardHed2 &= "数値" & StrConv((n - 12).ToString, VbStrConv.Wide) & vbCrLf
+                        Case Else
+                            .ClipboardHed2 &= "チェック" & StrConv((n - 24).ToString, VbStrConv.Wide) & vbCrLf
+                    End Select
+                Next
+                ' 数値１～１２：小数桁なし、カンマ編集
+                .ClipboardNumKta = ""
+                .ClipboardNumCma = ""
+                For n = 1 To 12
+                    .ClipboardNumKta &= "小数桁０" & vbCrLf
+                    .ClipboardNumCma &= True.ToString & vbCrLf
+                Next
+                ' 履歴入力：チェック・日付・文字１～４・数値１～２（ＩＭＥは文字、小数桁・カンマは数値の行だけ）
+                .ClipboardAahDsp = ""
+                For n = 1 To 8
+                    .ClipboardAahDsp &= True.ToString & vbCrLf
+                Next
+                .ClipboardAahHed = "チェック" & vbCrLf & "日付" & vbCrLf _
+                                 & "文字１" & vbCrLf & "文字２" & vbCrLf & "文字３" & vbCrLf & "文字４" & vbCrLf _
+                                 & "数値１" & vbCrLf & "数値２" & vbCrLf
+                .ClipboardAahIme = vbCrLf & vbCrLf _
+                                 & True.ToString & vbCrLf & True.ToString & vbCrLf & True.ToString & vbCrLf & True.ToString & vbCrLf
+                .ClipboardAahKta = vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf _
+                                 & "小数桁０" & vbCrLf & "小数桁０" & vbCrLf
+                .ClipboardAahCma = vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf & vbCrLf _
+                                 & True.ToString & vbCrLf & True.ToString & vbCrLf
+                ' 拡張入力：文字・日付・数値・チェック
+                .ClipboardXpdHed = "文字" & vbCrLf & "日付" & vbCrLf & "数値" & vbCrLf & "チェック" & vbCrLf
+                .XpdImeEnabled = True
+                .XpdKtaCount = 0
+                .XpdCmaEnabled = True
+                ' 一般
+                .bNumZero = False
+                .SirCopEnabled = False
+                .AahAasEnabled = False
+                ' 項目の割り当て（0：なし）
+                .nHedNot = 0
+                .nHedNotX = 0
+                .HedBcdCount = 0
+                .HedBcdXCount = 0
+                .nHedZip = 0
+                .HedAdrCount = 0
+                .HedSir1Count = 0
+                .HedSir2Count = 0
+                .HedSir3Count = 0
+                .HedCtiCount = 0
+                .HedMalCount = 0
+                .HedMalXCount = 0
+                .nHedUrl = 0
+                .HedAdr1Count = 0
+                .HedAdr2Count = 0
+                .HedAdr3Count = 0
+                .nHedAge = 0
+                .nHedYearS = 0
+            End With
+        Next
+
+        ' 列幅（pixel、タブ区切り・末尾タブあり。各画面の初期幅と同じ）
+        ' 一覧：結果・かな・文字１～３６・日付１～１２・数値１～１２・チェック１～１２・履歴等・ID（86列）
+        qClp = ""
+        For n = 1 To 86
+            Select Case n
+                Case 1 : qW = "40"
+                Case 2 : qW = "80"
+                Case 3 To 38 : qW = "100"
+                Case 63 To 74 : qW = "60"
+                Case 86 : qW = "120"
+                Case Else : qW = "90"
+            End Select
+            qClp &= qW & vbTab
+        Next
+        For nCla = 1 To SheetHelpers.o1Max.MaxClasses
+            With DataLoader.o1ColA(nCla)
+                .AasClipboardWidth = qClp
+                .AabClipboardWidth = "120" & vbTab & "260" & vbTab & "60" & vbTab & "0" & vbTab & "0" & vbTab & "0" & vbTab _
+                                   & "120" & vbTab & "140" & vbTab & "60" & vbTab & "60" & vbTab & "160" & vbTab
+                .AahClipboardWidth = "50" & vbTab & "100" & vbTab & "150" & vbTab & "150" & vbTab _
+                                   & "150" & vbTab & "150" & vbTab & "100" & vbTab & "110" & vbTab
+                .XpdClipboardWidth = "300" & vbTab & "110" & vbTab & "110" & vbTab & "70" & vbTab
+            End With
+        Next
+
+        ' 印刷書式（書式１～２０）・印刷一覧・印刷情報
+        For n = 1 To 20
+            Call aZza_IniPrs(1, n, qNmeA(n), qClpA(n))
+        Next
+        With DataLoader.NameValues
+            .Name01 = qNmeA(1) : .ClipboardName01 = qClpA(1)
+            .Name02 = qNmeA(2) : .ClipboardName02 = qClpA(2)
+            .Name03 = qNmeA(3) : .ClipboardName03 = qClpA(3)
+            .Name04 = qNmeA(4) : .ClipboardName04 = qClpA(4)
+            .Name05 = qNmeA(5) : .ClipboardName05 = qClpA(5)
+            .Name06 = qNmeA(6) : .ClipboardName06 = qClpA(6)
+            .Name07 = qNmeA(7) : .ClipboardName07 = qClpA(7)
+            .Name08 = qNmeA(8) : .ClipboardName08 = qClpA(8)
+            .Name09 = qNmeA(9) : .ClipboardName09 = qClpA(9)
+            .Name10 = qNmeA(10) : .ClipboardName10 = qClpA(10)
+            .Name11 = qNmeA(11) : .ClipboardName11 = qClpA(11)
+            .Name12 = qNmeA(12) : .ClipboardName12 = qClpA(12)
+            .Name13 = qNmeA(13) : .ClipboardName13 = qClpA(13)
+            .Name14 = qNmeA(14) : .ClipboardName14 = qClpA(14)
+            .Name15 = qNmeA(15) : .ClipboardName15 = qClpA(15)
+            .Name16 = qNmeA(16) : .ClipboardName16 = qClpA(16)
+            .Name17 = qNmeA(17) : .ClipboardName17 = qClpA(17)
+            .Name18 = qNmeA(18) : .ClipboardName18 = qClpA(18)
+            .Name19 = qNmeA(19) : .ClipboardName19 = qClpA(19)
+            .Name20 = qNmeA(20) : .ClipboardName20 = qClpA(20)
+            .ItiName = "一覧"
+            Call aZza_IniPrs(2, 0, "", .ClipboardItiName)
+            .JhoName = "情報"
+            Call aZza_IniPrs(3, 0, "", .ClipboardJhoName)
+        End With
+
+        ' クラス名・グループ・見出しの状態（HeaderState）に分解
+        Call SheetHelpers.aZzc_ClpDiv()
+
+    End Sub
 #End Region
 
 #Region "レジストリ"
@@ -396,20 +573,133 @@ EndRtn:
     '　引数　　：nKnd --- 1：印刷書式、2：一覧設定、3：情報設定
     '　　　　　　nRow --- 書式番号（nKnd 1 のみ）
     '　戻り値　：qRetPrtNme --- 書式名（nKnd 1 のみ）
-    '　　　　　　qRetClp    --- 設定値（クリップボード形式）
-    '　機能説明：既定値は空欄（各セルの初期値）。書式は、名前（２行目）だけを入れる。
+    '　　　　　　qRetClp    --- 設定値（クリップボード形式：印刷値設定シートの行ごと、列はタブ区切り）
+    '　機能説明：行の順は印刷値設定シート（書式 96 行、一覧 17 行、情報 28 行）の行見出しと同じ。
+    '　　　　　　列は、データ・先頭のみ・ネット・左・上・右・下・サイズ・色・フォント名・文字サイズ・
+    '　　　　　　太字・下線・斜体・予備（座標・サイズは mm、色は "RRRGGGBBB"）。
+    '　　　　　　書式は A4 縦のタック（2×6 枚）に文字１～３、一覧は A4 横、情報は A4 縦。
     '-------------------------------------------------------------------------------
     Public Sub aZza_IniPrs(ByVal nKnd As Integer, ByVal nRow As Integer, ByRef qRetPrtNme As String, ByRef qRetClp As String)
+
+        Dim n As Integer = 0
+        Dim oBld As New System.Text.StringBuilder
 
         qRetClp = ""
 
         Select Case nKnd
-            Case 1
+            Case 1                                                                      '印刷書式
                 qRetPrtNme = "書式" & StrConv(nRow.ToString, VbStrConv.Wide)
-                qRetClp = vbCrLf & qRetPrtNme
+                With oBld
+                    .Append(qZza_PrsRow("ＭＳ Ｐゴシック"))                              '共通フォント名
+                    .Append(qZza_PrsRow(qRetPrtNme))                                    '書式名
+                    .Append(qZza_PrsRow(""))                                            'メモ
+                    .Append(qZza_PrsRow("Ａ４縦"))                                      '用紙
+                    .Append(qZza_PrsRow("2"))                                           'タック横数（枚）
+                    .Append(qZza_PrsRow("6"))                                           'タック縦数（枚）
+                    .Append(qZza_PrsRow("90"))                                          'タック１枚幅（mm）
+                    .Append(qZza_PrsRow("45"))                                          'タック１枚高（mm）
+                    .Append(qZza_PrsRow("0"))                                           'タック間横隙間（mm）
+                    .Append(qZza_PrsRow("0"))                                           'タック間縦隙間（mm）
+                    .Append(qZza_PrsRow("", False, 10, 10))                             '印刷開始座標
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "192192192")) 'タック枠
+                    .Append(qZza_PrsRow(False.ToString))                                '郵便切手等
+                    .Append(qZza_PrsRow(False.ToString))                                '郵便番号前３桁枠
+                    .Append(qZza_PrsRow(False.ToString))                                '郵便番号後４桁枠
+                    .Append(qZza_PrsRow(False.ToString))                                '郵便番号
+                    .Append(qZza_PrsRow(False.ToString))                                '行
+                    ' 文字１～３６（文字１～３を印刷）、日付１～１２、数値１～１２、チェック１～１２、
+                    ' 一般バーコード、郵便バーコード、履歴行数、履歴チェック数、履歴最後日付、履歴累計数値、更新日
+                    For n = 1 To 79
+                        Select Case n
+                            Case 1 To 3
+                                .Append(qZza_PrsRow(True.ToString, False, 8, 8 + (n - 1) * 10, 85, 0, 0, "000000000", 11))
+                            Case Else
+                                .Append(qZza_PrsRow(False.ToString))
+                        End Select
+                    Next
+                End With
+
+            Case 2                                                                      '印刷一覧
+                With oBld
+                    .Append(qZza_PrsRow("ＭＳ Ｐゴシック"))                              '共通フォント名
+                    .Append(qZza_PrsRow("一覧"))                                        '名称
+                    .Append(qZza_PrsRow(""))                                            'メモ
+                    .Append(qZza_PrsRow("Ａ４横"))                                      '用紙
+                    .Append(qZza_PrsRow("20"))                                          '１ページ顧客数
+                    .Append(qZza_PrsRow("0.4mm"))                                       '外枠罫線
+                    .Append(qZza_PrsRow("0.2mm"))                                       '内枠罫線
+                    .Append(qZza_PrsRow("", False, 5, 5))                               '印刷開始座標
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 14, True)) 'タイトル
+                    .Append(qZza_PrsRow("全ページに表示", False, 240, 0))                'ページ
+                    .Append(qZza_PrsRow("", True, 0, 0, 0, 0, 0, "192192192"))          '見出し背景
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 9)) '見出し
+                    .Append(qZza_PrsRow("", False, 0, 12))                              '最初の行
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 7))                      '行間
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 0, "255255255"))         '奇数行背景
+                    .Append(qZza_PrsRow("", True, 0, 0, 0, 0, 0, "240248255"))          '偶数行背景
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 0, "000000000", 9))      'データ
+                End With
+
+            Case 3                                                                      '印刷情報
+                With oBld
+                    .Append(qZza_PrsRow("ＭＳ Ｐゴシック"))                              '共通フォント名
+                    .Append(qZza_PrsRow("情報"))                                        '名称
+                    .Append(qZza_PrsRow(""))                                            'メモ
+                    .Append(qZza_PrsRow("Ａ４縦"))                                      '用紙
+                    .Append(qZza_PrsRow("40"))                                          '１ページ「拡張入力」行数
+                    .Append(qZza_PrsRow(False.ToString, False, 0, 12, 190, 262, 0, "000000000", 9)) '「画像管理」
+                    .Append(qZza_PrsRow("2"))                                           '「画像管理」横数
+                    .Append(qZza_PrsRow("40"))                                          '１ページ「履歴入力」行数
+                    .Append(qZza_PrsRow("0.4mm"))                                       '外枠罫線
+                    .Append(qZza_PrsRow("0.2mm"))                                       '内枠罫線
+                    .Append(qZza_PrsRow("", False, 5, 5))                               '印刷開始座標
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 14, True)) 'タイトル
+                    .Append(qZza_PrsRow("全ページに表示", False, 160, 0))                'ページ
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 12, 0, 0, 6))          '「基本入力」（行間）
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 9)) '「基本入力」見出し
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 0, "000000000", 9))      '「基本入力」データ
+                    .Append(qZza_PrsRow(False.ToString))                                '「基本入力」画像
+                    .Append(qZza_PrsRow(False.ToString))                                '「基本入力」予備情報
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 234, 169, 274, 5, "000000000", 9)) '覚書入力
+                    .Append(qZza_PrsRow(False.ToString, False, 0, 234, 169, 274, 5, "000000000", 9)) '覚書予備
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 12, 0, 0, 6))          '「履歴入力」（行間）
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 9)) '「履歴入力」見出し
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 0, "000000000", 9))      '「履歴入力」データ
+                    .Append(qZza_PrsRow("70%"))                                         '「履歴入力」幅拡大縮小率
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 12, 0, 0, 6))          '「拡張入力」（行間）
+                    .Append(qZza_PrsRow(True.ToString, False, 0, 0, 0, 0, 0, "000000000", 9)) '「拡張入力」見出し
+                    .Append(qZza_PrsRow("", False, 0, 0, 0, 0, 0, "000000000", 9))      '「拡張入力」データ
+                    .Append(qZza_PrsRow("100%"))                                        '「拡張入力」幅拡大縮小率
+                End With
         End Select
 
+        qRetClp = oBld.ToString
+
     End Sub
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：印刷設定の１行（15 列、タブ区切り、行末 vbCrLf）
+    '　引数　　：qDat --- データ、bNet --- ネット、sL／sT／sR／sB --- 座標（mm）、sSiz --- サイズ、
+    '　　　　　　qClr --- 色、sFnt --- 文字サイズ、bBold --- 太字（先頭のみ・下線・斜体はなし、
+    '　　　　　　フォント名は空で共通フォント名）
+    '-------------------------------------------------------------------------------
+    Private Function qZza_PrsRow(ByVal qDat As String, _
+                        Optional ByVal bNet As Boolean = False, _
+                        Optional ByVal sL As Single = 0, _
+                        Optional ByVal sT As Single = 0, _
+                        Optional ByVal sR As Single = 0, _
+                        Optional ByVal sB As Single = 0, _
+                        Optional ByVal sSiz As Single = 0, _
+                        Optional ByVal qClr As String = "000000000", _
+                        Optional ByVal sFnt As Single = 10, _
+                        Optional ByVal bBold As Boolean = False) As String
+
+        Return qDat & vbTab & False.ToString & vbTab & bNet.ToString _
+             & vbTab & sL.ToString & vbTab & sT.ToString & vbTab & sR.ToString & vbTab & sB.ToString _
+             & vbTab & sSiz.ToString & vbTab & qClr & vbTab & "" & vbTab & sFnt.ToString _
+             & vbTab & bBold.ToString & vbTab & False.ToString & vbTab & False.ToString & vbTab & "" & vbCrLf
+
+    End Function
 #End Region
 
 End Module
