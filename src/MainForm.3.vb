@@ -482,7 +482,7 @@ Partial Public Class MainForm
                 '
                 With HelpWindow
                     Select Case .ActiveControl.Name
-                        Case "Grid"
+                        Case "XtaAah1"
                             '----------------------------------------------------------
                             '  テーブルの初期化
                             '----------------------------------------------------------

@@ -31,7 +31,7 @@ Partial Class SheetForm
         '
         Me.Grid.Data = CType(resources.GetObject("XtaAah1.Data"), GrapeCity.Win.ElTabelleSheet.SheetData)
         Me.Grid.Location = New System.Drawing.Point(16, 16)
-        Me.Grid.Name = "Grid"
+        Me.Grid.Name = "XtaAah1"
         Me.Grid.Size = New System.Drawing.Size(632, 312)
         Me.Grid.TabIndex = 3
         '
