@@ -468,9 +468,13 @@ EndRtn:
             End With
         Next
 
-        ' 印刷書式（書式１～２０）・印刷一覧・印刷情報
+        ' 印刷書式（書式１～印刷書式数。印刷値設定が保存するのも、この数だけ）・印刷一覧・印刷情報
         For n = 1 To 20
-            Call aZza_IniPrs(1, n, qNmeA(n), qClpA(n))
+            qNmeA(n) = ""
+            qClpA(n) = ""
+            If n <= SheetHelpers.o1Max.MaxPrefectures Then
+                Call aZza_IniPrs(1, n, qNmeA(n), qClpA(n))
+            End If
         Next
         With DataLoader.NameValues
             .Name01 = qNmeA(1) : .ClipboardName01 = qClpA(1)

@@ -444,9 +444,10 @@ Module DocumentRenderHelpers
         Dim oImaa As ImageAlign = Nothing
         qClx = "" : qCly = "" : qWidImg = "" : qHeiImg = ""
         Try
-            ' The image object itself is drawn. Passing it through the clipboard (SetImage, then
-            ' GetImage) gave back Nothing under Mono, so the image never reached the page.
-            qClink = oImg
+            ' A copy of the image is drawn, since callers dispose oImg right after this call. The
+            ' copy is made directly: a pass through the clipboard (SetImage, then GetImage) gave
+            ' back Nothing under Mono, so the image never reached the page.
+            qClink = CType(oImg.Clone, Image)
             oImaa = New ImageAlign(ImageAlignHorzEnum.Left, ImageAlignVertEnum.Top, _
                 bStretch, bStretch, bStretch, False, False)
             qClx = CStr(sX)
