@@ -106,7 +106,6 @@ Partial Class BulkCopyDialog
         Me.StartNumeric.Name = "StartNumeric"
         Me.StartNumeric.Size = New System.Drawing.Size(120, 20)
         Me.StartNumeric.TabIndex = 2
-        Me.StartNumeric.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.StartNumeric.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'DigitsLabel
@@ -128,7 +127,6 @@ Partial Class BulkCopyDialog
         Me.DigitsNumeric.Name = "DigitsNumeric"
         Me.DigitsNumeric.Size = New System.Drawing.Size(56, 20)
         Me.DigitsNumeric.TabIndex = 4
-        Me.DigitsNumeric.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.DigitsNumeric.Value = New Decimal(New Integer() {8, 0, 0, 0})
         '
         'CopyRadioButton

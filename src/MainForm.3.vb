@@ -217,6 +217,14 @@ Partial Public Class MainForm
         '----------------------------------------------------------------------
         q1AaaKnd = qKnd
         '
+        ' 表示した子ウインドウをアクティブにして、その表（アクティブコントロール）にフォーカスを移す
+        Select Case qKnd
+            Case "aas" : SplashWindow.Activate()
+            Case "aab" : AboutWindow.Activate()
+            Case "aah" : HelpWindow.Activate()
+        End Select
+        Call FocusActiveControl()
+        '
     End Sub
 #End Region
 

@@ -1,0 +1,91 @@
+Imports System.Threading
+Imports Deposits
+
+''' <summary>
+''' Starts the program once for all tests, as its Sub Main does, on an empty data folder (the program's folder),
+''' with its message loop on a thread of its own. Tests act on the program through OnUi (runs on that thread and
+''' waits) and Post (runs there without waiting, for actions that open a modal dialog), and find dialogs with WaitForm.
+''' </summary>
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public ReadOnly DataFolder As String = Path.GetDirectoryName(GetType(MainForm).Assembly.Location)
+    Public MainWindow As MainForm
+    Private ReadOnly oThr As Thread
+
+    Public Sub New()
+        For Each q In Directory.GetFiles(DataFolder, "kob5*.*").Where(Function(f) Not f.EndsWith(".exe") AndAlso Not f.EndsWith(".pdb") AndAlso Not f.EndsWith(".config"))
+            File.Delete(q)
+        Next
+        If Directory.Exists(Path.Combine(DataFolder, "img")) Then Directory.Delete(Path.Combine(DataFolder, "img"), True)
+        oThr = New Thread(Sub() AppData.Main())
+        oThr.SetApartmentState(ApartmentState.STA)
+        oThr.IsBackground = True
+        oThr.Start()
+        MainWindow = WaitForm(Of MainForm)(Function(f) f.Visible AndAlso SplashVisible(f), 120)
+    End Sub
+
+    Private Shared Function SplashVisible(ByVal f As MainForm) As Boolean
+        Return f.MdiChildren.OfType(Of DepositSelectionForm)().Any(Function(c) c.GridSheet.Visible)
+    End Function
+
+    ''' <summary>Runs on the program's thread and waits for the result.</summary>
+    Public Function OnUi(Of T)(ByVal fn As Func(Of T)) As T
+        Return CType(MainWindow.Invoke(fn), T)
+    End Function
+
+    Public Sub OnUi(ByVal act As Action)
+        MainWindow.Invoke(act)
+    End Sub
+
+    ''' <summary>Runs on the program's thread without waiting (the action may open a modal dialog).</summary>
+    Public Sub Post(ByVal act As Action)
+        MainWindow.BeginInvoke(act)
+    End Sub
+
+    ''' <summary>Waits until an open form of type T fits the condition, and returns it.</summary>
+    Public Function WaitForm(Of T As Form)(Optional ByVal fits As Func(Of T, Boolean) = Nothing, Optional ByVal nSec As Integer = 30) As T
+        Dim dEnd = DateTime.Now.AddSeconds(nSec)
+        Do
+            Dim oFnd As T = Nothing
+            Try
+                If MainWindow Is Nothing Then
+                    oFnd = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) fits Is Nothing OrElse fits(f))
+                Else
+                    oFnd = OnUi(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (fits Is Nothing OrElse fits(f))))
+                End If
+            Catch ex As InvalidOperationException
+            End Try
+            If oFnd IsNot Nothing Then Return oFnd
+            If DateTime.Now > dEnd Then Throw New TimeoutException("no " & GetType(T).Name)
+            Thread.Sleep(200)
+        Loop
+    End Function
+
+    ''' <summary>Answers the next message box with its Yes/OK button (or No) and returns its text.</summary>
+    Public Function Answer(Optional ByVal bYes As Boolean = True) As String
+        Dim oMsg = WaitForm(Of MessageDialog)()
+        Return OnUi(Function()
+                        Dim q = oMsg.MessageLabel.Text
+                        If bYes Then
+                            If oMsg.YesButton.Visible Then oMsg.YesButton.PerformClick() Else oMsg.OkButton.PerformClick()
+                        Else
+                            If oMsg.NoButton.Visible Then oMsg.NoButton.PerformClick() Else oMsg.CancelCommandButton.PerformClick()
+                        End If
+                        Return q
+                    End Function)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Post(Sub() MainWindow.Close())
+            oThr.Join(30000)
+        Catch ex As Exception
+        End Try
+    End Sub
+End Class
+
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
