@@ -217,13 +217,12 @@ Partial Public Class MainForm
         '----------------------------------------------------------------------
         q1AaaKnd = qKnd
         '
-        ' 表示した子ウインドウをアクティブにして、その表（アクティブコントロール）にフォーカスを移す
+        ' 表示した子ウインドウの表にフォーカスを移す
         Select Case qKnd
-            Case "aas" : SplashWindow.Activate()
-            Case "aab" : AboutWindow.Activate()
-            Case "aah" : HelpWindow.Activate()
+            Case "aas" : SplashWindow.GridSheet.Focus()
+            Case "aab" : AboutWindow.XtaAab1.Focus()
+            Case "aah" : HelpWindow.Grid.Focus()
         End Select
-        Call FocusActiveControl()
         '
     End Sub
 #End Region
