@@ -119,6 +119,11 @@ Module AppData
         Catch ex As Exception
         End Try
 
+        '＜初期メニュ＞（Shift キーを押しながら起動したとき。閉じると起動を続ける）
+        If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
+            Call DialogLauncher.RunCommand("fst1", "")
+        End If
+
         ' ローカル設定・列幅・独自メーラ本文（ローカル設定ファイルがないときも、そのまま保存
         ' できるように、クリップボード形式の値は空で始める）
         With DataLoader.LocalSettings

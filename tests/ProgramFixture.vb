@@ -23,7 +23,15 @@ Public Class ProgramFixture
         oThr.IsBackground = True
         oThr.Start()
         MainWindow = WaitForm(Of MainForm)(Function(f) f.Visible AndAlso SplashVisible(f), 120)
+        ' an empty group gets its first customer file, with a message
+        StartMessage = Answer()
+        Dim dEnd = DateTime.Now.AddSeconds(30)
+        Do While OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows) = 0 AndAlso DateTime.Now < dEnd
+            Thread.Sleep(200)
+        Loop
     End Sub
+
+    Public ReadOnly StartMessage As String
 
     Private Shared Function SplashVisible(ByVal f As MainForm) As Boolean
         Return f.MdiChildren.OfType(Of DepositSelectionForm)().Any(Function(c) c.GridSheet.Visible)
