@@ -80,7 +80,162 @@ Public Class ScreenTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AutoBackupAfterSaveAndAutoRestoreFromTheFirstMenu()
+        Dim qBak = Path.Combine(P.DataFolder, "kob5x001.bak")
+        Dim nRowS = ListRows()
+        DeleteBackups()
+        Try
+            ' a start that has saved nothing leaves no backup behind (the end of Sub Main)
+            P.OnUi(Sub() AppData.n1BakAuto = 0)
+            P.OnUi(Sub() SheetHelpers.aZzc_BakResA("bak"))
+            Assert.False(File.Exists(qBak))
+            ' ファイル>保存 in 基本入力, then the end of the program backs up every group file
+            P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+            Screen("aab")
+            P.Post(Sub() P.MainWindow.SaveFileMenuItem.PerformClick())
+            Until(Function() P.OnUi(Function() AppData.n1BakAuto) = 1, "saved")
+            P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+            Screen("aas")
+            P.OnUi(Sub() SheetHelpers.aZzc_BakResA("bak"))
+            For Each q In {"kob5x000.bak", "kob5x001.bak", "kob5x002.bak"}
+                Assert.True(File.Exists(Path.Combine(P.DataFolder, q)), q)
+            Next
+            Assert.Equal(CInt(Format(Now, "yyyyMMdd")), P.OnUi(Function() SheetHelpers.o1App.UpdateLevel))
+            ' 自動バックアップの間隔 ３日以上: a backup made today is not made again
+            File.Delete(qBak)
+            P.OnUi(Sub() DataLoader.LocalSettings.nCboBakAuto = 2)
+            P.OnUi(Sub() SheetHelpers.aZzc_BakResA("bak"))
+            Assert.False(File.Exists(qBak))
+            P.OnUi(Sub() DataLoader.LocalSettings.nCboBakAuto = 0)
+            P.OnUi(Sub() SheetHelpers.aZzc_BakResA("bak"))
+            ' a customer added after the backup is gone after 初期メニュ>自動リストア
+            AddCustomers(1)
+            RunFirstMenu(Sub(f) f.BtnRsa1.PerformClick(),
+                         Sub()
+                             Assert.Contains("自動リストア（復元）は", P.Answer())
+                             Assert.Contains("本日に自動バックアップしたＤＢファイルがあります", P.Answer())
+                             Assert.Contains("自動リストア（復元）を完了いたしました", P.Answer())
+                         End Sub)
+            Refresh()
+            Assert.Equal(nRowS, ListRows())
+        Finally
+            P.OnUi(Sub() DataLoader.LocalSettings.nCboBakAuto = 0)
+            DeleteLastCustomers(ListRows() - nRowS)
+            DeleteBackups()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ManualBackupToAFolderAndRestoreFromIt()
+        Dim qFol = Path.Combine(Path.GetTempPath(), "kob5bak-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(qFol)
+        Dim nRowS = ListRows()
+        Try
+            ' 初期メニュ>手動バックアップ to the chosen folder
+            RunFirstMenu(Sub(f) f.BtnBak1.PerformClick(),
+                         Sub()
+                             Assert.Contains("手動バックアップを実行します", P.Answer())
+                             PickFolder(qFol)
+                             Assert.Contains("「" & qFol & "」", P.Answer())
+                             Assert.Contains("手動バックアップを終了いたしました", P.Answer())
+                         End Sub)
+            For Each q In {"kob5x000.mdb", "kob5x001.mdb", "kob5x002.mdb"}
+                Assert.True(File.Exists(Path.Combine(qFol, q)), q)
+            Next
+            Assert.True(Directory.Exists(Path.Combine(qFol, "img")))
+            ' a customer added after the backup is gone after 手動リストア from that folder
+            AddCustomers(1)
+            RunFirstMenu(Sub(f) f.BtnRes1.PerformClick(),
+                         Sub()
+                             Assert.Contains("手動リストア（復元）は", P.Answer())
+                             Assert.Contains("手動リストア（復元）を実行します", P.Answer())
+                             PickFolder(qFol)
+                             Assert.Contains("から、ＤＢファイルを手動リストア", P.Answer())
+                             Assert.Contains("手動リストアを終了いたしました", P.Answer())
+                         End Sub)
+            Refresh()
+            Assert.Equal(nRowS, ListRows())
+        Finally
+            DeleteLastCustomers(ListRows() - nRowS)
+            Directory.Delete(qFol, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConversionAsksForTheOldFilesAndCountsUnreadableOnesAsFailures()
+        Dim qFol = Path.Combine(Path.GetTempPath(), "kob40-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(qFol)
+        Dim nRowS = ListRows()
+        Dim qNames = P.OnUi(Function() AppData.q1ClaA(1) & "/" & SheetHelpers.Groups(1).GroupName)
+        Try
+            RunFirstMenu(Sub(f) f.BtnCnv1.PerformClick(),
+                         Sub()
+                             Dim oCnv = P.WaitForm(Of FirstRunStepTwoDialog)()
+                             ' 『顧客番 4.0』 from a folder without its files
+                             P.OnUi(Sub() oCnv.FolderTextBox.Text = qFol)
+                             P.Post(Sub() oCnv.BtnEnt1.PerformClick())
+                             Assert.Contains("旧バージョンのデータ（kob40x00.mdb）がありません", P.Answer())
+                             ' files of that name that are no Jet data
+                             For Each q In {"kob40x00.mdb", "kob40x01.mdb"}
+                                 File.WriteAllText(Path.Combine(qFol, q), "not a database")
+                             Next
+                             P.Post(Sub() oCnv.BtnEnt1.PerformClick())
+                             Assert.Contains("コンバージョンします", P.Answer())
+                             Dim qEnd = P.Answer()
+                             Assert.Contains("コンバージョンを完了しました", qEnd)
+                             Assert.Contains("成功数： 0", qEnd)
+                             Assert.Contains("失敗数： 6", qEnd)
+                             Until(Function() P.OnUi(Function() oCnv.IsDisposed), "conversion closed")
+                         End Sub)
+            ' the data in use is left as it was
+            Refresh()
+            Assert.Equal(nRowS, ListRows())
+            Assert.Equal(qNames, P.OnUi(Function() AppData.q1ClaA(1) & "/" & SheetHelpers.Groups(1).GroupName))
+        Finally
+            Directory.Delete(qFol, True)
+        End Try
+    End Sub
+
 #Region "helpers"
+    ''' <summary>Chooses qFol in the folder dialog (Mono's FolderBrowserDialog) and clicks its OK.</summary>
+    Private Sub PickFolder(ByVal qFol As String)
+        Dim oFrm = P.WaitForm(Of Form)(Function(f) f.Controls.OfType(Of TreeView)().Any())
+        P.OnUi(Sub()
+                   Dim oTre = oFrm.Controls.OfType(Of TreeView)().First()
+                   Dim oDlg = CType(oTre.GetType().GetField("parentDialog", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oTre), FolderBrowserDialog)
+                   oDlg.SelectedPath = qFol
+                   Dim oOk = CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(oDlg), Button)
+                   oOk.Enabled = True
+                   oOk.PerformClick()
+               End Sub)
+    End Sub
+
+
+    Private Sub DeleteBackups()
+        For Each q In Directory.GetFiles(P.DataFolder, "kob5x*.bak")
+            File.Delete(q)
+        Next
+    End Sub
+
+    ''' <summary>表示>最新の情報に更新.</summary>
+    Private Sub Refresh()
+        P.OnUi(Sub() P.MainWindow.ViewRefreshMenuItem.PerformClick())
+    End Sub
+
+    ''' <summary>Opens the 初期メニュ (fst1, as a start with Shift held does), clicks one of its buttons, answers
+    ''' what that asks (answers), and closes the menu.</summary>
+    Private Sub RunFirstMenu(ByVal click As Action(Of FirstRunDialog), ByVal answers As Action)
+        P.Post(Sub() DialogLauncher.RunCommand("fst1", ""))
+        Dim oFst = P.WaitForm(Of FirstRunDialog)()
+        P.Post(Sub() click(oFst))
+        answers()
+        Until(Function() P.OnUi(Function() oFst.BtnClo1.Enabled), "menu done")
+        P.OnUi(Sub() oFst.BtnClo1.PerformClick())
+        Until(Function() P.OnUi(Function() oFst.IsDisposed), "menu closed")
+    End Sub
+
+
     Private Function ListRows() As Integer
         Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
     End Function
