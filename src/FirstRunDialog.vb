@@ -99,7 +99,9 @@ Public Class FirstRunDialog
                 Case "cnv"
                     DialogLauncher.RunCommand("fst2", "")                   'コンバージョン画面
                 Case "dko"
-                    DialogLauncher.RunCommand("fst5", "")                   'どこでも『顧客番』画面
+                    ' サービス利用期間がなければ、先にサービスコード入力（未体験は "000" で一週間）
+                    If SheetHelpers.IsLicenseValid() = False Then DialogLauncher.RunCommand("fst4", "")
+                    If SheetHelpers.IsLicenseValid() = True Then DialogLauncher.RunCommand("fst5", "")   'どこでも『顧客番』画面
             End Select
         Catch ex As Exception
             With Err()

@@ -197,7 +197,89 @@ Public Class ScreenTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PortableCopyToAFolderStandingForTheUsbDriveAndBack()
+        Dim qDrv = Path.Combine(Path.GetTempPath(), "kob5usb-" & Guid.NewGuid().ToString("N"))
+        Dim qDko = Path.Combine(qDrv, "DokoKob5")
+        Directory.CreateDirectory(qDrv)
+        Dim nRowS = ListRows()
+        Dim oApp = P.OnUi(Function() SheetHelpers.o1App)
+        Try
+            ' 初期メニュ>どこでも『顧客番』 in the trial: the service code comes first
+            RunFirstMenu(Sub(f) f.BtnDko1.PerformClick(),
+                         Sub()
+                             Dim oCod = P.WaitForm(Of ServiceCodeForm)()
+                             P.OnUi(Sub() SheetHelper.aXta_SetTxt(oCod.CustomerSheet, 1, 1, "123", 1))
+                             P.Post(Sub() oCod.BtnEnt1.PerformClick())
+                             Assert.Contains("サービスコードが不正です", P.Answer())
+                             P.OnUi(Sub() SheetHelper.aXta_SetTxt(oCod.CustomerSheet, 1, 1, "000", 1))
+                             P.Post(Sub() oCod.BtnEnt1.PerformClick())
+                             Dim oUsb = OpenUsbSync(qDrv)
+                             Assert.Contains("（あと" & 7 & "日）", P.OnUi(Function() SheetHelper.qXta_Get(oUsb.XtaUse1, 3, 1)))
+                             ' ＵＳＢへ更新 for both groups
+                             P.OnUi(Sub() oUsb.BtnAll1.PerformClick())
+                             P.Post(Sub() oUsb.BtnTou1.PerformClick())
+                             Assert.Contains("ＵＳＢへ更新を実行してよろしいですか", P.Answer())
+                             Assert.Contains("更新いたしました", P.Answer())
+                             P.OnUi(Sub() oUsb.BtnClo1.PerformClick())
+                         End Sub)
+            For Each q In {"kob5x001.mdb", "kob5x002.mdb", "dko1.lic", "Deposits.exe"}
+                Assert.True(File.Exists(Path.Combine(qDko, q)), q)
+            Next
+            ' group 1: a customer added here, the drive's file newer; group 2: the drive's file older
+            AddCustomers(1)
+            File.SetLastWriteTime(Path.Combine(qDko, "kob5x001.mdb"), Now.AddDays(1))
+            File.Copy(Path.Combine(P.DataFolder, "kob5x000.mdb"), Path.Combine(qDko, "kob5x002.mdb"), True)
+            File.SetLastWriteTime(Path.Combine(qDko, "kob5x002.mdb"), Now.AddDays(-2))
+            ' the service period now runs: straight to the drive list
+            RunFirstMenu(Sub(f) f.BtnDko1.PerformClick(),
+                         Sub()
+                             Dim oUsb = OpenUsbSync(qDrv)
+                             Assert.Equal("●", P.OnUi(Function() SheetHelper.qXta_Get(oUsb.GroupSheet, 8, 1)))
+                             Assert.Equal("●", P.OnUi(Function() SheetHelper.qXta_Get(oUsb.GroupSheet, 4, 2)))
+                             ' 最新に更新 for group 2, ＵＳＢから更新 for group 1
+                             P.OnUi(Sub() ClickCell(oUsb.GroupSheet, 0, 1))
+                             P.Post(Sub() oUsb.BtnNew1.PerformClick())
+                             Assert.Contains("最新に更新を実行してよろしいですか", P.Answer())
+                             Assert.Contains("更新いたしました", P.Answer())
+                             P.OnUi(Sub() ClickCell(oUsb.GroupSheet, 0, 1))
+                             P.OnUi(Sub() ClickCell(oUsb.GroupSheet, 0, 0))
+                             P.Post(Sub() oUsb.BtnFrm1.PerformClick())
+                             Assert.Contains("ＵＳＢから更新を実行してよろしいですか", P.Answer())
+                             Assert.Contains("更新いたしました", P.Answer())
+                             P.OnUi(Sub() oUsb.BtnClo1.PerformClick())
+                         End Sub)
+            Assert.Equal(File.ReadAllBytes(Path.Combine(P.DataFolder, "kob5x002.mdb")), File.ReadAllBytes(Path.Combine(qDko, "kob5x002.mdb")))
+            Refresh()
+            Assert.Equal(nRowS, ListRows())
+        Finally
+            P.OnUi(Sub()
+                       With SheetHelpers.o1App
+                           .nDkoUse = oApp.nDkoUse : .DkoExpired = oApp.DkoExpired : .DkoUserCount = oApp.DkoUserCount
+                           .ApnCode = oApp.ApnCode : .DkoPath = oApp.DkoPath
+                       End With
+                   End Sub)
+            DeleteLastCustomers(ListRows() - nRowS)
+            Directory.Delete(qDrv, True)
+        End Try
+    End Sub
+
 #Region "helpers"
+    ''' <summary>In the drive list (sel1 "drv") the first row is made to stand for qDrv; 決定, then the
+    ''' どこでも『顧客番』 window opens with its note.</summary>
+    Private Function OpenUsbSync(ByVal qDrv As String) As UsbSyncForm
+        Dim oSel = P.WaitForm(Of SelectionForm)(Function(f) f.SelectionSheet.Visible)
+        P.OnUi(Sub()
+                   SheetHelper.aXta_SetTxt(oSel.SelectionSheet, 1, 1, qDrv, 1)
+                   SheetHelper.MoveActive(oSel.SelectionSheet, 1, 1)
+               End Sub)
+        P.Post(Sub() oSel.BtnEnt1.PerformClick())
+        Assert.Contains("必要最小限の更新をおすすめいたします", P.Answer())
+        ' its Shown copies the program to the drive and then puts the cursor back
+        Return P.WaitForm(Of UsbSyncForm)(Function(f) f.Cursor Is Cursors.Default)
+    End Function
+
+
     ''' <summary>Chooses qFol in the folder dialog (Mono's FolderBrowserDialog) and clicks its OK.</summary>
     Private Sub PickFolder(ByVal qFol As String)
         Dim oFrm = P.WaitForm(Of Form)(Function(f) f.Controls.OfType(Of TreeView)().Any())
