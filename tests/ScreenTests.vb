@@ -247,6 +247,15 @@ Public Class ScreenTests
                              P.Post(Sub() oUsb.BtnFrm1.PerformClick())
                              Assert.Contains("ＵＳＢから更新を実行してよろしいですか", P.Answer())
                              Assert.Contains("更新いたしました", P.Answer())
+                             ' サービス延長: the one-week code is taken only once
+                             P.Post(Sub() oUsb.BtnUse1.PerformClick())
+                             Dim oCod = P.WaitForm(Of ServiceCodeForm)()
+                             Assert.False(P.OnUi(Function() oCod.XlbExp1.Visible))
+                             P.OnUi(Sub() SheetHelper.aXta_SetTxt(oCod.CustomerSheet, 1, 1, "000", 1))
+                             P.Post(Sub() oCod.BtnEnt1.PerformClick())
+                             Assert.Contains("サービスコードが不正です", P.Answer())
+                             P.OnUi(Sub() oCod.BtnEsc1.PerformClick())
+                             Until(Function() P.OnUi(Function() oCod.IsDisposed), "service code closed")
                              P.OnUi(Sub() oUsb.BtnClo1.PerformClick())
                          End Sub)
             Assert.Equal(File.ReadAllBytes(Path.Combine(P.DataFolder, "kob5x002.mdb")), File.ReadAllBytes(Path.Combine(qDko, "kob5x002.mdb")))
@@ -262,6 +271,74 @@ Public Class ScreenTests
             DeleteLastCustomers(ListRows() - nRowS)
             Directory.Delete(qDrv, True)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrialStateAndVersionInformation()
+        ' with no licence file the program runs as the trial: survey picture shown, 製品番号 greyed
+        Assert.Equal(0, P.OnUi(Function() SheetHelpers.o1App.nKndApp))
+        Assert.True(P.OnUi(Function() P.MainWindow.PicExp1.Visible))
+        Assert.False(P.OnUi(Function() P.MainWindow.HelpAboutMenuItem.Enabled))
+        ' ヘルプ>バージョン情報 shows the limits
+        P.Post(Sub() P.MainWindow.HelpVersionMenuItem.PerformClick())
+        Dim oVer = P.WaitForm(Of AboutForm)(Function(f) f.InfoSheet.Visible)
+        P.OnUi(Sub()
+                   Assert.True(oVer.PicExp1.Visible)
+                   Assert.Equal("最大グループ数 ", SheetHelper.qXta_Get(oVer.InfoSheet, 1, 1))
+                   Assert.Equal(SheetHelpers.o1Max.MaxGroups.ToString, SheetHelper.qXta_Get(oVer.InfoSheet, 2, 1))
+                   Assert.Equal((SheetHelpers.o1Max.MaxGroups * SheetHelpers.o1Max.nAasRowS).ToString, SheetHelper.qXta_Get(oVer.InfoSheet, 2, 3))
+                   Assert.Equal(SheetHelpers.o1Max.MaxClasses.ToString, SheetHelper.qXta_Get(oVer.InfoSheet, 2, 10))
+                   oVer.BtnClo1.PerformClick()
+               End Sub)
+        Until(Function() P.OnUi(Function() oVer.IsDisposed), "about closed")
+    End Sub
+
+    <Fact>
+    Public Sub LicenceFilesThatGiveNoLicence()
+        Dim qWsl = Path.Combine(P.DataFolder, "wsl5.lic")
+        Dim qDko = Path.Combine(P.DataFolder, "dko1.lic")
+        Dim oApp = P.OnUi(Function() SheetHelpers.o1App)
+        Try
+            ' no file: the trial (LoadPackageLicense False, CheckDkoLicense False with bUse untouched)
+            Dim bUse = True
+            Assert.False(P.OnUi(Function() SheetHelpers.LoadPackageLicense()))
+            Assert.False(P.OnUi(Function() SheetHelpers.CheckDkoLicense(bUse)))
+            Assert.True(bUse)
+            ' a wsl5.lic that is not a licence: still the trial
+            File.WriteAllText(qWsl, "kob5,pro,5")
+            Assert.False(P.OnUi(Function() SheetHelpers.LoadPackageLicense()))
+            Assert.Equal(0, P.OnUi(Function() SheetHelpers.o1App.nKndApp))
+            ' a dko1.lic past its date, and one with an unknown edition letter: 使用不可
+            For Each oLic In {Tuple.Create("P", Now.AddDays(-1)), Tuple.Create("X", Now.AddDays(30))}
+                Assert.True(P.OnUi(Function() AppUtilities.TrySaveEncoded(oLic.Item1, CInt(Format(oLic.Item2, "yyyyMMdd")), qDko)))
+                Dim bRet As Boolean? = Nothing
+                P.Post(Sub() bRet = SheetHelpers.CheckDkoLicense(bUse))
+                Assert.Contains("の使用期限外", P.Answer())
+                Until(Function() bRet.HasValue, "CheckDkoLicense")
+                Assert.True(bRet.Value)
+                Assert.False(bUse)
+            Next
+        Finally
+            File.Delete(qWsl)
+            File.Delete(qDko)
+            P.OnUi(Sub() SheetHelpers.o1App = oApp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpVendorPageAndProgramFolder()
+        ' F1 hands kob5.chm and the screen's topic to Help.ShowHelp (Mono's does nothing): no error, same screen
+        P.OnUi(Sub() P.MainWindow.HelpTopicsMenuItem.PerformClick())
+        Assert.Empty(P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog)().Where(Function(f) f.Visible).ToList()))
+        ' ヘルプ>エグザンプル社サイト表示: asked first; this machine has no browser to start
+        P.Post(Sub() P.MainWindow.HelpWebsiteMenuItem.PerformClick())
+        Assert.Contains("ブラウザを起動してよろしいですか", P.Answer())
+        Assert.Contains("ブラウザ起動中にエラーがありました", P.Answer())
+        ' ヘルプ>『顧客番』フォルダを開く closes the program after Explorer starts; declined, it stays
+        P.Post(Sub() P.MainWindow.HelpFolderMenuItem.PerformClick())
+        Assert.Contains("『顧客番』を終了して『顧客番』フォルダを開きます", P.Answer(False))
+        Until(Function() P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog)().All(Function(f) Not f.Visible)), "asked")
+        Assert.True(P.OnUi(Function() P.MainWindow.Visible AndAlso AppData.q1AaaKnd = "aas"))
     End Sub
 
 #Region "helpers"
