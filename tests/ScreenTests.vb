@@ -69,10 +69,15 @@ Public Class ScreenTests
             Screen("aab")
             Move(Sub() ClickCell(oMw.XtaNav1, 2, 0), nLst - 1)
             Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
+            ' and in 履歴入力
+            P.Post(Sub() oMw.AnalysisItemThree.PerformClick())
+            Screen("aah")
+            Move(Sub() oMw.NextPageMenuItem.PerformClick(), nLst)
+            Assert.Equal("aah", P.OnUi(Function() AppData.q1AaaKnd))
             ' 前の条件検索に合致した顧客: no condition search is set
             P.Post(Sub() oMw.SearchCurrentMenuItem.PerformClick())
             Assert.Contains("条件検索が設定されていません", P.Answer())
-            Assert.Equal(nLst - 1, ActiveRow())
+            Assert.Equal(nLst, ActiveRow())
             P.Post(Sub() oMw.AnalysisItemOne.PerformClick())
             Screen("aas")
         Finally
@@ -86,6 +91,9 @@ Public Class ScreenTests
         Dim nRowS = ListRows()
         DeleteBackups()
         Try
+            ' 初期メニュ>自動リストア with no backup yet
+            RunFirstMenu(Sub(f) f.BtnRsa1.PerformClick(),
+                         Sub() Assert.Contains("自動バックアップしたＤＢファイルが存在しません", P.Answer()))
             ' a start that has saved nothing leaves no backup behind (the end of Sub Main)
             P.OnUi(Sub() AppData.n1BakAuto = 0)
             P.OnUi(Sub() SheetHelpers.aZzc_BakResA("bak"))
@@ -420,6 +428,10 @@ Public Class ScreenTests
 
     ''' <summary>ファイル>顧客ファイル削除 on the last n rows of the list.</summary>
     Private Sub DeleteLastCustomers(ByVal n As Integer)
+        If P.OnUi(Function() AppData.q1AaaKnd) <> "aas" Then
+            P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+            Screen("aas")
+        End If
         P.OnUi(Sub() P.MainWindow.DeleteSheetCheckBox.Checked = False)
         For i = 1 To n
             Dim nRowS = ListRows()
