@@ -64,7 +64,7 @@ Public Class ScreenTests
             ' the nav bar: ｜＜ and ＞｜
             Move(Sub() ClickCell(oMw.XtaNav1, 0, 0), 1)
             Move(Sub() ClickCell(oMw.XtaNav1, 6, 0), nLst)
-            ' in 基本入力 the customer of the new row is loaded
+            ' in 基本入力 a move also locks and loads the customer of the new row
             P.Post(Sub() oMw.AnalysisItemTwo.PerformClick())
             Screen("aab")
             Move(Sub() ClickCell(oMw.XtaNav1, 2, 0), nLst - 1)
@@ -223,7 +223,7 @@ Public Class ScreenTests
                              P.OnUi(Sub() SheetHelper.aXta_SetTxt(oCod.CustomerSheet, 1, 1, "000", 1))
                              P.Post(Sub() oCod.BtnEnt1.PerformClick())
                              Dim oUsb = OpenUsbSync(qDrv)
-                             Assert.Contains("（あと" & 7 & "日）", P.OnUi(Function() SheetHelper.qXta_Get(oUsb.XtaUse1, 3, 1)))
+                             Assert.Contains("（あと7日）", P.OnUi(Function() SheetHelper.qXta_Get(oUsb.XtaUse1, 3, 1)))
                              ' ＵＳＢへ更新 for both groups
                              P.OnUi(Sub() oUsb.BtnAll1.PerformClick())
                              P.Post(Sub() oUsb.BtnTou1.PerformClick())
@@ -364,7 +364,6 @@ Public Class ScreenTests
         Return P.WaitForm(Of UsbSyncForm)(Function(f) f.Cursor Is Cursors.Default)
     End Function
 
-
     ''' <summary>Chooses qFol in the folder dialog (Mono's FolderBrowserDialog) and clicks its OK.</summary>
     Private Sub PickFolder(ByVal qFol As String)
         Dim oFrm = P.WaitForm(Of Form)(Function(f) f.Controls.OfType(Of TreeView)().Any())
@@ -377,7 +376,6 @@ Public Class ScreenTests
                    oOk.PerformClick()
                End Sub)
     End Sub
-
 
     Private Sub DeleteBackups()
         For Each q In Directory.GetFiles(P.DataFolder, "kob5x*.bak")
@@ -401,7 +399,6 @@ Public Class ScreenTests
         P.OnUi(Sub() oFst.BtnClo1.PerformClick())
         Until(Function() P.OnUi(Function() oFst.IsDisposed), "menu closed")
     End Sub
-
 
     Private Function ListRows() As Integer
         Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
@@ -440,7 +437,6 @@ Public Class ScreenTests
             Until(Function() ListRows() = nRowS - 1, "delete customer")
         Next
     End Sub
-
 
     ''' <summary>Waits until the program shows the screen qKnd (aas / aab / aah).</summary>
     Private Sub Screen(ByVal qKnd As String)
