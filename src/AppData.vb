@@ -119,8 +119,8 @@ Module AppData
         Catch ex As Exception
         End Try
 
-        '＜初期メニュ＞（Shift キーを押しながら起動したとき。閉じると起動を続ける）
-        If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
+        '＜初期メニュ＞（起動コマンドラインの１件目が "/fst" のとき。閉じると起動を続ける）
+        If AppUtilities.q_Cmd1().ToLower = "/fst" Then
             Call DialogLauncher.RunCommand("fst1", "")
         End If
 
@@ -177,13 +177,12 @@ EndRtn:
     '　処理概要：ライセンスの確認
     '　戻り値　：True=使用可、False=使用不可
     '　機能説明：既定は体験版（nKndApp 0）。パック認証ファイル（wsl5.lic）、どこでも『顧客番』の
-    '　　　　　　ライセンスファイル（dko1.lic）、起動時に利用者が入力した認証キー（コマンドラインの
-    '　　　　　　１件目）の順に確認する。dko1.lic があって期限外・不正ならば使用不可。
+    '　　　　　　ライセンスファイル（dko1.lic）の順に確認する。dko1.lic があって期限外・不正ならば
+    '　　　　　　使用不可。
     '-------------------------------------------------------------------------------
     Private Function bZza_IniLic() As Boolean
 
         Dim bUse As Boolean = True
-        Dim qKey As String = ""
 
         bZza_IniLic = False
 
@@ -202,13 +201,6 @@ EndRtn:
                 If bUse = False Then Exit Function
             End If
 
-            ' 認証キー（利用者の入力分だけ）
-            If SheetHelpers.o1App.nKndApp = 0 Then
-                qKey = AppUtilities.q_Cmd1().Trim
-                If qKey <> "" Then
-                    AppUtilities.DummyFlag = SheetHelpers.ActivateLicenseKey(qKey)
-                End If
-            End If
 
         End If
 
