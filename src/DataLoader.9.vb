@@ -142,9 +142,9 @@ EndProc:
             "（ＬＡＮ共有している場合、他のクライアントＰＣが『顧客番 5.0』を稼働していないことを確認してください）" & vbNewLine & vbNewLine & _
             "実行してよろしいですか？"
         q0Ttl = "■ 排他警告全クリア ■"
-        ' A 1 from the dialog cancels; this method returns True on every path, so callers cannot
+        ' Any answer but Yes (1) cancels; this method returns True on every path, so callers cannot
         ' tell cancel, refusal to retry and success apart.
-        If n_MsgBox(2, q0Msg, q0Ttl, 30, True) = 1 Then Return True '<<<OUT
+        If n_MsgBox(2, q0Msg, q0Ttl, 30, True) <> 1 Then Return True '<<<OUT
 
         ' Repeats the full delete until it succeeds or the user declines another try.
         Do Until bZzf_UniDel(True, "", "", nRetErr, qRetErr)
