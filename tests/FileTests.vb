@@ -368,6 +368,7 @@ Public Class FileTests
                    Assert.Equal((n1 + n2).ToString, oGrj.DataSheet.ColumnHeaders(2, 1).Caption)
                    oGrj.CloseButton.PerformClick()
                End Sub)
+        Idle()
     End Sub
 
     <Fact>
@@ -377,6 +378,7 @@ Public Class FileTests
         Try
             Click(P.MainWindow.HCpcMenuItem)              ' ヘルプ>データ容量表示
             Assert.Contains("データ容量は、約 3ＭＢ", P.Answer())
+            Idle()
         Finally
             File.Delete(qImg)
         End Try
@@ -411,14 +413,11 @@ Public Class FileTests
             Assert.Contains("すべてクリアしました", P.Answer())
             ' no warning now: the customer opens, and the lock goes on return to the list
             Run(P.MainWindow.AnalysisItemTwo)
-            Idle()
             Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
             Run(P.MainWindow.AnalysisItemOne)
             Run(P.MainWindow.AnalysisItemTwo)
-            Idle()
             Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
             Run(P.MainWindow.AnalysisItemOne)
-            Idle()
         Finally
             P.OnUi(Sub() DataLoader.LocalSettings.UniChecked = False)
         End Try
