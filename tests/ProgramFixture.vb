@@ -29,9 +29,11 @@ Public Class ProgramFixture
         Do While OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows) = 0 AndAlso DateTime.Now < dEnd
             Thread.Sleep(200)
         Loop
+        StartRows = OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
     End Sub
 
     Public ReadOnly StartMessage As String
+    Public ReadOnly StartRows As Integer
 
     Private Shared Function SplashVisible(ByVal f As MainForm) As Boolean
         Return f.MdiChildren.OfType(Of DepositSelectionForm)().Any(Function(c) c.GridSheet.Visible)

@@ -17,7 +17,7 @@ Public Class StartTests
         Assert.Equal("aas", P.OnUi(Function() AppData.q1AaaKnd))
         ' the start makes the group's first customer file
         Assert.Contains("顧客ファイルを一つ新規作成します", P.StartMessage)
-        Assert.Equal(1, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows))
+        Assert.Equal(1, P.StartRows)
         Assert.Equal(0, P.OnUi(Function() SheetHelpers.o1App.nKndApp))
     End Sub
 End Class
