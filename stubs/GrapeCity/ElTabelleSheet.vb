@@ -293,7 +293,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Friend Sub SetCellEditor(ByVal col As Integer, ByVal row As Integer, ByVal ed As Editor)
             Dim d = CellAt(col, row, True)
             If d.Editor Is ed Then Return
-            If IsEditingCell(col, row) Then CommitEdit(False)
+            ' the editor being edited with, set again (the code's "操作の確定"), keeps the edit open
+            If IsEditingCell(col, row) AndAlso ed IsNot oEditEditor Then CommitEdit(False)
             d.Editor = ed
             InvalidateCell(col, row)
         End Sub
@@ -1057,6 +1058,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
             End Get
             Set(value As String)
                 If oEditBox IsNot Nothing Then oEditBox.Text = If(value, "")
+                ' text the code puts in the box can't be undone (Mono's TextBox would undo the last typing on it)
+                If oEditBox Is oTextBox AndAlso oTextBox IsNot Nothing Then oTextBox.ClearUndo()
             End Set
         End Property
 
@@ -1175,6 +1178,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Dim v = GetCellValue(nEditCol, nEditRow)
             If oEditBox Is oTextBox Then
                 oTextBox.Text = If(oEditEditor Is Nothing, If(v Is Nothing, "", Convert.ToString(v)), oEditEditor.ToEditText(v))
+                oTextBox.ClearUndo()
             Else
                 If TypeOf v Is Integer AndAlso CInt(v) >= 0 AndAlso CInt(v) < oComboBox.Items.Count Then
                     oComboBox.SelectedIndex = CInt(v)
