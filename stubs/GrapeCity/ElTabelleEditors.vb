@@ -570,7 +570,8 @@ Namespace GrapeCity.Win.ElTabelleSheet.Editors
     End Class
 
     ' ------------------------------------------------------------------
-    ' CheckBox: value Boolean
+    ' CheckBox: value 1 (on) or 0 (off), which the code writes (CellValue = 0) and reads
+    ' (CellValue.ToString = "1"); its text is True / False
     ' ------------------------------------------------------------------
     Public Class CheckBoxEditor
         Inherits Editor
@@ -605,7 +606,9 @@ Namespace GrapeCity.Win.ElTabelleSheet.Editors
         End Function
 
         Friend Overrides Function ToValue(o As Object) As Object
-            Return ParseBool(o)
+            Dim b = ParseBool(o)
+            If b Is Nothing Then Return Nothing
+            Return If(CBool(b), 1, 0)
         End Function
 
         Friend Overrides Function ToText(v As Object) As String

@@ -453,7 +453,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Select Case kind
                 Case CellKind.Check
                     Dim v = oSheet.DisplayValue(c, r)
-                    Dim bOn = v IsNot Nothing AndAlso TypeOf v Is Boolean AndAlso CBool(v)
+                    Dim bOn = v IsNot Nothing AndAlso CBool(v)
                     Dim sz = Math.Min(13, Math.Min(inner.Width, inner.Height))
                     If sz > 3 Then
                         Dim al = CellAlignment(c, r, ed)
