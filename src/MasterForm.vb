@@ -973,12 +973,12 @@ Public Class MasterForm
             ' A row past the data is added only to read the text of an empty row, then removed.
             ' Rows whose text equals it count as blank.
             .MaxRows += 1
-            qBef = SheetHelper.GetClipboardText(XtaGen1, 1, nMas + 1, n2ColS, nMas + 1, 1)       '空白行のデータ
+            qBef = SheetHelper.GetClipboardText(XtaGen1, 2, nMas + 1, n2ColS, nMas + 1, 1)       '空白行のデータ
             .MaxRows -= 1
 
 
             For nRow = 1 To nMas
-                qNow = SheetHelper.GetClipboardText(XtaGen1, 1, nRow, n2ColS, nRow, 1)       '現在データ
+                qNow = SheetHelper.GetClipboardText(XtaGen1, 2, nRow, n2ColS, nRow, 1)       '現在データ
 
                 ' Blank is tested first, so blank rows never count as duplicates. qBef2 changes
                 ' only on a kept row, so duplicates separated only by blank rows are also merged.

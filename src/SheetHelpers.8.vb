@@ -519,6 +519,8 @@ ErrTxt:
         With DataLoader.MasterData
             .MasterEntry = False                                    '選択なし
             .MasterSelection = ""
+            .qClpAll = ""                                           'ファイルがまだないマスタに、前のマスタの一覧を残さない
+            .nRowS = 0
             .nLen = 60                                              '文字項目の桁数
             ' Master files are kob5xm<kind><class>.msx: kinds 1001-1036 are the 36 text items of
             ' basic entry, 2001-2004 the text columns 3-6 of history entry (LegacyConverter and
