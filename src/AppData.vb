@@ -293,6 +293,9 @@ EndRtn:
             .bZipAdr = True
             .MynumberKind = 2           '0：なし、1：表示のみ、2：使用、3：使用（パスワード確認）
         End With
+        ' マイナンバー管理（"myn1"）は稼動パスワード確認済み（PasswordForm が立てる）で開く。
+        ' 起動時の稼動パスワード確認はないので、使用（2）は確認済みで始める
+        SheetHelpers.PasswordState.SameAsSaved = True
 
     End Sub
 
