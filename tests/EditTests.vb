@@ -124,6 +124,18 @@ Public Class EditTests
                End Sub)
     End Sub
 
+    ''' <summary>設定>項目設定, 一般: sets one 項目の割り当て row (its list index, 0 = なし), saves and closes.</summary>
+    Private Sub AssignItem(ByVal nRow As Integer, ByVal nItem As Integer)
+        Dim t = Begin(Sub() W.SettingsHeaderMenuItem.PerformClick())
+        Dim f = P.WaitForm(Of ClassSettingsForm)()
+        P.OnUi(Sub()
+                   f.XtaGen1(0, nRow).Value = nItem
+                   f.BtnSve1.PerformClick()
+                   f.BtnClo1.PerformClick()
+               End Sub)
+        Finish(t)
+    End Sub
+
     Private Function MasterFile() As String
         Return Path.Combine(P.DataFolder, "kob5xm100101.msx")      'class 1, basic-entry text item 1
     End Function
@@ -348,7 +360,14 @@ Public Class EditTests
         PickClass(0)
         m = P.WaitForm(Of MasterForm)()
         Assert.Equal("Osaka|Kobe|Tokyo|", P.OnUi(Function() Col(m.XtaGen1, 1, m.XtaGen1.MaxRows)))
-        P.OnUi(Sub() m.BtnClo1.PerformClick())
+        ' 全行削除 leaves one empty row; closing then asks whether to save
+        t = Begin(Sub() Press(m.MasterSheet, 5, 3))
+        P.Answer(True)
+        Finish(t)
+        Assert.Equal("", P.OnUi(Function() Col(m.XtaGen1, 1, m.XtaGen1.MaxRows)))
+        t = Begin(Sub() m.BtnClo1.PerformClick())
+        Assert.Contains("保存しますか", P.Answer(False))
+        Finish(t)
         Finish(tEdit)
         ToList()
         File.Delete(MasterFile())
@@ -506,6 +525,61 @@ Public Class EditTests
         P.OnUi(Sub() SheetHelpers.Features.MynumberKind = 2)
         Assert.False(P.OnUi(Function() Application.OpenForms.OfType(Of MyNumberForm)().Any()))
         ToList()
+    End Sub
+
+    <Fact>
+    Public Sub AgeAndYearsAreWorkedOutFromTheDateItems()
+        AssignItem(20, 1)                                   '年齢を計算する日付項目 = 日付１
+        AssignItem(21, 2)                                   '年数を計算する日付項目 = 日付２
+        P.OnUi(Sub()
+                   W.AnalysisItemTwo.PerformClick()
+                   Type(Aab, 7, 0, "1990/04/01")
+                   Type(Aab, 7, 1, "2015/10/01")
+               End Sub)
+        SaveAndReload(W.AnalysisItemTwo)
+        Assert.Equal("年齢： " & (Now.Year - 1990) & "歳", P.OnUi(Function() Aab(10, 12).Text))
+        Assert.Equal("年数： " & (Now.Year - 2015) & "年", P.OnUi(Function() Aab(10, 13).Text))
+        P.OnUi(Sub()
+                   Aab(7, 0).Value = Nothing
+                   Aab(7, 1).Value = Nothing
+               End Sub)
+        SaveAndReload(W.AnalysisItemTwo)
+        Assert.Equal("年齢： －歳", P.OnUi(Function() Aab(10, 12).Text))
+        ToList()
+        AssignItem(20, 0)
+        AssignItem(21, 0)
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeManagementNumbersTheCustomers()
+        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+        Dim t = Begin(Sub() W.DBcdMenuItem.PerformClick())
+        Assert.Contains("バーコード項目が設定されていません。", P.Answer())
+        Finish(t)
+        ToList()
+        AssignItem(6, 2)                                    'バーコードにする項目１ = 文字２
+        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+        t = Begin(Sub() W.DBcdMenuItem.PerformClick())
+        Dim f = P.WaitForm(Of BulkCopyDialog)()
+        P.Post(Sub()
+                   f.NumberRadioButton.Checked = True
+                   f.StartNumeric.Value = 7
+                   f.DigitsNumeric.Value = 4
+                   f.BtnEnt1.PerformClick()
+               End Sub)
+        Assert.Contains("0007 からの連番を発行して設定します。", P.Answer())
+        Assert.Contains("1件の顧客に、バーコードを設定しました。", P.Answer())
+        Finish(t)
+        ToList()
+        Assert.Equal("0007", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(3, 0).Text))
+        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+        Assert.Equal("0007", P.OnUi(Function() Aab(1, 1).Text))
+        P.OnUi(Sub()
+                   Aab(1, 1).Text = ""
+                   W.SaveFileMenuItem.PerformClick()
+               End Sub)
+        ToList()
+        AssignItem(6, 0)
     End Sub
 #End Region
 
