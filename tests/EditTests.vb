@@ -136,6 +136,30 @@ Public Class EditTests
         Finish(t)
     End Sub
 
+    ''' <summary>The list screen's cell in the current customer's row.</summary>
+    Private Function ListCell(ByVal nCol As Integer) As String
+        Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(nCol, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row).Text)
+    End Function
+
+    ''' <summary>拡張>一覧変更 from the current customer (or every customer) to the last: writes one list column and saves.</summary>
+    Private Sub ChangeList(ByVal nCol As Integer, ByVal q As String, Optional ByVal bAll As Boolean = False)
+        Dim t = Begin(Sub() W.DChangeMenuItem.PerformClick())
+        Dim r = P.WaitForm(Of RangeSelectionForm)()
+        P.OnUi(Sub()
+                   If bAll Then r.RangeSheet(0, 0).Value = 1
+                   r.BtnEnt1.PerformClick()
+               End Sub)
+        Dim f = P.WaitForm(Of ListEditForm)()
+        P.OnUi(Sub()
+                   For n = 0 To If(bAll, f.DataSheet.MaxRows - 1, 0)
+                       f.DataSheet(nCol, n).Text = q
+                   Next
+                   f.BtnSve1.PerformClick()
+                   f.BtnClo1.PerformClick()
+               End Sub)
+        Finish(t)
+    End Sub
+
     Private Function MasterFile() As String
         Return Path.Combine(P.DataFolder, "kob5xm100101.msx")      'class 1, basic-entry text item 1
     End Function
@@ -427,25 +451,13 @@ Public Class EditTests
 
     <Fact>
     Public Sub ListChangeWritesTheItemToTheCustomer()
-        Dim ChangeItem1 = Sub(q As String)
-                              Dim t = Begin(Sub() W.DChangeMenuItem.PerformClick())
-                              Dim r = P.WaitForm(Of RangeSelectionForm)()
-                              P.OnUi(Sub() r.BtnEnt1.PerformClick())
-                              Dim f = P.WaitForm(Of ListEditForm)()
-                              P.OnUi(Sub()
-                                         f.DataSheet(2, 0).Text = q
-                                         f.BtnSve1.PerformClick()
-                                         f.BtnClo1.PerformClick()
-                                     End Sub)
-                              Finish(t)
-                          End Sub
-        ChangeItem1("Sapporo")
-        Assert.Equal("Sapporo", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(2, 0).Text))
+        ChangeList(2, "Sapporo")
+        Assert.Equal("Sapporo", ListCell(2))
         P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
         Assert.Equal("Sapporo", P.OnUi(Function() Aab(1, 0).Text))
         ToList()
-        ChangeItem1("")
-        Assert.Equal("", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(2, 0).Text))
+        ChangeList(2, "")
+        Assert.Equal("", ListCell(2))
     End Sub
 
     <Fact>
@@ -477,7 +489,7 @@ Public Class EditTests
                    f.BtnClo1.PerformClick()
                End Sub)
         Finish(tScc)
-        Assert.Equal("Kushiro East", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(2, 0).Text))
+        Assert.Equal("Kushiro East", ListCell(2))
         ' release the search and put the item back
         tSch = Begin(Sub() W.SearchUpdateMenuItem.PerformClick())
         s = P.WaitForm(Of ConditionSearchForm)()
@@ -568,17 +580,16 @@ Public Class EditTests
                    f.BtnEnt1.PerformClick()
                End Sub)
         Assert.Contains("0007 からの連番を発行して設定します。", P.Answer())
-        Assert.Contains("1件の顧客に、バーコードを設定しました。", P.Answer())
+        Assert.Contains("件の顧客に、バーコードを設定しました。", P.Answer())
         Finish(t)
         ToList()
-        Assert.Equal("0007", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(3, 0).Text))
+        ' the customers are numbered in list order
+        Dim qBcd = Format(7 + P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row), "0000")
+        Assert.Equal(qBcd, ListCell(3))
         P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
-        Assert.Equal("0007", P.OnUi(Function() Aab(1, 1).Text))
-        P.OnUi(Sub()
-                   Aab(1, 1).Text = ""
-                   W.SaveFileMenuItem.PerformClick()
-               End Sub)
+        Assert.Equal(qBcd, P.OnUi(Function() Aab(1, 1).Text))
         ToList()
+        ChangeList(3, "", True)
         AssignItem(6, 0)
     End Sub
 #End Region
