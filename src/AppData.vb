@@ -141,6 +141,10 @@ Module AppData
         If DataLoader.LoadData("col") = False Then GoTo EndRtn
         If DataLoader.LoadData("mal") = False Then GoTo EndRtn
 
+        '＜稼動パスワード＞（設定されていれば確認。違えば終了。確認済みでマイナンバー管理が開く）
+        If SheetHelpers.CheckPassword("chk") = False Then GoTo EndRtn
+        SheetHelpers.PasswordState.SameAsSaved = True
+
         '＜製品番号＞（製品番号の登録は認証製品だけ。正しい製品番号が登録されるまで起動時に表示）
         Select Case SheetHelpers.o1App.nKndApp
             Case 1, 2
@@ -287,9 +291,6 @@ EndRtn:
             .bZipAdr = True
             .MynumberKind = 2           '0：なし、1：表示のみ、2：使用、3：使用（パスワード確認）
         End With
-        ' マイナンバー管理（"myn1"）は稼動パスワード確認済み（PasswordForm が立てる）で開く。
-        ' 起動時の稼動パスワード確認はないので、使用（2）は確認済みで始める
-        SheetHelpers.PasswordState.SameAsSaved = True
 
     End Sub
 
