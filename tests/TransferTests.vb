@@ -65,6 +65,7 @@ Public Class TransferTests
             Dim oDio = P.WaitForm(Of DataIoForm)()
             ClickCell(oDio.DataSheet, 1, 0)
             AnswerFileDialog(qOut)
+            WaitFor(Function() SheetHelper.qXta_Get(oDio.DataSheet, 1, 1) = qOut)
             FillDio(oDio, Nothing, nFld, nDat, Sub(f)
                                                     f.BtnOnn2.PerformClick()
                                                     f.ExportHeaderCheck.Checked = False
@@ -189,11 +190,17 @@ Public Class TransferTests
     End Sub
 
     <Fact>
-    Public Sub HistoryLineWithTooManyFieldsIsNotImported()
+    Public Sub HistoryExportOfNoRowsAndImportOfTooManyFieldsGiveTheirMessages()
         Dim qIn = Path.Combine(qDir, "aah10.txt")
         File.WriteAllText(qIn, "1,2024/03/01,a,b,c,d,1,2,3,4" & vbCrLf, oSjis)
         Dim qIdz = OpenHistoryOfNewCustomer()
         Try
+            Dim qOut = Path.Combine(qDir, "empty.txt")
+            P.Post(Sub() P.MainWindow.FileHideMenuItem.PerformClick())
+            FillDio(P.WaitForm(Of DataIoForm)(), qOut, 1, 1)
+            Assert.Equal("出力するデータがありません。", P.Answer())
+            Assert.False(File.Exists(qOut))
+            ' a line of ten fields (the history has nine at most)
             P.Post(Sub() P.MainWindow.FileHistoryMenuItem.PerformClick())
             FillDio(P.WaitForm(Of DataIoForm)(), qIn, 2, 1)
             P.Answer()
@@ -263,10 +270,8 @@ Public Class TransferTests
             P.Post(Sub() oScf.BtnOut1.PerformClick())
             FillDio(P.WaitForm(Of DataIoForm)(), qOut, 3, 3, Sub(f)
                                                                   f.BtnOff2.PerformClick()
-                                                                  f.XtaExp1.CellPosition = New Position(2, 0)
-                                                                  f.XtaExp1.CellValue = True           '文字１
-                                                                  f.XtaExp1.CellPosition = New Position(6, 12)
-                                                                  f.XtaExp1.CellValue = True           '数値１
+                                                                  Click(f.XtaExp1, 2, 0)               '文字１
+                                                                  Click(f.XtaExp1, 6, 12)              '数値１
                                                                   f.ExportHeaderCheck.Checked = True
                                                                   f.ExportHistoryCheck.Checked = False
                                                                   f.ExportUpdateCheck.Checked = False
@@ -337,6 +342,7 @@ Public Class TransferTests
                        aIoh(oIoh)
                        oIoh.BtnEnt1.PerformClick()
                    End Sub)
+            WaitFor(Function() Not oIoh.Visible)
         End If
         P.OnUi(Sub() oDio.BtnEnt1.PerformClick())
     End Sub
@@ -408,10 +414,12 @@ Public Class TransferTests
 
     ''' <summary>Clicks a button or check box cell the way the mouse does (the cell becomes the active one).</summary>
     Private Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
-        P.Post(Sub()
-                   oXta.ActivePosition = New Position(nCol, nRow)
-                   GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oXta, New Object() {nCol, nRow})
-               End Sub)
+        P.Post(Sub() Click(oXta, nCol, nRow))
+    End Sub
+
+    Private Shared Sub Click(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
+        oXta.ActivePosition = New Position(nCol, nRow)
+        GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oXta, New Object() {nCol, nRow})
     End Sub
 
     ''' <summary>Types a full path into Mono's open / save file dialog and presses its Open / Save button.</summary>
@@ -421,6 +429,7 @@ Public Class TransferTests
                    oDlg.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = qFil
                    CType(oDlg.AcceptButton, Button).PerformClick()
                End Sub)
+        WaitFor(Function() Not oDlg.Visible)
     End Sub
 
     Private Sub WaitFor(ByVal fn As Func(Of Boolean))
