@@ -132,6 +132,9 @@ Module AppData
             .qClpExpChk2 = ""
             ' 一覧選択から開く画面（1：基本入力、2：履歴入力。ResolveCategory が読む）
             .StartAaxComboIndex = 1
+            ' データ入出力の区切り・囲み（1：タブ、1：なし）
+            .MarkFieldComboIndex = 1
+            .MarkDataComboIndex = 1
             ' 基本入力・履歴入力・拡張入力の列幅（各画面と「情報」印刷が読む。画面の初期幅と同じ）
             .ClipboardAabWidth = DataLoader.o1ColA(1).AabClipboardWidth
             .ClipboardAahWidth = DataLoader.o1ColA(1).AahClipboardWidth
