@@ -187,8 +187,9 @@ Namespace GrapeCity.Win.ElTabelleSheet.Editors
             Return Convert.ToString(v, CultureInfo.CurrentCulture)
         End Function
 
-        Friend Overrides Function ToText(v As Object) As String
-            Dim s = MyBase.ToText(v)
+        ' The cell's text is the real one (the code reads passwords through CellText); only what the grid
+        ' paints or prints is masked (Sheet.ShownText).
+        Friend Function MaskText(ByVal s As String) As String
             If PasswordChar <> Nothing AndAlso PasswordChar <> ChrW(0) Then Return New String(PasswordChar, s.Length)
             Return s
         End Function

@@ -107,7 +107,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                         ElseIf TypeOf ed Is ButtonEditor Then
                             s = DirectCast(ed, ButtonEditor).Text
                         Else
-                            s = oSheet.DisplayText(c, r)
+                            s = oSheet.ShownText(c, r)
                         End If
                         Dim fore = oSheet.EffectiveForeColor(c, r)
                         If bw OrElse fore.IsEmpty Then fore = Color.Black

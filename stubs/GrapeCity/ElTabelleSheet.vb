@@ -320,6 +320,13 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Return ed.ToText(ed.ToValue(v))
         End Function
 
+        ' What the grid paints or prints: the display text, masked in a password cell.
+        Friend Function ShownText(ByVal col As Integer, ByVal row As Integer) As String
+            Dim te = TryCast(EffectiveEditor(col, row), TextEditor)
+            If te Is Nothing Then Return DisplayText(col, row)
+            Return te.MaskText(DisplayText(col, row))
+        End Function
+
         ' The text to show for a cell (virtual mode asks CellValueNeeded first).
         Friend Function DisplayText(ByVal col As Integer, ByVal row As Integer) As String
             If bVirtual AndAlso GetCellValue(col, row) Is Nothing Then

@@ -287,7 +287,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         ' ------------------------------------------------------------
         Protected Overrides Sub OnCellValueNeeded(e As DataGridViewCellValueEventArgs)
             If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex < oSheet.MaxColumns AndAlso e.RowIndex < oSheet.MaxRows Then
-                e.Value = oSheet.DisplayText(e.ColumnIndex, e.RowIndex)
+                e.Value = oSheet.ShownText(e.ColumnIndex, e.RowIndex)
             End If
             MyBase.OnCellValueNeeded(e)
         End Sub
@@ -485,7 +485,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 Case Else
                     If Not bEditingHere Then
                         Dim bc = TryCast(ed, BarCodeEditor)
-                        Dim s = oSheet.DisplayText(c, r)
+                        Dim s = oSheet.ShownText(c, r)
                         If bc IsNot Nothing AndAlso s <> "" Then
                             bc.Value = s
                             Try
