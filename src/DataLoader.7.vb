@@ -208,7 +208,48 @@ Partial Module DataLoader
             If Not LoadGroupPassword(nGrp, qPwd, nRetErr, qRetErr) Then Exit Function
             LinkStringArray(nGrp) = qPwd
         Next
+        ' 管理パスワード
+        If Not LoadManagerPassword(nRetErr, qRetErr) Then Exit Function
         LoadGroupPasswords = True
+    End Function
+    ''' <summary>
+    ''' Reads the admin password of the group passwords, the kind 1 row of TblPwd in the database at
+    ''' index 0 (kind 0 is the operating password), into o1App.PasswordManagerValue; with no row it
+    ''' is empty.
+    ''' </summary>
+    Private Function LoadManagerPassword( _
+          Optional ByRef nRetErr As Integer = 0 _
+        , Optional ByRef qRetErr As String = "" _
+        ) As Boolean
+        LoadManagerPassword = False
+        Try
+            Dim cnTbl As New OleDbConnection
+            Dim cmTbl As New OleDbCommand
+            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
+            o1App.PasswordManagerValue = ""
+            With cmTbl
+                .Connection = cnTbl
+                .CommandText = "SELECT * FROM TblPwd WHERE [nKnd]=1;"
+                .CommandType = CommandType.Text
+                Dim dr As OleDbDataReader = .ExecuteReader()
+                If dr.Read() Then
+                    o1App.PasswordManagerValue = dr("qPwd").ToString().TrimEnd()
+                End If
+                dr.Close()
+                .Dispose()
+            End With
+            With cnTbl
+                .Close()
+                .Dispose()
+            End With
+        Catch ex As Exception
+            With Err()
+                nRetErr = .Number
+                qRetErr = .Description
+            End With
+            Exit Function
+        End Try
+        LoadManagerPassword = True
     End Function
     ''' <summary>
     ''' Reads the kind 0 row of TblPwg from group nGrp's database, not the main one. qRetPwd is

@@ -347,6 +347,7 @@ Public Class GroupPasswordForm2
 
                 '  管理者用パスワードの初期化
                 SheetHelpers.o1App.PasswordManagerValue  = ""
+                If Not DataLoader.SaveData("pwg", "", "") Then Exit Sub
                 qPwg_Dsp(91, "")  ' メッセージ&ビープ
 
             ' Any other entry is refused, and the cursor returns to the current-password cell.
