@@ -119,6 +119,9 @@ Module AppData
         Catch ex As Exception
         End Try
 
+        '＜稼動パスワード＞（保存されていれば入力してもらい、一致しなければ終了）
+        If SheetHelpers.CheckPassword("chk") = False Then GoTo EndRtn
+
         '＜初期メニュ＞（Shift キーを押しながら起動したとき。閉じると起動を続ける）
         If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
             Call DialogLauncher.RunCommand("fst1", "")
