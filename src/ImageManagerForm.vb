@@ -371,6 +371,9 @@ Public Class ImageManagerForm
 
             With ImgLst1
                 .ImageSize = New Size(n1W, n1H)
+                ' ハンドルを先に作る（Mono の ImageList は、ハンドルがないと追加した画像を描画まで持つので、
+                ' 追加後に Dispose すると描けない）
+                AppUtilities.DummyFlag = (.Handle <> IntPtr.Zero)
             End With
             With LsvImg1
 
@@ -711,6 +714,9 @@ Public Class ImageManagerForm
 
             .BackColor = Color.DarkGray
             .Dock = DockStyle.Fill
+            ' 画像は選択のたびに読み込むので、読み終えてから次へ（非同期の読込み中に次を指定すると、
+            ' Mono では例外になる）
+            .WaitOnLoad = True
 
         End With
         With DataSheet
@@ -812,6 +818,9 @@ Public Class ImageManagerForm
             With ImgLst1
                 .Images.Clear()
                 .ImageSize = New Size(n1W, n1H)
+                ' ハンドルを先に作る（Mono の ImageList は、ハンドルがないと追加した画像を描画まで持つので、
+                ' 追加後に Dispose すると描けない）
+                AppUtilities.DummyFlag = (.Handle <> IntPtr.Zero)
             End With
             With LsvImg1
 

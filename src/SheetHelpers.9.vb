@@ -33,7 +33,7 @@ Partial Module SheetHelpers
         Next nGrp
 
         ' 画像／ＰＤＦフォルダ
-        AppData.q1FolImg = o1App.NotifyDatabase & "img\"
+        AppData.q1FolImg = (o1App.NotifyDatabase & "img\").Replace("\"c, System.IO.Path.DirectorySeparatorChar)
 
         ' ローカルファイル（ＰＣ毎、実行フォルダ）
         AppData.q1FilLcl = qAppPth & "kob5.lcl"         'ローカル設定
