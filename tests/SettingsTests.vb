@@ -26,9 +26,11 @@ Public Class SettingsTests
         Loop
     End Sub
 
-    Private Sub CloseForm(ByVal f As Form, Optional ByVal btn As Func(Of Button) = Nothing)
-        P.Post(Sub() If btn Is Nothing Then f.Close() Else btn().PerformClick())
-        WaitUntil(Function() f.IsDisposed OrElse Not f.Visible, "closed " & f.Name)
+    ''' <summary>Clicks the dialog's close button and waits until the launcher has disposed it (and so has
+    ''' done what follows the dialog, such as releasing its exclusive-use mark).</summary>
+    Private Sub CloseForm(ByVal f As Form, ByVal btn As Func(Of Button))
+        P.Post(Sub() btn().PerformClick())
+        WaitUntil(Function() f.IsDisposed, "closed " & f.Name)
     End Sub
 
     ''' <summary>A value typed into a cell (1-based column and row), as the grid hands it on to the form.</summary>
@@ -63,21 +65,87 @@ Public Class SettingsTests
                End Sub)
         WaitUntil(Function() AppData.q1AaaKnd = "aas", "一覧選択")
     End Sub
+
+    ''' <summary>Answers the open-file dialog with a file, as the user picks it.</summary>
+    Private Sub ChooseFile(ByVal qFil As String)
+        Dim d = P.WaitForm(Of Form)(Function(f) f.GetType().Name = "DialogForm")
+        Dim fn = Function(o As Object, q As String) GetType(FileDialog).GetField(q, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o)
+        ' the dialog takes the name once it has finished filling itself
+        For i = 1 To 40
+            P.Post(Sub()
+                       If d.IsDisposed OrElse Not d.Visible Then Return
+                       Dim oDlg = d.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d)
+                       CType(fn(oDlg, "fileNameComboBox"), ComboBox).Text = qFil
+                       CType(fn(oDlg, "openSaveButton"), Button).PerformClick()
+                   End Sub)
+            Threading.Thread.Sleep(250)
+            If P.OnUi(Function() d.IsDisposed OrElse Not d.Visible) Then Return
+        Next
+        Throw New TimeoutException("file dialog")
+    End Sub
+
+    ''' <summary>A small picture file to choose.</summary>
+    Private Shared Function NewPicture(ByVal qNme As String) As String
+        Dim qFol = Path.Combine(Path.GetTempPath(), "kob5pic")
+        Directory.CreateDirectory(qFol)
+        Dim qFil = Path.Combine(qFol, qNme)
+        Using b As New Drawing.Bitmap(8, 6)
+            b.Save(qFil, Drawing.Imaging.ImageFormat.Bmp)
+        End Using
+        Return qFil
+    End Function
+    ''' <summary>Assigns fields in 項目設定 一般 (rows of XtaGen1, 1-based; value = 文字 number).</summary>
+    Private Sub AssignFields(ByVal ParamArray aRow() As Integer)
+        Dim h = Open(Of ClassSettingsForm)(Function(m) m.SettingsHeaderMenuItem)
+        P.OnUi(Sub()
+                   For i = 0 To aRow.Length - 1 Step 2
+                       TypeCell(h.XtaGen1, 1, aRow(i), aRow(i + 1))
+                   Next
+                   h.BtnSve1.PerformClick()
+               End Sub)
+        CloseForm(h, Function() h.BtnClo1)
+    End Sub
 #End Region
 
     <Fact>
     Public Sub InitialSettingsAreSavedAndShownAgain()
         Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
         P.OnUi(Sub()
-                   TypeCell(f.MailSheet, 1, 5, "127.0.0.1")
-                   TypeCell(f.MailSheet, 1, 6, "2525")
+                   TypeCell(f.ClassSheet, 1, 2, "法人")
                    f.BtnSve1.PerformClick()
                End Sub)
-        Assert.Contains("127.0.0.1", File.ReadAllText(AppData.q1FilLcl, Text.Encoding.GetEncoding("shift_jis")))
         CloseForm(f, Function() f.BtnClo1)
+        Assert.Equal("法人", P.OnUi(Function() AppData.q1ClaA(2)))
+        P.OnUi(Sub() DataLoader.IniData.ClipboardClass = "")
+        Assert.True(P.OnUi(Function() DataLoader.LoadData("ini")))
         f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
-        Assert.Equal("127.0.0.1", P.OnUi(Function() SheetHelper.qXta_Get(f.MailSheet, 1, 5)))
+        Assert.Equal("法人", P.OnUi(Function() SheetHelper.qXta_Get(f.ClassSheet, 1, 2)))
         CloseForm(f, Function() f.BtnClo1)
+    End Sub
+
+    <Fact>
+    Public Sub InitialSettingsHeldByAnotherSessionAskBeforeOpening()
+        ' 排他警告を使う, then a mark left for 初期値設定 as another session leaves it
+        Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
+        P.OnUi(Sub()
+                   ClickCell(f.LocalSheet, 1, 17)
+                   f.BtnSve1.PerformClick()
+               End Sub)
+        CloseForm(f, Function() f.BtnClo1)
+        Assert.True(P.OnUi(Function() DataLoader.HandleUniqueUsage(1, "ini", 0)))
+        P.Post(Sub() P.MainWindow.SettingsInitMenuItem.PerformClick())
+        Assert.Contains("「初期値設定」は、他のクライアントＰＣで使用されています", P.Answer(False))
+        Assert.False(P.OnUi(Function() Application.OpenForms.OfType(Of InitialSettingsForm).Any()))
+        ' 強制続行 opens it; switched off again there
+        P.Post(Sub() P.MainWindow.SettingsInitMenuItem.PerformClick())
+        Assert.Contains("強制続行しますか", P.Answer())
+        f = P.WaitForm(Of InitialSettingsForm)()
+        P.OnUi(Sub()
+                   ClickCell(f.LocalSheet, 1, 17)
+                   f.BtnSve1.PerformClick()
+               End Sub)
+        CloseForm(f, Function() f.BtnClo1)
+        Assert.False(P.OnUi(Function() DataLoader.LocalSettings.UniChecked))
     End Sub
 
     <Fact>
@@ -112,7 +180,7 @@ Public Class SettingsTests
                    End Sub)
             P.Post(Sub() f.BtnEnt1.PerformClick())
             Assert.Contains("項目移動を実行します", P.Answer())
-            WaitUntil(Function() f.IsDisposed OrElse Not f.Visible, "項目移動")
+            WaitUntil(Function() f.IsDisposed, "項目移動")
             Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, 1)))
         Next
     End Sub
@@ -166,32 +234,215 @@ Public Class SettingsTests
         End Sub
     End Class
 
+    ''' <summary>The own mailer's settings in 初期値設定, and which mailer 基本入力 starts (1 = ＰＣ設定, 2 = 独自メーラ).</summary>
+    Private Sub SetMailer(ByVal nPort As Integer, ByVal nMlr As Integer)
+        Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
+        P.OnUi(Sub()
+                   TypeCell(f.MailSheet, 1, 1, "shop@example.com")
+                   TypeCell(f.MailSheet, 1, 3, "ご案内")
+                   TypeCell(f.MailSheet, 1, 5, "127.0.0.1")
+                   TypeCell(f.MailSheet, 1, 6, nPort.ToString)
+                   TypeCell(f.LocalSheet, 1, 25, nMlr - 1)
+                   f.BtnSve1.PerformClick()
+               End Sub)
+        CloseForm(f, Function() f.BtnClo1)
+    End Sub
+
+    ''' <summary>Sends what the own mailer shows and closes it.</summary>
+    Private Sub SendFromOwnMailer(ByVal x As FormType26)
+        P.OnUi(Sub() x.BodyTextBox.Text = "本文です")
+        P.Post(Sub() x.BtnSnd1.PerformClick())
+        Assert.Contains("1件の宛先に", P.Answer())
+        Assert.Contains("送信数： 1", P.Answer())
+        CloseForm(x, Function() x.BtnClo1)
+    End Sub
+
     <Fact>
-    Public Sub MassMailGoesToTheSmtpServerForEachCustomerWithAnAddress()
+    Public Sub OwnMailerHandsTheListsAndOneCustomersMailToTheSmtpServer()
         Using oSmtp As New SmtpListener
-            Dim h = Open(Of ClassSettingsForm)(Function(m) m.SettingsHeaderMenuItem)
-            P.OnUi(Sub()
-                       TypeCell(h.XtaGen1, 1, 15, 5)        ' メールアドレスの項目１ = 文字５
-                       h.BtnSve1.PerformClick()
-                   End Sub)
-            CloseForm(h, Function() h.BtnClo1)
+            AssignFields(15, 5)                         ' メールアドレスの項目１ = 文字５
             EditCustomer(5, "taro@example.com")
-            Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
-            P.OnUi(Sub()
-                       TypeCell(f.MailSheet, 1, 1, "shop@example.com")
-                       TypeCell(f.MailSheet, 1, 3, "ご案内")
-                       TypeCell(f.MailSheet, 1, 5, "127.0.0.1")
-                       TypeCell(f.MailSheet, 1, 6, oSmtp.Port.ToString)
-                       f.BtnSve1.PerformClick()
-                   End Sub)
-            CloseForm(f, Function() f.BtnClo1)
-            Dim x = Open(Of FormType26)(Function(w) w.DIpmMenuItem)
-            P.OnUi(Sub() x.BodyTextBox.Text = "本文です")
-            P.Post(Sub() x.BtnSnd1.PerformClick())
-            Assert.Contains("1件の宛先に", P.Answer())
-            Assert.Contains("送信数： 1", P.Answer())
-            CloseForm(x, Function() x.BtnClo1)
-            Assert.Contains(oSmtp.Lines, Function(q) q.StartsWith("RCPT TO:") AndAlso q.Contains("taro@example.com"))
+            SetMailer(oSmtp.Port, 2)
+            ' 拡張>一発メール: every customer of the list with an address
+            SendFromOwnMailer(Open(Of FormType26)(Function(m) m.DIpmMenuItem))
+            ' 機能>メーラ起動 in 基本入力: this customer, through the own mailer
+            P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+            Dim x = Open(Of FormType26)(Function(m) m.SendMailMenuItem)
+            Assert.Equal("taro@example.com", P.OnUi(Function() SheetHelper.qXta_Get(x.AddressSheet, 1, 1)))
+            SendFromOwnMailer(x)
+            P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+            Assert.Equal(2, oSmtp.Lines.Where(Function(q) q.StartsWith("RCPT TO:") AndAlso q.Contains("taro@example.com")).Count())
+            Assert.Contains(oSmtp.Lines, Function(q) q.StartsWith("MAIL FROM:") AndAlso q.Contains("shop@example.com"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub MailClientBrowserAndMapStartFromTheCustomersFields()
+        ' no mail field assigned: 一発メール says so
+        AssignFields(15, 0, 17, 4, 18, 3)               ' ＵＲＬ = 文字４, 地図の住所１ = 文字３
+        P.Post(Sub() P.MainWindow.DIpmMenuItem.PerformClick())
+        Assert.Contains("メール項目が設定されていません", P.Answer())
+        AssignFields(15, 5)
+        EditCustomer(3, "東京都千代田区", 4, "www.example.com", 5, "hanako@example.com")
+        SetMailer(25, 1)
+        P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+        ' the PC's mail client and browser: this machine has neither, so the error message
+        P.Post(Sub() P.MainWindow.SendMailMenuItem.PerformClick())
+        Assert.Contains("「hanako@example.com」を宛先にして", P.Answer())
+        Assert.Contains("メーラ起動エラー", P.Answer())
+        P.Post(Sub() P.MainWindow.BrowseFilesMenuItem.PerformClick())
+        Assert.Contains("「www.example.com」", P.Answer())
+        Assert.Contains("ブラウザ起動中にエラー", P.Answer())
+        ' 表示>地図表示 opens the map window for the address (its WebBrowser shows nothing under Mono)
+        Dim f = Open(Of MapForm)(Function(m) m.MnuVMap)
+        Assert.Contains("地図表示", P.OnUi(Function() f.Text))
+        CloseForm(f, Function() f.BtnClo1)
+        P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub OperatingPasswordIsSavedAndCheckedWithTheVendorOverride()
+        Dim f = Open(Of PasswordForm)(Function(m) m.PasswordMenuItem)
+        P.OnUi(Sub()
+                   TypeCell(f.SaveSheet, 1, 2, "pw1")
+                   TypeCell(f.SaveSheet, 1, 3, "pw1")
+               End Sub)
+        P.Post(Sub() f.BtnEnt1.PerformClick())
+        Assert.Contains("正常に保存しました", P.Answer())
+        WaitUntil(Function() f.IsDisposed, "pwd1")
+        P.OnUi(Sub() SheetHelpers.PasswordState.SavedPassword = "")
+        Assert.True(P.OnUi(Function() DataLoader.LoadData("pwd")))
+        Assert.Equal("pw1", P.OnUi(Function() SheetHelpers.PasswordState.SavedPassword))
+        ' the check a start makes: wrong, vendor override, right
+        Dim bRes As Boolean = False
+        P.Post(Sub() bRes = SheetHelpers.CheckPassword("chk"))
+        For Each q In {"wrong", AppData.qZza_SysPwd(), "pw1"}
+            Dim c = P.WaitForm(Of PasswordForm)()
+            P.OnUi(Sub() TypeCell(c.CheckSheet, 1, 2, q))
+            P.Post(Sub() c.BtnEnt1.PerformClick())
+            If q = "wrong" Then Assert.Contains("パスワードが違います", P.Answer())
+            If q = AppData.qZza_SysPwd() Then Assert.Contains("「pw1」", P.Answer())
+        Next
+        WaitUntil(Function() bRes, "chk")
+        ' delete it again
+        f = Open(Of PasswordForm)(Function(m) m.PasswordMenuItem)
+        P.OnUi(Sub() TypeCell(f.SaveSheet, 1, 1, "pw1"))
+        P.Post(Sub() f.DeletePasswordButton.PerformClick())
+        Assert.Contains("削除します", P.Answer())
+        Assert.Contains("削除しました", P.Answer())
+        WaitUntil(Function() f.IsDisposed, "pwd1")
+    End Sub
+
+    <Fact>
+    Public Sub GroupPasswordsAreSavedAndAskedWhenTheGroupLoads()
+        Dim g = Open(Of GroupPasswordForm)(Function(m) m.SPwgMenuItem)
+        P.OnUi(Sub() g.BtnEnt1.PerformClick())          ' no admin password yet
+        Dim f = P.WaitForm(Of GroupPasswordForm2)()
+        P.OnUi(Sub()
+                   f.TabControl.SelectedIndex = 0
+                   TypeCell(f.AdminPasswordSheet, 1, 2, "adm")
+                   TypeCell(f.AdminPasswordSheet, 1, 3, "adm")
+               End Sub)
+        P.Post(Sub() f.BtnSve1.PerformClick())
+        Assert.Contains("正常に保存しました", P.Answer())
+        P.OnUi(Sub()
+                   f.TabControl.SelectedIndex = 1
+                   TypeCell(f.UserPasswordSheet, 3, 1, "usr")
+               End Sub)
+        P.Post(Sub() f.BtnSve2.PerformClick())
+        Assert.Contains("利用パスワードを正常に保存しました", P.Answer())
+        CloseForm(f, Function() f.BtnClo1)
+        ' both read back from the files
+        P.OnUi(Sub() SheetHelpers.o1App.PasswordManagerValue = "")
+        Assert.True(P.OnUi(Function() DataLoader.LoadData("pwg")))
+        Assert.Equal("adm", P.OnUi(Function() SheetHelpers.o1App.PasswordManagerValue))
+        Assert.Equal("usr", P.OnUi(Function() AppUtilities.LinkStringArray(1)))
+        ' the group's load asks for it: a wrong one and 終了 stop the load with the 強制終了 message
+        Dim bRes As Boolean = True
+        P.Post(Sub() bRes = SheetHelpers.LoadDataFile())
+        Dim c = P.WaitForm(Of GroupPasswordForm)()
+        P.OnUi(Sub() TypeCell(c.PasswordSheet, 1, 2, "x"))
+        P.Post(Sub() c.BtnEnt1.PerformClick())
+        Assert.Contains("パスワードが違います", P.Answer())
+        P.Post(Sub() c.BtnEsc1.PerformClick())
+        Assert.Contains("強制終了", P.Answer())
+        WaitUntil(Function() Not bRes, "load")
+        P.Post(Sub() bRes = SheetHelpers.LoadDataFile())
+        c = P.WaitForm(Of GroupPasswordForm)()
+        P.OnUi(Sub() TypeCell(c.PasswordSheet, 1, 2, "usr"))
+        P.Post(Sub() c.BtnEnt1.PerformClick())
+        WaitUntil(Function() bRes, "load")
+        ' remove both again (the admin password is asked first)
+        g = Open(Of GroupPasswordForm)(Function(m) m.SPwgMenuItem)
+        P.OnUi(Sub() TypeCell(g.PasswordSheet, 1, 2, "adm"))
+        P.Post(Sub() g.BtnEnt1.PerformClick())
+        f = P.WaitForm(Of GroupPasswordForm2)()
+        P.OnUi(Sub()
+                   f.TabControl.SelectedIndex = 0
+                   TypeCell(f.AdminPasswordSheet, 1, 1, "adm")
+                   TypeCell(f.UserPasswordSheet, 3, 1, "")
+               End Sub)
+        P.Post(Sub() f.DeleteAdminPasswordButton.PerformClick())
+        Assert.Contains("削除します", P.Answer())
+        Assert.Contains("削除しました", P.Answer())
+        P.OnUi(Sub() f.TabControl.SelectedIndex = 1)
+        P.Post(Sub() f.BtnSve2.PerformClick())
+        P.Answer()
+        CloseForm(f, Function() f.BtnClo1)
+        Assert.True(P.OnUi(Function() DataLoader.LoadData("pwg")))
+        Assert.Equal("", P.OnUi(Function() SheetHelpers.o1App.PasswordManagerValue & AppUtilities.LinkStringArray(1)))
+    End Sub
+
+
+    <Fact>
+    Public Sub BasicEntryPhotoIsSetZoomedAndCleared()
+        Dim qPic = NewPicture("photo.bmp")
+        P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+        Dim qImg = P.OnUi(Function() SheetHelpers.BuildImageFileName(0, SheetHelpers.GetCurrentId(), ".png", False))
+        P.Post(Sub() P.MainWindow.VbisMenuItem.PerformClick())
+        ChooseFile(qPic)
+        WaitUntil(Function() File.Exists(qImg), "photo")
+        P.Post(Sub() GetType(Sheet).GetMethod("RaiseCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(DialogLauncher.AboutWindow.XtaAab1, {10, 0}))
+        Dim z = P.WaitForm(Of ImageZoomForm)()
+        Assert.Equal(qImg, P.OnUi(Function() z.PicImg1.ImageLocation))
+        CloseForm(z, Function() z.BtnClo1)
+        P.Post(Sub() P.MainWindow.VbicMenuItem.PerformClick())
+        Assert.Contains("画像を消去します", P.Answer())
+        WaitUntil(Function() Not File.Exists(qImg), "cleared")
+        P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub ImageManagerAddsNamesAndDeletesImagesAndCleanupRemovesOrphans()
+        P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+        Dim qIdz = P.OnUi(Function() SheetHelpers.GetCurrentId())
+        Dim f = Open(Of ImageManagerForm)(Function(m) m.UImgMenuItem)
+        For Each qNme In {"正面", "側面"}
+            P.Post(Sub() f.BtnAdd1.PerformClick())
+            ChooseFile(NewPicture(qNme & ".bmp"))
+            WaitUntil(Function() f.LsvImg1.SelectedIndices.Count = 1 AndAlso f.TxtNme1.Text = "", "added")
+            P.OnUi(Sub() f.TxtNme1.Text = qNme)
+        Next
+        P.Post(Sub() f.BtnAdd1.PerformClick())
+        Assert.Contains("最大画像管理数（2）", P.Answer())
+        P.OnUi(Sub() f.LsvImg1.Items(0).Selected = True)
+        P.Post(Sub() f.BtnDel1.PerformClick())
+        Assert.Contains("1番目の画像を削除します", P.Answer())
+        WaitUntil(Function() f.LsvImg1.Items.Count = 1, "deleted")
+        CloseForm(f, Function() f.BtnClo1)
+        Dim qClp As String = ""
+        Assert.True(P.OnUi(Function() DataLoader.LoadData("img", qIdz, qClp)))
+        Assert.StartsWith("側面", qClp)
+        Assert.True(File.Exists(Path.Combine(AppData.q1FolImg, qIdz & "_1.png")))
+        Assert.False(File.Exists(Path.Combine(AppData.q1FolImg, qIdz & "_2.png")))
+        ' 設定>画像等整理 removes files no customer owns, and keeps this one's
+        P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+        Dim qOrp = Path.Combine(AppData.q1FolImg, "1999010100000000_1.png")
+        File.Copy(Path.Combine(AppData.q1FolImg, qIdz & "_1.png"), qOrp)
+        P.Post(Sub() P.MainWindow.SImaMenuItem.PerformClick())
+        Assert.Contains("整理します", P.Answer())
+        Assert.Contains("整理数： 1", P.Answer())
+        Assert.False(File.Exists(qOrp))
+        Assert.True(File.Exists(Path.Combine(AppData.q1FolImg, qIdz & "_1.png")))
     End Sub
 End Class
