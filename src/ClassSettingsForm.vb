@@ -54,7 +54,7 @@ Public Class ClassSettingsForm
 
         '項目情報一時作成
         ReDim DataLoader.HeaderTable(SheetHelpers.o1Max.MaxClasses + 1)
-        DataLoader.HeaderTable = DataLoader.Headers
+        DataLoader.HeaderTable = DataLoader.Headers.Clone()      '写し（保存せずに閉じた変更は残さない）
 
         DataLoader.HeaderWork = New DataLoader.HdaStr
 
@@ -369,7 +369,7 @@ Public Class ClassSettingsForm
         ' Any answer other than 1 leaves the class untouched.
         If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then Return
 
-        DataLoader.Headers(n2Cla) = DataLoader.HeaderWork
+        DataLoader.HeaderTable(n2Cla) = DataLoader.HeaderWork
 
         aHed_SetCon()
         ' The pasted values exist only in memory, so the form counts as changed.

@@ -445,4 +445,18 @@ Public Class SettingsTests
         Assert.False(File.Exists(qOrp))
         Assert.True(File.Exists(Path.Combine(AppData.q1FolImg, qIdz & "_1.png")))
     End Sub
+
+    <Fact>
+    Public Sub HeadingChangeDiscardedOnCloseDoesNotStay()
+        Dim qOld = P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1)
+        Dim f = Open(Of ClassSettingsForm)(Function(m) m.SettingsHeaderMenuItem)
+        P.OnUi(Sub() TypeCell(f.BasicSheet, 4, 3, "未保存"))
+        P.Post(Sub() f.BtnChg1.PerformClick())
+        Pick(2)
+        WaitUntil(Function() f.ClassLabel.Text = AppData.q1ClaA(2), "class 2")
+        P.Post(Sub() f.BtnClo1.PerformClick())
+        Assert.Contains("保存しますか", P.Answer(False))
+        WaitUntil(Function() f.IsDisposed, "closed")
+        Assert.Equal(qOld, P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1))
+    End Sub
 End Class
