@@ -406,7 +406,7 @@ Public Class PasswordForm
                 CurrentSettings.BorderStyleIndex = 0
                 CurrentSettings.nRowHei = -1
                 Call InitializeSheet(CheckSheet)
-                Call aXta_FmtTxt(CheckSheet, 1, 1, False, 60, True)
+                Call aXta_FmtTxt(CheckSheet, 1, 2, False, 60, True)
                 Call ClearColors(CheckSheet, 1, 1, Color.Black, Color.Silver, False)
                 Call ClearColors(CheckSheet, 1, 2, Color.Black, o1ClrEdt1, False)
                 '-------------------------------------------------------------------------------
