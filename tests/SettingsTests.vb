@@ -318,6 +318,11 @@ Public Class SettingsTests
         P.Post(Sub() bRes = SheetHelpers.CheckPassword("chk"))
         For Each q In {"wrong", AppData.qZza_SysPwd(), "pw1"}
             Dim c = P.WaitForm(Of PasswordForm)()
+            ' the computer name shows as it is; only the password row is masked
+            Assert.Equal("0/1", P.OnUi(Function() String.Join("/", {1, 2}.Select(Function(n)
+                                                                                      c.CheckSheet.CellPosition = New Position(0, n - 1)
+                                                                                      Return If(CType(c.CheckSheet.CellEditor, Editors.TextEditor).PasswordChar = ChrW(0), 0, 1)
+                                                                                  End Function))))
             P.OnUi(Sub() TypeCell(c.CheckSheet, 1, 2, q))
             P.Post(Sub() c.BtnEnt1.PerformClick())
             If q = "wrong" Then Assert.Contains("パスワードが違います", P.Answer())
@@ -364,6 +369,9 @@ Public Class SettingsTests
         P.OnUi(Sub() TypeCell(c.PasswordSheet, 1, 2, "x"))
         P.Post(Sub() c.BtnEnt1.PerformClick())
         Assert.Contains("パスワードが違います", P.Answer())
+        P.OnUi(Sub() TypeCell(c.PasswordSheet, 1, 2, AppData.qZza_SysPwd()))
+        P.Post(Sub() c.BtnEnt1.PerformClick())
+        Assert.Contains("「usr」", P.Answer())
         P.Post(Sub() c.BtnEsc1.PerformClick())
         Assert.Contains("強制終了", P.Answer())
         WaitUntil(Function() Not bRes, "load")
