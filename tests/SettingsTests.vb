@@ -118,9 +118,13 @@ Public Class SettingsTests
         Assert.Equal("法人", P.OnUi(Function() AppData.q1ClaA(2)))
         P.OnUi(Sub() DataLoader.IniData.ClipboardClass = "")
         Assert.True(P.OnUi(Function() DataLoader.LoadData("ini")))
-        f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
+        ' opened again from 項目設定 (一般, its last row's button)
+        Dim h = Open(Of ClassSettingsForm)(Function(m) m.SettingsHeaderMenuItem)
+        P.Post(Sub() ClickCell(h.XtaGen1, 1, 23))
+        f = P.WaitForm(Of InitialSettingsForm)()
         Assert.Equal("法人", P.OnUi(Function() SheetHelper.qXta_Get(f.ClassSheet, 1, 2)))
         CloseForm(f, Function() f.BtnClo1)
+        CloseForm(h, Function() h.BtnClo1)
     End Sub
 
     <Fact>
@@ -172,6 +176,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub MovingAFieldDownMovesItsHeadingAndTheCustomersData()
         EditCustomer(1, "甲", 2, "乙")
+        Dim qHed = P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1.Split({vbCrLf}, StringSplitOptions.None))
         For Each qFst In {"乙", "甲"}
             Dim f = Open(Of ItemMoveForm)(Function(m) m.SHdmMenuItem)
             P.OnUi(Sub()
@@ -182,6 +187,8 @@ Public Class SettingsTests
             Assert.Contains("項目移動を実行します", P.Answer())
             WaitUntil(Function() f.IsDisposed, "項目移動")
             Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, 1)))
+            ' the list's column for 文字１ carries the heading that moved up with the data
+            Assert.Equal(If(qFst = "乙", qHed(1), qHed(0)), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ColumnHeaders(2).Caption))
         Next
     End Sub
     ''' <summary>Enough of an SMTP server on 127.0.0.1 to take messages; keeps what the client sent.</summary>
