@@ -119,6 +119,11 @@ Module AppData
         Catch ex As Exception
         End Try
 
+        '＜稼動パスワード＞（保存されていれば入力してもらい、一致しなければ終了）
+        '（確認済みでマイナンバー管理が開く）
+        If SheetHelpers.CheckPassword("chk") = False Then GoTo EndRtn
+        SheetHelpers.PasswordState.SameAsSaved = True
+
         '＜初期メニュ＞（起動コマンドラインの１件目が "/fst" のとき。閉じると起動を続ける）
         If AppUtilities.q_Cmd1().ToLower = "/fst" Then
             Call DialogLauncher.RunCommand("fst1", "")
@@ -143,10 +148,6 @@ Module AppData
         If DataLoader.LoadData("lcl") = False Then GoTo EndRtn
         If DataLoader.LoadData("col") = False Then GoTo EndRtn
         If DataLoader.LoadData("mal") = False Then GoTo EndRtn
-
-        '＜稼動パスワード＞（設定されていれば確認。違えば終了。確認済みでマイナンバー管理が開く）
-        If SheetHelpers.CheckPassword("chk") = False Then GoTo EndRtn
-        SheetHelpers.PasswordState.SameAsSaved = True
 
         '＜製品番号＞（製品番号の登録は認証製品だけ。正しい製品番号が登録されるまで起動時に表示）
         Select Case SheetHelpers.o1App.nKndApp
