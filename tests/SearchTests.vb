@@ -1,0 +1,190 @@
+Imports Deposits
+Imports GrapeCity.Win.ElTabelleSheet
+
+''' <summary>
+''' Find, condition search and extraction, quick search, barcode match, sort and advance notice (jobs section C),
+''' on two customers made through 顧新 and basic entry: 山田太郎 (日付1 in 3 days, 数値1 100, チェック1 on) and
+''' 鈴木花子 (日付1 in 30 days, 数値1 500, チェック1 off).
+''' </summary>
+<Collection("program")>
+Public Class SearchTests
+    Private ReadOnly P As ProgramFixture
+    Private Shared bMade As Boolean
+
+    Public Sub New(ByVal p As ProgramFixture)
+        Me.P = p
+        If Not bMade Then
+            AddCustomer("山田太郎", Today.AddDays(3).ToString("yyyy/MM/dd"), "100", True)
+            AddCustomer("鈴木花子", Today.AddDays(30).ToString("yyyy/MM/dd"), "500", False)
+            bMade = True
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub ConditionSearchMarksTheMatchingRowsInTheListAndReleaseClearsThem()
+        RunSearch(TextCondition(1, "山田"))
+        Assert.Equal(" WHERE [qStr01] LIKE'%山田%'", P.OnUi(Function() SheetHelpers.SearchState.Sql))
+        Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
+        Assert.Equal("×", ListCell(1, RowOf("鈴木花子")))
+        Assert.True(P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.Columns(0).Width > 0 AndAlso Not DialogLauncher.SplashWindow.GridSheet.Columns(0).Hidden))
+        ' the conditions come back when the window opens again while the search is on
+        Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
+        Assert.Equal("「山田」を含む文字", P.OnUi(Function() SheetHelper.qXta_Get(oSch.DataSheet, 4, 1, 1, False)))
+        P.Post(Sub() oSch.ReleaseButton.PerformClick())
+        Assert.Contains("条件検索を解除", P.Answer())
+        WaitGone(oSch)
+        Assert.Equal("", ListCell(1, RowOf("山田太郎")))
+        Assert.Equal("", ListCell(1, RowOf("鈴木花子")))
+        Assert.Equal("", P.OnUi(Function() SheetHelpers.SearchState.Sql))
+    End Sub
+
+    ''' <summary>The 条件 window shows the tab of the field's kind; its buttons must work there (the tab stand-in hid the page).</summary>
+    <Fact>
+    Public Sub ConditionSearchOnDateNumberAndCheckFieldsAndWithOr()
+        Dim oDte As New Condition With {.nField = 37, .Fill = Sub(f)
+                                                                  SheetHelper.aXta_SetTxt(f.DateRangeSheet, 1, 1, Today.ToString("yyyy/MM/dd"), 1)
+                                                                  SheetHelper.aXta_SetTxt(f.DateRangeSheet, 3, 1, Today.AddDays(7).ToString("yyyy/MM/dd"), 1)
+                                                                  f.BtnDte1.PerformClick()
+                                                              End Sub}
+        Dim oNum As New Condition With {.nField = 49, .Fill = Sub(f)
+                                                                  SheetHelper.aXta_SetNum(f.XtaNum1, 1, 1, "200")
+                                                                  SheetHelper.aXta_SetNum(f.XtaNum1, 3, 1, "900")
+                                                                  f.BtnNum1.PerformClick()
+                                                              End Sub}
+        Dim oChk As New Condition With {.nField = 61, .Fill = Sub(f) f.BtnChk1.PerformClick()}
+        For Each c In {Tuple.Create(oDte, "○", "×"), Tuple.Create(oNum, "×", "○"), Tuple.Create(oChk, "○", "×")}
+            RunSearch(c.Item1)
+            Assert.Equal(c.Item2, ListCell(1, RowOf("山田太郎")))
+            Assert.Equal(c.Item3, ListCell(1, RowOf("鈴木花子")))
+            Release()
+        Next
+        ' two rows joined with OR (row 17's combo)
+        Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
+        SetCondition(oSch, 1, oDte)
+        SetCondition(oSch, 2, oNum)
+        P.OnUi(Sub() SheetHelper.aXta_SetCbo(oSch.DataSheet, 1, 17, 2))
+        P.Post(Sub() oSch.BtnExe1.PerformClick())
+        P.Answer()
+        WaitGone(oSch)
+        Assert.Equal(" WHERE [nDte01] BETWEEN " & Today.ToString("yyyyMMdd") & " AND " & Today.AddDays(7).ToString("yyyyMMdd") & " OR [dNum01] BETWEEN 200 AND 900", P.OnUi(Function() SheetHelpers.SearchState.Sql))
+        Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
+        Assert.Equal("○", ListCell(1, RowOf("鈴木花子")))
+        Release()
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------------
+    ' helpers
+    ' ---------------------------------------------------------------------------------------------
+
+    ''' <summary>Makes a customer the way the user does: 顧新, then basic entry (文字1, 日付1, 数値1, チェック1), 保存, back to the list.</summary>
+    Private Sub AddCustomer(ByVal qStr1 As String, ByVal qDte1 As String, ByVal qNum1 As String, ByVal bChk1 As Boolean)
+        P.OnUi(Sub() P.MainWindow.NewFileMenuItem.PerformClick())
+        P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+        WaitFor(Function() AppData.q1AaaKnd = "aab")
+        P.OnUi(Sub()
+                   With DialogLauncher.AboutWindow
+                       SheetHelper.aXta_SetTxt(.XtaAab1, 2, 1, qStr1, 1)
+                       SheetHelper.aXta_SetTxt(.XtaAab1, 8, 1, qDte1, 1)
+                       SheetHelper.aXta_SetNum(.XtaAab1, 8, 13, qNum1)
+                       SheetHelper.aXta_SetBol(.XtaAab1, 8, 25, bChk1)
+                   End With
+                   AppData.b1Chg = True
+                   P.MainWindow.SaveFileMenuItem.PerformClick()
+                   P.MainWindow.AnalysisItemOne.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>The list row (1-based) of the last customer whose 文字1 is qStr1.</summary>
+    Private Function RowOf(ByVal qStr1 As String) As Integer
+        Return P.OnUi(Function()
+                          Dim nRow = 0
+                          For n = 1 To DialogLauncher.SplashWindow.GridSheet.MaxRows
+                              If AppData.q1AasA(3, n) = qStr1 Then nRow = n
+                          Next
+                          Return nRow
+                      End Function)
+    End Function
+
+    ''' <summary>The text the list shows in a cell (1-based column and row).</summary>
+    Private Function ListCell(ByVal nCol As Integer, ByVal nRow As Integer) As String
+        Return P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.SplashWindow.GridSheet, nCol, nRow, 1, False))
+    End Function
+
+    Private Sub WaitFor(ByVal fits As Func(Of Boolean))
+        Dim dEnd = DateTime.Now.AddSeconds(30)
+        Do Until P.OnUi(fits)
+            If DateTime.Now > dEnd Then Throw New TimeoutException()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>Starts an action that opens a modal form, and waits for that form.</summary>
+    Private Function Open(Of T As Form)(ByVal act As Action) As T
+        P.Post(act)
+        Return P.WaitForm(Of T)()
+    End Function
+
+    ''' <summary>Waits until the code that opened a modal form has gone on (the form is disposed).</summary>
+    Private Sub WaitGone(ByVal oFrm As Form)
+        WaitFor(Function() oFrm.IsDisposed)
+    End Sub
+
+    ''' <summary>Runs an action that closes a modal form and waits for it to go; a message box on the way fails with its text.</summary>
+    Private Sub CloseWith(ByVal oFrm As Form, ByVal act As Action)
+        P.Post(act)
+        Dim dEnd = DateTime.Now.AddSeconds(30)
+        Do Until P.OnUi(Function() oFrm.IsDisposed)
+            If P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog).Any(Function(m) m.Visible)) Then Throw New InvalidOperationException(P.Answer())
+            If DateTime.Now > dEnd Then Throw New TimeoutException(oFrm.GetType().Name & " stays open")
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>A click on a button or check cell (0-based column and row), through the grid stand-in's own entry point.</summary>
+    Private Shared Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
+        GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oXta, New Object() {nCol, nRow})
+    End Sub
+
+    ''' <summary>A condition: the field's row in the 選択 list and what to do in the 条件 window.</summary>
+    Private Class Condition
+        Public nField As Integer
+        Public Fill As Action(Of ConditionSearchForm2)
+    End Class
+
+    Private Shared Function TextCondition(ByVal nField As Integer, ByVal qTxt As String) As Condition
+        Return New Condition With {.nField = nField, .Fill = Sub(f)
+                                                                 SheetHelper.aXta_SetTxt(f.XtaStr1, 1, 1, qTxt, 1)
+                                                                 f.BtnStr1.PerformClick()
+                                                             End Sub}
+    End Function
+
+    ''' <summary>Condition row nRow of the 条件検索 window: 選択 picks the field, 条件 opens the condition window.</summary>
+    Private Sub SetCondition(ByVal oSch As ConditionSearchForm, ByVal nRow As Integer, ByVal oCon As Condition)
+        Dim oSel = Open(Of SelectionForm)(Sub() ClickCell(oSch.DataSheet, 2, nRow - 1))
+        CloseWith(oSel, Sub()
+                            SheetHelper.MoveActive(oSel.SelectionSheet, 1, oCon.nField)
+                            oSel.BtnEnt1.PerformClick()
+                        End Sub)
+        Dim oSci = Open(Of ConditionSearchForm2)(Sub() ClickCell(oSch.DataSheet, 4, nRow - 1))
+        CloseWith(oSci, Sub() oCon.Fill(oSci))
+    End Sub
+
+    ''' <summary>機能>条件検索: the conditions in rows 1, 2, ..., then 条件検索実行.</summary>
+    Private Sub RunSearch(ByVal ParamArray aCon() As Condition)
+        Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
+        For n = 0 To aCon.Length - 1
+            SetCondition(oSch, n + 1, aCon(n))
+        Next
+        P.Post(Sub() oSch.BtnExe1.PerformClick())
+        Assert.Contains("条件検索を実行", P.Answer())
+        WaitGone(oSch)
+    End Sub
+
+    ''' <summary>機能>条件検索 → 条件検索解除.</summary>
+    Private Sub Release()
+        Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
+        P.Post(Sub() oSch.ReleaseButton.PerformClick())
+        P.Answer()
+        WaitGone(oSch)
+    End Sub
+End Class
