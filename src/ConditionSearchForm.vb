@@ -527,9 +527,10 @@ Public Class ConditionSearchForm
                                 Case 1      'LkS（一致）
                                     ' The % on both sides makes this a substring match anywhere in
                                     ' the field.
-                                    qCon = qCon & qFld & " LIKE'%" & AppUtilities.q_SqlWld(qClpHidVal1) & "%'"
+                                    ' 履歴・拡張の日付は表示文字（yyyy/MM/dd）で保存されているので、日付値をその形にして探す
+                                    qCon = qCon & qFld & " LIKE'%" & AppUtilities.q_SqlWld(AppUtilities.FormatDate(AppUtilities.n_Cchg(qClpHidVal1), False, 11)) & "%'"
                                 Case 2      'LkSnotS（一致を除く）
-                                    qCon = qCon & qFld & " NOT LIKE'%" & AppUtilities.q_SqlWld(qClpHidVal1) & "%'"
+                                    qCon = qCon & qFld & " NOT LIKE'%" & AppUtilities.q_SqlWld(AppUtilities.FormatDate(AppUtilities.n_Cchg(qClpHidVal1), False, 11)) & "%'"
                             End Select
                         Case Else   'その他文字列
                             Select Case nSchVal

@@ -72,6 +72,34 @@ Public Class SearchTests
         Release()
     End Sub
 
+    ''' <summary>履歴日付一括: history dates are kept as their text (yyyy/MM/dd), and the search looked for yyyymmdd.</summary>
+    <Fact>
+    Public Sub ConditionSearchOnTheHistoryDateFindsTheCustomerWithThatHistoryRow()
+        OpenHistory("山田太郎")
+        P.OnUi(Sub()
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 2, 1, Today.ToString("yyyy/MM/dd"), 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 1, "来店", 1)
+                   AppData.b1Chg = True
+                   P.MainWindow.SaveFileMenuItem.PerformClick()
+                   P.MainWindow.AnalysisItemOne.PerformClick()
+               End Sub)
+        RunSearch(New Condition With {.nField = 80, .Fill = Sub(f)
+                                                                SheetHelper.aXta_SetTxt(f.SingleDateSheet, 1, 1, Today.ToString("yyyy/MM/dd"), 1)
+                                                                f.SingleDateIncludeButton.PerformClick()
+                                                            End Sub})
+        Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
+        Assert.Equal("×", ListCell(1, RowOf("鈴木花子")))
+        Release()
+    End Sub
+
+    ''' <summary>Opens 履歴入力 for the customer whose 文字1 is qStr1.</summary>
+    Private Sub OpenHistory(ByVal qStr1 As String)
+        Dim nRow = RowOf(qStr1)
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow))
+        P.Post(Sub() P.MainWindow.AnalysisItemThree.PerformClick())
+        WaitFor(Function() AppData.q1AaaKnd = "aah")
+    End Sub
+
     ' ---------------------------------------------------------------------------------------------
     ' helpers
     ' ---------------------------------------------------------------------------------------------
