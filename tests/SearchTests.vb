@@ -92,6 +92,122 @@ Public Class SearchTests
         Release()
     End Sub
 
+    <Fact>
+    Public Sub ConditionSearchAndExtractionRefuseWhatIsMissing()
+        ' 条件抽出 with no search on
+        P.Post(Sub() P.MainWindow.SearchFilterUpdateMenuItem.PerformClick())
+        Assert.Contains("条件検索が設定されていません。", P.Answer())
+        Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
+        ' 条件 before 選択
+        P.Post(Sub() ClickCell(oSch.DataSheet, 4, 0))
+        Assert.Contains("条件検索の項目が選択されていません。", P.Answer())
+        ' 実行 with no condition
+        P.Post(Sub() oSch.BtnExe1.PerformClick())
+        Assert.Contains("条件検索する条件が設定されていません。", P.Answer())
+        P.OnUi(Sub() oSch.BtnClo1.PerformClick())
+        WaitGone(oSch)
+        Assert.Equal("", P.OnUi(Function() SheetHelpers.SearchState.Sql))
+    End Sub
+
+    <Fact>
+    Public Sub ExtractionListsTheMatchedCustomersAndExportsThem()
+        RunSearch(TextCondition(1, "山田"))
+        Dim oScf = Open(Of ExtractionForm)(Sub() P.MainWindow.SearchFilterUpdateMenuItem.PerformClick())
+        Assert.Equal(1, P.OnUi(Function() oScf.DataSheet.MaxRows))
+        Assert.Equal("山田太郎", P.OnUi(Function() SheetHelper.qXta_Get(oScf.DataSheet, 3, 1, 1, False)))
+        ' 出力: 項目指定 (all export items on), then the file
+        Dim qFil = Path.Combine(P.DataFolder, "jc_scf.txt")
+        If File.Exists(qFil) Then File.Delete(qFil)
+        Dim oDio = Open(Of DataIoForm)(Sub() oScf.BtnOut1.PerformClick())
+        Dim oIoh = Open(Of ImportExportForm)(Sub() oDio.BtnSet1.PerformClick())
+        CloseWith(oIoh, Sub()
+                            oIoh.BtnOnn2.PerformClick()
+                            oIoh.BtnEnt1.PerformClick()
+                        End Sub)
+        P.OnUi(Sub() SheetHelper.aXta_SetTxt(oDio.DataSheet, 1, 1, qFil, 1))
+        P.Post(Sub() oDio.BtnEnt1.PerformClick())
+        Assert.Contains("出力（エクスポート）処理を完了しました。", P.Answer())
+        Dim qOut = File.ReadAllText(qFil, Text.Encoding.GetEncoding("shift_jis"))
+        Assert.Contains("山田太郎", qOut)
+        Assert.DoesNotContain("鈴木花子", qOut)
+        File.Delete(qFil)
+        ' プレビュ (一覧): the pages hold the matched customer only
+        Dim oPra = Open(Of ShippingPrintForm)(Sub() oScf.PreviewButton.PerformClick())
+        Assert.Equal("1", P.OnUi(Function() SheetHelper.qXta_Get(oPra.XtaNum1, 1, 2, 1, False)))
+        P.OnUi(Sub() SheetHelper.MoveActive(oPra.KindSheet, 1, 21))
+        Dim oPrv = Open(Of PrintPreviewForm)(Sub() oPra.PreviewButton.PerformClick())
+        WaitFor(Function() oPrv.PreviewDocument.Pages.Count > 0)
+        Dim qPge = P.OnUi(Function() PageText(oPrv.PreviewDocument))
+        Assert.Contains("山田太郎", qPge)
+        Assert.DoesNotContain("鈴木花子", qPge)
+        P.OnUi(Sub() oPrv.BtnClo1.PerformClick())
+        WaitGone(oPrv)
+        P.OnUi(Sub() oScf.BtnClo1.PerformClick())
+        WaitGone(oScf)
+        Release()
+    End Sub
+
+    <Fact>
+    Public Sub ExtractionCopyCopiesTheMatchedCustomersIntoTheChosenGroup()
+        AddCustomer("複写元商店", "", "0", False)
+        RunSearch(TextCondition(1, "複写元"))
+        Dim oScf = Open(Of ExtractionForm)(Sub() P.MainWindow.SearchFilterUpdateMenuItem.PerformClick())
+        Dim oSel = Open(Of SelectionForm)(Sub() oScf.CopyButton.PerformClick())
+        P.OnUi(Sub()
+                   SheetHelper.MoveActive(oSel.SelectionSheet, 1, 1)
+                   oSel.BtnEnt1.PerformClick()
+               End Sub)
+        Assert.Contains("同一グループにコピーします", P.Answer())
+        Assert.Contains("コピーしました", P.Answer())
+        P.OnUi(Sub() oScf.BtnClo1.PerformClick())
+        WaitGone(oScf)
+        Assert.Equal(2, P.OnUi(Function() Enumerable.Range(1, DialogLauncher.SplashWindow.GridSheet.MaxRows).Count(Function(n) AppData.q1AasA(3, n) = "複写元商店")))
+        Release()
+    End Sub
+
+    <Fact>
+    Public Sub ExtractionMailerGetsTheAddressesOfTheMatchedCustomers()
+        SetHeaderItems(0, 3)
+        EditCustomer("山田太郎", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 3, "taro@example.jp", 1))
+        EditCustomer("鈴木花子", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 3, "hanako@example.jp", 1))
+        RunSearch(TextCondition(1, "山田"))
+        Dim oScf = Open(Of ExtractionForm)(Sub() P.MainWindow.SearchFilterUpdateMenuItem.PerformClick())
+        Dim oMlx = Open(Of FormType26)(Sub() oScf.MailButton.PerformClick())
+        Assert.Equal(1, P.OnUi(Function() oMlx.AddressSheet.MaxRows))
+        Assert.Equal("taro@example.jp", P.OnUi(Function() SheetHelper.qXta_Get(oMlx.AddressSheet, 1, 1, 1, False)))
+        P.OnUi(Sub() oMlx.BtnClo1.PerformClick())
+        WaitGone(oMlx)
+        P.OnUi(Sub() oScf.BtnClo1.PerformClick())
+        WaitGone(oScf)
+        Release()
+        SetHeaderItems(0, 0)
+    End Sub
+
+    ''' <summary>設定>項目設定, 一般 tab: the barcode item and the mail item (文字 field numbers, 0 = none), 保存.</summary>
+    Private Sub SetHeaderItems(ByVal nBcd As Integer, ByVal nMal As Integer)
+        Dim oHed = Open(Of ClassSettingsForm)(Sub() P.MainWindow.SettingsHeaderMenuItem.PerformClick())
+        P.OnUi(Sub()
+                   SheetHelper.aXta_SetCbo(oHed.XtaGen1, 1, 7, nBcd + 1)
+                   SheetHelper.aXta_SetCbo(oHed.XtaGen1, 1, 15, nMal + 1)
+                   oHed.BtnSve1.PerformClick()
+               End Sub)
+        CloseWith(oHed, Sub() oHed.BtnClo1.PerformClick())
+    End Sub
+
+    ''' <summary>Opens basic entry for a customer, lets fill change its grid, 保存, back to the list.</summary>
+    Private Sub EditCustomer(ByVal qStr1 As String, ByVal fill As Action(Of Sheet))
+        Dim nRow = RowOf(qStr1)
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow))
+        P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+        WaitFor(Function() AppData.q1AaaKnd = "aab")
+        P.OnUi(Sub()
+                   fill(DialogLauncher.AboutWindow.XtaAab1)
+                   AppData.b1Chg = True
+                   P.MainWindow.SaveFileMenuItem.PerformClick()
+                   P.MainWindow.AnalysisItemOne.PerformClick()
+               End Sub)
+    End Sub
+
     ''' <summary>Opens 履歴入力 for the customer whose 文字1 is qStr1.</summary>
     Private Sub OpenHistory(ByVal qStr1 As String)
         Dim nRow = RowOf(qStr1)
@@ -172,6 +288,27 @@ Public Class SearchTests
     Private Shared Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
         GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oXta, New Object() {nCol, nRow})
     End Sub
+
+    ''' <summary>The text drawn on every page of a print document, texts and table cells (the C1 stand-in keeps what is drawn).</summary>
+    Private Shared Function PageText(ByVal oDoc As C1.C1Preview.C1PrintDocument) As String
+        Dim oSb As New Text.StringBuilder
+        Dim nf = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim Friendly = Function(o As Object, q As String) o.GetType().GetField(q, nf)?.GetValue(o)
+        For Each oPag In oDoc.Pages
+            For Each oItm In CType(Friendly(oPag, "Items"), IEnumerable)
+                If Friendly(oItm, "Text") IsNot Nothing Then oSb.AppendLine(CStr(Friendly(oItm, "Text")))
+                Dim oTbl = TryCast(Friendly(oItm, "Obj"), C1.C1Preview.RenderTable)
+                If oTbl Is Nothing Then Continue For
+                For r = 0 To CInt(Friendly(oTbl, "RowCount")) - 1
+                    For c = 0 To CInt(Friendly(oTbl, "ColCount")) - 1
+                        Dim oCel = TryCast(oTbl.Cells(r, c).RenderObject, C1.C1Preview.RenderText)
+                        If oCel IsNot Nothing Then oSb.AppendLine(oCel.Text)
+                    Next
+                Next
+            Next
+        Next
+        Return oSb.ToString
+    End Function
 
     ''' <summary>A condition: the field's row in the 選択 list and what to do in the 条件 window.</summary>
     Private Class Condition
