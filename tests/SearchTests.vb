@@ -183,6 +183,205 @@ Public Class SearchTests
         SetHeaderItems(0, 0)
     End Sub
 
+    <Fact>
+    Public Sub FindAndFindNextMoveToTheRowsHoldingTheText()
+        Dim nYmd = RowOf("山田太郎"), nSzk = RowOf("鈴木花子")
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nYmd))
+        Dim oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
+        CloseWith(oFnd, Sub()
+                            SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "花子", 1)
+                            oFnd.BtnEnt1.PerformClick()
+                        End Sub)
+        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        ' 次を検索 (F3) goes on with the same text without the dialog: the only other hit is itself, so it stays
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nYmd))
+        P.OnUi(Sub() P.MainWindow.EditFindNextMenuItem.PerformClick())
+        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        ' no hit
+        oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
+        P.Post(Sub()
+                   SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "該当なし文字", 1)
+                   oFnd.BtnEnt1.PerformClick()
+               End Sub)
+        Assert.Contains("検索文字が見つかりません。", P.Answer())
+        WaitGone(oFnd)
+        ' in 履歴入力 the find runs over the history rows
+        OpenHistory("山田太郎")
+        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 4, 2, "電話連絡", 1))
+        oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
+        CloseWith(oFnd, Sub()
+                            SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "電話", 1)
+                            oFnd.BtnEnt1.PerformClick()
+                        End Sub)
+        Assert.Equal(New Drawing.Point(3, 1), P.OnUi(Function() New Drawing.Point(DialogLauncher.HelpWindow.Grid.ActivePosition.Column, DialogLauncher.HelpWindow.Grid.ActivePosition.Row)))
+        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 4, 2, "", 1))
+        ToList()
+    End Sub
+
+    <Fact>
+    Public Sub QuickSearchMovesToTheHitAndOpensBasicEntryWhenAsked()
+        Dim nYmd = RowOf("山田太郎")
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("鈴木花子")))
+        Dim oIpf = Open(Of OneShotSearchForm)(Sub() P.MainWindow.DIpfMenuItem.PerformClick())
+        CloseWith(oIpf, Sub()
+                            SheetHelper.MoveActive(oIpf.SelectionSheet, 1, 1)
+                            SheetHelper.aXta_SetTxt(oIpf.SearchSheet, 1, 1, "太郎", 1)
+                            SheetHelper.aXta_SetBol(oIpf.SearchSheet, 1, 3, True)
+                            oIpf.BtnEnt1.PerformClick()
+                        End Sub)
+        Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
+        Assert.Equal("山田太郎", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.AboutWindow.XtaAab1, 2, 1, 1, False)))
+        ToList()
+        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        ' the basic-entry choice is kept; turn it off again
+        oIpf = Open(Of OneShotSearchForm)(Sub() P.MainWindow.DIpfMenuItem.PerformClick())
+        Assert.True(P.OnUi(Function() SheetHelper.bXta_Get(oIpf.SearchSheet, 1, 3)))
+        CloseWith(oIpf, Sub()
+                            SheetHelper.aXta_SetBol(oIpf.SearchSheet, 1, 3, False)
+                            oIpf.BtnEnt1.PerformClick()
+                        End Sub)
+        Assert.Equal("aas", P.OnUi(Function() AppData.q1AaaKnd))
+    End Sub
+
+    <Fact>
+    Public Sub BarcodeMatchMovesToTheCustomerWithTheCode()
+        SetHeaderItems(2, 0)
+        EditCustomer("鈴木花子", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 2, "4901234567894", 1))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("山田太郎")))
+        Dim oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())
+        ' the code is taken as soon as the set length is read
+        CloseWith(oBcf, Sub()
+                            SheetHelper.aXta_SetNum(oBcf.XtaSet1, 1, 1, "13")
+                            oBcf.BarcodeTextBox.Text = "4901234567894"
+                        End Sub)
+        Assert.Equal(RowOf("鈴木花子"), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        ' a code no customer has: the message, then the window again
+        oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())
+        P.Post(Sub() oBcf.BarcodeTextBox.Text = "4900000000000")
+        Assert.Contains("バーコード照合できませんでした。", P.Answer())
+        oBcf = P.WaitForm(Of BarcodeVerificationForm)(Function(f) f IsNot oBcf)
+        P.OnUi(Sub() oBcf.BtnEsc1.PerformClick())
+        WaitGone(oBcf)
+        SetHeaderItems(0, 0)
+    End Sub
+
+    <Fact>
+    Public Sub SortReloadsTheListInTheChosenOrderAndKeepsTheKeys()
+        ' 文字1 (the third entry, after 新規作成順 and 指定なし), descending
+        Sort(Sub(x)
+                 SheetHelper.aXta_SetCbo(x, 1, 1, 3)
+                 SheetHelper.aXta_SetCbo(x, 2, 1, 2)
+             End Sub)
+        Assert.True(RowOf("鈴木花子") < RowOf("山田太郎"))
+        Assert.Equal({3, 2}, P.OnUi(Function() {DataLoader.LocalSettings.AasField1Index, DataLoader.LocalSettings.AasOrder1}))
+        ' ascending, and the window shows the kept key
+        Dim oSrt = Open(Of SortForm)(Sub() P.MainWindow.ViewSortMenuItem.PerformClick())
+        Assert.Equal("文字１", P.OnUi(Function() SheetHelper.qXta_Get(oSrt.DataSheet, 1, 1, 1, False)))
+        CloseWith(oSrt, Sub()
+                            SheetHelper.aXta_SetCbo(oSrt.DataSheet, 2, 1, 1)
+                            oSrt.BtnEnt1.PerformClick()
+                        End Sub)
+        Assert.True(RowOf("山田太郎") < RowOf("鈴木花子"))
+        ' back to 新規作成順
+        Sort(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 1, 1))
+        Assert.Equal(1, P.OnUi(Function() DataLoader.LocalSettings.AasField1Index))
+    End Sub
+
+    <Fact>
+    Public Sub SortInHistorySortsTheRowsInPlace()
+        OpenHistory("鈴木花子")
+        P.OnUi(Sub()
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 1, "あ", 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 2, "い", 1)
+               End Sub)
+        ' 文字１ of the history columns (after チェック and 日付), descending
+        Sort(Sub(x)
+                 SheetHelper.aXta_SetCbo(x, 1, 1, 3)
+                 SheetHelper.aXta_SetCbo(x, 2, 1, 2)
+             End Sub)
+        Assert.Equal("い", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HelpWindow.Grid, 3, 1, 1, False)))
+        Assert.Equal("あ", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HelpWindow.Grid, 3, 2, 1, False)))
+        Assert.True(P.OnUi(Function() AppData.b1Chg))
+        ' leave without saving
+        P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+        Assert.Contains("保存しますか？", P.Answer(False))
+        WaitFor(Function() AppData.q1AaaKnd = "aas")
+        Sort(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 1, 1))
+    End Sub
+
+    ''' <summary>表示>並べ替え: fill sets the key rows, 決定.</summary>
+    Private Sub Sort(ByVal fill As Action(Of Sheet))
+        Dim oSrt = Open(Of SortForm)(Sub() P.MainWindow.ViewSortMenuItem.PerformClick())
+        CloseWith(oSrt, Sub()
+                            fill(oSrt.DataSheet)
+                            oSrt.BtnEnt1.PerformClick()
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceNoticeListsTheCustomersWithADateWithinTheDays()
+        ' 初期値設定: 日付1, current group, 7 days, at start
+        SetLocal(Sub(x)
+                     SheetHelper.aXta_SetCbo(x, 1, 21, 2)
+                     SheetHelper.aXta_SetCbo(x, 1, 22, 1)
+                     SheetHelper.aXta_SetNum(x, 1, 23, "7")
+                     SheetHelper.aXta_SetBol(x, 1, 24, True)
+                 End Sub)
+        Dim oSkd = Open(Of AdvanceNoticeForm)(Sub() P.MainWindow.DSkdMenuItem.PerformClick())
+        WaitFor(Function() oSkd.CustomerSheet.Visible)
+        Dim aNme = P.OnUi(Function() Enumerable.Range(1, oSkd.CustomerSheet.MaxRows).Select(Function(n) SheetHelper.qXta_Get(oSkd.CustomerSheet, 3, n, 1, False)).ToList())
+        Assert.Contains("山田太郎", aNme)
+        Assert.DoesNotContain("鈴木花子", aNme)
+        P.OnUi(Sub() oSkd.BtnClo1.PerformClick())
+        WaitGone(oSkd)
+        ' the start runs it the same way when switched on
+        oSkd = Open(Of AdvanceNoticeForm)(Sub() SheetHelpers.aZzc_Skd(True))
+        P.OnUi(Sub() oSkd.BtnClo1.PerformClick())
+        WaitGone(oSkd)
+        ' 日付2 is empty everywhere
+        SetLocal(Sub(x)
+                     SheetHelper.aXta_SetCbo(x, 1, 21, 3)
+                     SheetHelper.aXta_SetBol(x, 1, 24, False)
+                 End Sub)
+        P.Post(Sub() P.MainWindow.DSkdMenuItem.PerformClick())
+        Assert.Contains("事前お知らせに該当するデータはありませんでした。", P.Answer())
+        SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 21, 1))
+    End Sub
+
+    ''' <summary>初期値設定 ローカル row 7: 1 = quick search, 2 = barcode match each time the list comes up.</summary>
+    <Fact>
+    Public Sub QuickSearchOrBarcodeMatchStartsWhenTheListComesUp()
+        SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 7, 2))
+        OpenHistory("山田太郎")
+        ToList()
+        Dim oIpf = P.WaitForm(Of OneShotSearchForm)()
+        P.OnUi(Sub() oIpf.BtnEsc1.PerformClick())
+        WaitGone(oIpf)
+        SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 7, 3))
+        OpenHistory("山田太郎")
+        ToList()
+        Dim oBcf = P.WaitForm(Of BarcodeVerificationForm)()
+        P.OnUi(Sub() oBcf.BtnEsc1.PerformClick())
+        WaitGone(oBcf)
+        SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 7, 1))
+    End Sub
+
+    ''' <summary>設定>初期値設定, ローカル tab: fill changes its grid, 保存, 閉じる.</summary>
+    Private Sub SetLocal(ByVal fill As Action(Of Sheet))
+        Dim oIni = Open(Of InitialSettingsForm)(Sub() P.MainWindow.SettingsInitMenuItem.PerformClick())
+        P.OnUi(Sub()
+                   fill(oIni.LocalSheet)
+                   oIni.BtnSve1.PerformClick()
+               End Sub)
+        CloseWith(oIni, Sub() oIni.BtnClo1.PerformClick())
+    End Sub
+
+    ''' <summary>画面>一覧選択 (the change is not saved).</summary>
+    Private Sub ToList()
+        P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+        WaitFor(Function() AppData.q1AaaKnd = "aas")
+    End Sub
+
     ''' <summary>設定>項目設定, 一般 tab: the barcode item and the mail item (文字 field numbers, 0 = none), 保存.</summary>
     Private Sub SetHeaderItems(ByVal nBcd As Integer, ByVal nMal As Integer)
         Dim oHed = Open(Of ClassSettingsForm)(Sub() P.MainWindow.SettingsHeaderMenuItem.PerformClick())
