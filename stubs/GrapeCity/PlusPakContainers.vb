@@ -269,8 +269,8 @@ Namespace GrapeCity.Win.Containers
             If oSel IsNot Nothing AndAlso MyBase.TabPages.Contains(oSel) AndAlso MyBase.SelectedTab IsNot oSel Then
                 MyBase.SelectedTab = oSel
             End If
-            ' 選択ページを外したとき、代わりに選ばれたページは Mono では隠れたままなので表示する
-            If MyBase.SelectedTab IsNot Nothing Then CType(MyBase.SelectedTab, Control).Show()
+            ' Mono は選択中のページを外したとき、代わりに選んだページを表示しないので表示する
+            If MyBase.SelectedTab IsNot Nothing Then CType(MyBase.SelectedTab, Control).Visible = True
         End Sub
 
         Protected Overrides Sub OnSelected(ByVal e As System.Windows.Forms.TabControlEventArgs)
