@@ -38,6 +38,39 @@ Public Class SearchTests
         Assert.Equal("", P.OnUi(Function() SheetHelpers.SearchState.Sql))
     End Sub
 
+    ''' <summary>A customer saved while a search is on gets its mark again from the search.</summary>
+    <Fact>
+    Public Sub SavingACustomerWhileASearchIsOnMarksItAgain()
+        RunSearch(New Condition With {.nField = 49, .Fill = Sub(f)
+                                                                SheetHelper.aXta_SetNum(f.XtaNum1, 1, 1, "200")
+                                                                SheetHelper.aXta_SetNum(f.XtaNum1, 3, 1, "900")
+                                                                f.BtnNum1.PerformClick()
+                                                            End Sub})
+        Assert.Equal("×", ListCell(1, RowOf("山田太郎")))
+        EditCustomer("山田太郎", Sub(x) SheetHelper.aXta_SetNum(x, 8, 13, "300"))
+        Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
+        EditCustomer("山田太郎", Sub(x) SheetHelper.aXta_SetNum(x, 8, 13, "100"))
+        Assert.Equal("×", ListCell(1, RowOf("山田太郎")))
+        Release()
+    End Sub
+
+    ''' <summary>Jobs that reload the list first ask to release a search that is on (ReleaseSearch).</summary>
+    <Fact>
+    Public Sub RefreshAsksToReleaseTheSearchFirst()
+        RunSearch(TextCondition(1, "山田"))
+        ' No: the search and its marks stay
+        P.Post(Sub() P.MainWindow.ViewRefreshMenuItem.PerformClick())
+        Assert.Contains("最新の情報に更新には、条件検索を解除する必要があります。", P.Answer(False))
+        WaitFor(Function() Not Application.OpenForms.OfType(Of MessageDialog).Any())
+        Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
+        ' Yes: released, then reloaded
+        P.Post(Sub() P.MainWindow.ViewRefreshMenuItem.PerformClick())
+        Assert.Contains("条件検索を解除してよろしいですか？", P.Answer())
+        WaitFor(Function() SheetHelpers.SearchState.Sql = "" AndAlso DialogLauncher.SplashWindow.GridSheet.Visible)
+        Assert.Equal("", ListCell(1, RowOf("山田太郎")))
+        Assert.Equal("", ListCell(1, RowOf("鈴木花子")))
+    End Sub
+
     ''' <summary>The 条件 window shows the tab of the field's kind; its buttons must work there (the tab stand-in hid the page).</summary>
     <Fact>
     Public Sub ConditionSearchOnDateNumberAndCheckFieldsAndWithOr()
@@ -241,6 +274,10 @@ Public Class SearchTests
                             oIpf.BtnEnt1.PerformClick()
                         End Sub)
         Assert.Equal("aas", P.OnUi(Function() AppData.q1AaaKnd))
+        ' 次を一発検索 goes on with the same text, without the window
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("鈴木花子")))
+        P.OnUi(Sub() P.MainWindow.DIpgMenuItem.PerformClick())
+        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
     End Sub
 
     <Fact>
@@ -397,6 +434,11 @@ Public Class SearchTests
     Private Sub EditCustomer(ByVal qStr1 As String, ByVal fill As Action(Of Sheet))
         Dim nRow = RowOf(qStr1)
         P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow))
+        EnterBasic(fill)
+    End Sub
+
+    ''' <summary>画面>基本入力 for the list's current row, fill, 保存, 画面>一覧選択.</summary>
+    Private Sub EnterBasic(ByVal fill As Action(Of Sheet))
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         WaitFor(Function() AppData.q1AaaKnd = "aab")
         P.OnUi(Sub()
@@ -422,19 +464,12 @@ Public Class SearchTests
     ''' <summary>Makes a customer the way the user does: 顧新, then basic entry (文字1, 日付1, 数値1, チェック1), 保存, back to the list.</summary>
     Private Sub AddCustomer(ByVal qStr1 As String, ByVal qDte1 As String, ByVal qNum1 As String, ByVal bChk1 As Boolean)
         P.OnUi(Sub() P.MainWindow.NewFileMenuItem.PerformClick())
-        P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
-        WaitFor(Function() AppData.q1AaaKnd = "aab")
-        P.OnUi(Sub()
-                   With DialogLauncher.AboutWindow
-                       SheetHelper.aXta_SetTxt(.XtaAab1, 2, 1, qStr1, 1)
-                       SheetHelper.aXta_SetTxt(.XtaAab1, 8, 1, qDte1, 1)
-                       SheetHelper.aXta_SetNum(.XtaAab1, 8, 13, qNum1)
-                       SheetHelper.aXta_SetBol(.XtaAab1, 8, 25, bChk1)
-                   End With
-                   AppData.b1Chg = True
-                   P.MainWindow.SaveFileMenuItem.PerformClick()
-                   P.MainWindow.AnalysisItemOne.PerformClick()
-               End Sub)
+        EnterBasic(Sub(x)
+                       SheetHelper.aXta_SetTxt(x, 2, 1, qStr1, 1)
+                       SheetHelper.aXta_SetTxt(x, 8, 1, qDte1, 1)
+                       SheetHelper.aXta_SetNum(x, 8, 13, qNum1)
+                       SheetHelper.aXta_SetBol(x, 8, 25, bChk1)
+                   End Sub)
     End Sub
 
     ''' <summary>The list row (1-based) of the last customer whose 文字1 is qStr1.</summary>
