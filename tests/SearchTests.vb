@@ -41,11 +41,7 @@ Public Class SearchTests
     ''' <summary>A customer saved while a search is on gets its mark again from the search.</summary>
     <Fact>
     Public Sub SavingACustomerWhileASearchIsOnMarksItAgain()
-        RunSearch(New Condition With {.nField = 49, .Fill = Sub(f)
-                                                                SheetHelper.aXta_SetNum(f.XtaNum1, 1, 1, "200")
-                                                                SheetHelper.aXta_SetNum(f.XtaNum1, 3, 1, "900")
-                                                                f.BtnNum1.PerformClick()
-                                                            End Sub})
+        RunSearch(NumberCondition(49, "200", "900"))
         Assert.Equal("×", ListCell(1, RowOf("山田太郎")))
         EditCustomer("山田太郎", Sub(x) SheetHelper.aXta_SetNum(x, 8, 13, "300"))
         Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
@@ -79,11 +75,7 @@ Public Class SearchTests
                                                                   SheetHelper.aXta_SetTxt(f.DateRangeSheet, 3, 1, Today.AddDays(7).ToString("yyyy/MM/dd"), 1)
                                                                   f.BtnDte1.PerformClick()
                                                               End Sub}
-        Dim oNum As New Condition With {.nField = 49, .Fill = Sub(f)
-                                                                  SheetHelper.aXta_SetNum(f.XtaNum1, 1, 1, "200")
-                                                                  SheetHelper.aXta_SetNum(f.XtaNum1, 3, 1, "900")
-                                                                  f.BtnNum1.PerformClick()
-                                                              End Sub}
+        Dim oNum = NumberCondition(49, "200", "900")
         Dim oChk As New Condition With {.nField = 61, .Fill = Sub(f) f.BtnChk1.PerformClick()}
         For Each c In {Tuple.Create(oDte, "○", "×"), Tuple.Create(oNum, "×", "○"), Tuple.Create(oChk, "○", "×")}
             RunSearch(c.Item1)
@@ -388,6 +380,8 @@ Public Class SearchTests
     ''' <summary>初期値設定 ローカル row 7: 1 = quick search, 2 = barcode match each time the list comes up.</summary>
     <Fact>
     Public Sub QuickSearchOrBarcodeMatchStartsWhenTheListComesUp()
+        ' the list's last coming up (its timer) is over before the setting changes
+        WaitFor(Function() P.MainWindow.ActiveMdiChild Is DialogLauncher.SplashWindow AndAlso Not CType(GetType(DepositSelectionForm).GetProperty("ConfigTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(DialogLauncher.SplashWindow), Timer).Enabled)
         SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 7, 2))
         OpenHistory("山田太郎")
         ToList()
@@ -513,7 +507,7 @@ Public Class SearchTests
         Dim dEnd = DateTime.Now.AddSeconds(30)
         Do Until P.OnUi(Function() oFrm.IsDisposed)
             If P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog).Any(Function(m) m.Visible)) Then Throw New InvalidOperationException(P.Answer())
-            If DateTime.Now > dEnd Then Throw New TimeoutException(oFrm.GetType().Name & " stays open")
+            If DateTime.Now > dEnd Then Throw New TimeoutException(oFrm.GetType().Name & " stays open; " & P.OnUi(Function() String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & ":" & f.Visible & ":" & f.Enabled))))
             Threading.Thread.Sleep(50)
         Loop
     End Sub
@@ -554,6 +548,14 @@ Public Class SearchTests
         Return New Condition With {.nField = nField, .Fill = Sub(f)
                                                                  SheetHelper.aXta_SetTxt(f.XtaStr1, 1, 1, qTxt, 1)
                                                                  f.BtnStr1.PerformClick()
+                                                             End Sub}
+    End Function
+
+    Private Shared Function NumberCondition(ByVal nField As Integer, ByVal qFrom As String, ByVal qTo As String) As Condition
+        Return New Condition With {.nField = nField, .Fill = Sub(f)
+                                                                 SheetHelper.aXta_SetNum(f.XtaNum1, 1, 1, qFrom)
+                                                                 SheetHelper.aXta_SetNum(f.XtaNum1, 3, 1, qTo)
+                                                                 f.BtnNum1.PerformClick()
                                                              End Sub}
     End Function
 
