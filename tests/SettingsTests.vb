@@ -192,6 +192,9 @@ Public Class SettingsTests
     <Fact>
     Public Sub MovingAFieldDownMovesItsHeadingAndTheCustomersData()
         EditCustomer(1, "甲", 2, "乙")
+        ' the customer edited is the list's current row; after the move it is found by its id
+        Dim qIdz = P.OnUi(Function() AppData.q1AasA(86, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Dim fnRow = Function() Enumerable.Range(1, DialogLauncher.SplashWindow.GridSheet.MaxRows).First(Function(r) AppData.q1AasA(86, r) = qIdz)
         Dim qHed = P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1.Split({vbCrLf}, StringSplitOptions.None))
         For Each qFst In {"乙", "甲"}
             Dim f = Open(Of ItemMoveForm)(Function(m) m.SHdmMenuItem)
@@ -202,7 +205,7 @@ Public Class SettingsTests
             P.Post(Sub() f.BtnEnt1.PerformClick())
             Assert.Contains("項目移動を実行します", P.Answer())
             WaitUntil(Function() f.IsDisposed, "項目移動")
-            Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, 1)))
+            Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, fnRow())))
             ' the list's column for 文字１ carries the heading that moved up with the data
             Assert.Equal(If(qFst = "乙", qHed(1), qHed(0)), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ColumnHeaders(2).Caption))
         Next
