@@ -72,7 +72,8 @@ Public Class ProgramFixture
 
     ''' <summary>Answers the next message box with its Yes/OK button (or No) and returns its text.</summary>
     Public Function Answer(Optional ByVal bYes As Boolean = True) As String
-        Dim oMsg = WaitForm(Of MessageDialog)()
+        ' Shown fills in the text and buttons, and resets last the wait cursor n_MsgBox sets: a click before that is lost
+        Dim oMsg = WaitForm(Of MessageDialog)(Function(f) f.Cursor = Cursors.Default)
         Return OnUi(Function()
                         Dim q = oMsg.MessageLabel.Text
                         If bYes Then
