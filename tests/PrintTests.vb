@@ -28,7 +28,7 @@ Public Class PrintTests
     Public Sub PrintBuildsTheListWithTheBannerAndReportsTheMissingPrinter()
         NameCustomer(1, "山田太郎", "東京都千代田区")
         P.Post(Sub() P.MainWindow.PrintFileMenuItem.PerformClick())
-        Dim fPra = P.WaitForm(Of ShippingPrintForm)(Function(f) f.KindSheet.Visible)
+        Dim fPra = Opened(Of ShippingPrintForm)()
         P.OnUi(Sub()
                    ' 一覧 and 情報 show under the formats (rows 9-20 are hidden)
                    Assert.False(fPra.KindSheet.Rows(20).Hidden)
@@ -67,7 +67,7 @@ Public Class PrintTests
                 NameCustomer(0, q, q & "の住所")
             Next
             P.Post(Sub() P.MainWindow.PrintPreviewFileMenuItem.PerformClick())
-            Dim fPra = P.WaitForm(Of ShippingPrintForm)(Function(f) f.KindSheet.Visible)
+            Dim fPra = Opened(Of ShippingPrintForm)()
             P.OnUi(Sub()
                        SheetHelper.MoveActive(fPra.KindSheet, 1, 1)                 ' 書式１: 2 x 6 labels of 90 x 45 mm
                        SheetHelper.aXta_SetNum(fPra.XtaNum1, 1, 1, (nRow0 + 1).ToString)
@@ -75,7 +75,7 @@ Public Class PrintTests
                        SheetHelper.aXta_SetNum(fPra.XtaNum1, 1, 4, "4")             ' 開始位置: row 2, right
                    End Sub)
             P.Post(Sub() fPra.PreviewButton.PerformClick())
-            Dim fPrv = P.WaitForm(Of PrintPreviewForm)(Function(f) f.PreviewDocument.Pages.Count > 0)
+            Dim fPrv = Opened(Of PrintPreviewForm)()
             Dim aItm = P.OnUi(Function() fPrv.PreviewDocument.Pages(0).Items.OfType(Of TextItem)().ToList())
             Assert.Equal(1, P.OnUi(Function() fPrv.PreviewDocument.Pages.Count))
             Assert.DoesNotContain(aItm, Function(t) t.Text = "山田太郎")
@@ -109,7 +109,7 @@ Public Class PrintTests
         Dim qPdf = Path.Combine(Dir, "jho_out.pdf")
         File.Delete(qPdf)
         P.Post(Sub() P.MainWindow.ExportPdfMenuItem.PerformClick())
-        Dim fPra = P.WaitForm(Of ShippingPrintForm)(Function(f) f.KindSheet.Visible)
+        Dim fPra = Opened(Of ShippingPrintForm)()
         P.OnUi(Sub()
                    SheetHelper.MoveActive(fPra.KindSheet, 1, 22)
                    SheetHelper.aXta_SetNum(fPra.XtaNum1, 1, 2, "1")
@@ -134,7 +134,7 @@ Public Class PrintTests
         WaitClosed(Of PrintSettingsForm)()
 
         P.Post(Sub() P.MainWindow.PrintFileMenuItem.PerformClick())
-        Dim fPra = P.WaitForm(Of ShippingPrintForm)(Function(f) f.KindSheet.Visible)
+        Dim fPra = Opened(Of ShippingPrintForm)()
         Assert.Equal("宛名ラベル", P.OnUi(Function() SheetHelper.qXta_Get(fPra.KindSheet, 1, 1, 1, False)))
         P.OnUi(Sub() fPra.BtnEsc1.PerformClick())
         WaitClosed(Of ShippingPrintForm)()
@@ -158,7 +158,7 @@ Public Class PrintTests
         Dim fPrs = OpenPrintSettings()
         P.OnUi(Sub() SheetHelper.aXta_SetNum(fPrs.FormatSheet, 5, 18, "30"))      ' 文字１ 上: 8 -> 30 mm
         P.Post(Sub() fPrs.PreviewButton.PerformClick())
-        Dim fPrv = P.WaitForm(Of PrintPreviewForm)(Function(f) f.PreviewDocument.Pages.Count > 0)
+        Dim fPrv = Opened(Of PrintPreviewForm)()
         Dim aItm = P.OnUi(Function() fPrv.PreviewDocument.Pages(0).Items.OfType(Of TextItem)().ToList())
         Assert.False(P.OnUi(Function() fPrv.BtnPrt1.Enabled))
         Assert.False(P.OnUi(Function() fPrv.PdfButton.Enabled))
@@ -234,7 +234,7 @@ Public Class PrintTests
             ' 強制続行 opens it; closing it clears the marks of this PC
             P.Post(Sub() P.MainWindow.SettingsPrintMenuItem.PerformClick())
             P.Answer()
-            Dim fPrs = P.WaitForm(Of PrintSettingsForm)(Function(f) f.FormatSheet.Visible)
+            Dim fPrs = Opened(Of PrintSettingsForm)()
             Assert.Equal(1, PrsMarks())
             P.Post(Sub() fPrs.Close())
             WaitUntil(Function() PrsMarks() = 0)
@@ -253,7 +253,7 @@ Public Class PrintTests
         Try
             Dim qDst = Path.Combine(P.DataFolder, "img", P.OnUi(Function() SheetHelpers.GetCurrentId()) & "_2.pdf")
             P.Post(Sub() P.MainWindow.DPdfMenuItem.PerformClick())
-            Dim fPdf = P.WaitForm(Of PdfForm)(Function(f) f.XtaPdf1.Visible)
+            Dim fPdf = Opened(Of PdfForm)()
             ' 設定 on row 2 copies the chosen file to img\<id>_2.pdf
             P.Post(Sub() ClickCell(fPdf.XtaPdf1, 2, 1))
             FileDialog(qSrc)
@@ -282,7 +282,7 @@ Public Class PrintTests
         P.WaitForm(Of Aab1Form)(Function(f) AppData.q1AaaKnd = "aab")
         Try
             P.Post(Sub() P.MainWindow.UImgMenuItem.PerformClick())
-            Dim fImg = P.WaitForm(Of ImageManagerForm)()
+            Dim fImg = Opened(Of ImageManagerForm)()
             P.Post(Sub() fImg.BtnPrn1.PerformClick())
             Assert.Contains("印刷する画像がありません", P.Answer())
             P.OnUi(Sub() fImg.Close())
@@ -342,9 +342,15 @@ Public Class PrintTests
                       End Function)
     End Function
 
+    ''' <summary>The window a command opened, once its Shown (or the preview's first timer) has run to the end: the
+    ''' "しばらくお待ちください…" that the command put on the main window is cleared last.</summary>
+    Private Function Opened(Of T As Form)() As T
+        Return P.WaitForm(Of T)(Function(f) DialogLauncher.MainWindow.BottomLabel.Text = "")
+    End Function
+
     Private Function OpenPrintSettings() As PrintSettingsForm
         P.Post(Sub() P.MainWindow.SettingsPrintMenuItem.PerformClick())
-        Return P.WaitForm(Of PrintSettingsForm)(Function(f) f.FormatSheet.Visible)
+        Return Opened(Of PrintSettingsForm)()
     End Function
 
     ''' <summary>書式１'s name as TblPrs holds it, read back through LoadData("prs").</summary>
