@@ -26,7 +26,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintBuildsTheListWithTheBannerAndReportsTheMissingPrinter()
-        NameCustomer(1, "山田太郎", "東京都千代田区")
+        NameCustomer(1, "田中一夫", "東京都千代田区")
         P.Post(Sub() P.MainWindow.PrintFileMenuItem.PerformClick())
         Dim fPra = Opened(Of ShippingPrintForm)()
         P.OnUi(Sub()
@@ -46,7 +46,7 @@ Public Class PrintTests
         Try
             Assert.Equal(2, aPge.Count)                                  ' the list's columns run onto a second page
             Assert.All(aPge, Sub(q) Assert.Contains(Banner, q))
-            Assert.Contains("山田太郎", aPge(0))
+            Assert.Contains("田中一夫", aPge(0))
             Assert.Contains("Page: 2/2", aPge(1))
             Assert.Equal(2, P.OnUi(Function() CInt(oPrs.Copies)))
             Assert.True(P.OnUi(Function() DataLoader.LocalSettings.bPrnMono))
@@ -59,10 +59,10 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PreviewPutsTheRangeFromTheStartSlotAndItsPdfButtonWritesThePages()
-        NameCustomer(1, "山田太郎", "東京都千代田区")
+        NameCustomer(1, "田中一夫", "東京都千代田区")
         Dim nRow0 = P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
         Try
-            For Each q In {"佐藤花子", "鈴木一郎", "高橋次郎"}
+            For Each q In {"佐藤良子", "鈴木一郎", "小林次郎"}
                 P.OnUi(Sub() P.MainWindow.NewFileMenuItem.PerformClick())
                 NameCustomer(0, q, q & "の住所")
             Next
@@ -78,10 +78,10 @@ Public Class PrintTests
             Dim fPrv = Opened(Of PrintPreviewForm)()
             Dim aItm = P.OnUi(Function() fPrv.PreviewDocument.Pages(0).Items.OfType(Of TextItem)().ToList())
             Assert.Equal(1, P.OnUi(Function() fPrv.PreviewDocument.Pages.Count))
-            Assert.DoesNotContain(aItm, Function(t) t.Text = "山田太郎")
-            Dim oSat = aItm.Single(Function(t) t.Text = "佐藤花子")
+            Assert.DoesNotContain(aItm, Function(t) t.Text = "田中一夫")
+            Dim oSat = aItm.Single(Function(t) t.Text = "佐藤良子")
             Dim oSuz = aItm.Single(Function(t) t.Text = "鈴木一郎")
-            Dim oTak = aItm.Single(Function(t) t.Text = "高橋次郎")
+            Dim oTak = aItm.Single(Function(t) t.Text = "小林次郎")
             Assert.Equal(oSat.X, oTak.X, 1)
             Assert.Equal(oSat.X - 90, oSuz.X, 1)
             Assert.Equal(oSat.Y + 45, oSuz.Y, 1)
@@ -94,7 +94,7 @@ Public Class PrintTests
             FileDialog(qPdf)
             Dim aPdf = PdfPages(qPdf)
             Assert.Single(aPdf)
-            Assert.Contains("佐藤花子の住所", aPdf(0))
+            Assert.Contains("佐藤良子の住所", aPdf(0))
             Assert.Contains(Banner, aPdf(0))
             P.OnUi(Sub() fPrv.Close())
         Finally
@@ -104,7 +104,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PdfOutputWritesTheDetailSheetOfTheCustomer()
-        NameCustomer(1, "山田太郎", "東京都千代田区")
+        NameCustomer(1, "田中一夫", "東京都千代田区")
         P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
         Dim qPdf = Path.Combine(Dir, "jho_out.pdf")
         File.Delete(qPdf)
@@ -119,7 +119,7 @@ Public Class PrintTests
         WaitClosed(Of PrintProgressForm)()
         Dim aPdf = PdfPages(qPdf)
         Assert.Contains("【 情 報 「基本入力」 】", aPdf(0))
-        Assert.Contains("山田太郎", aPdf(0))
+        Assert.Contains("田中一夫", aPdf(0))
         Assert.Contains("東京都千代田区", aPdf(0))
         Assert.All(aPdf, Sub(q) Assert.Contains(Banner, q))
     End Sub
@@ -153,7 +153,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub PrintSettingsPreviewShowsTheUnsavedFormatWithoutPrintOrPdf()
-        NameCustomer(1, "山田太郎", "東京都千代田区")
+        NameCustomer(1, "田中一夫", "東京都千代田区")
         P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
         Dim fPrs = OpenPrintSettings()
         P.OnUi(Sub() SheetHelper.aXta_SetNum(fPrs.FormatSheet, 5, 18, "30"))      ' 文字１ 上: 8 -> 30 mm
@@ -163,7 +163,7 @@ Public Class PrintTests
         Assert.False(P.OnUi(Function() fPrv.BtnPrt1.Enabled))
         Assert.False(P.OnUi(Function() fPrv.PdfButton.Enabled))
         ' 文字２ stays at 18 mm, 文字１ now lies 12 mm below it
-        Dim oNme = aItm.Single(Function(t) t.Text = "山田太郎")
+        Dim oNme = aItm.Single(Function(t) t.Text = "田中一夫")
         Dim oAdr = aItm.Single(Function(t) t.Text = "東京都千代田区")
         Assert.Equal(oAdr.Y + 12, oNme.Y, 1)
         P.OnUi(Sub() fPrv.Close())

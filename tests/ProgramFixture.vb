@@ -18,6 +18,8 @@ Public Class ProgramFixture
             File.Delete(q)
         Next
         If Directory.Exists(Path.Combine(DataFolder, "img")) Then Directory.Delete(Path.Combine(DataFolder, "img"), True)
+        ' Mono's file dialogs open on the desktop folder and stop on a message where it is missing (a new machine)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         oThr = New Thread(Sub() AppData.Main())
         oThr.SetApartmentState(ApartmentState.STA)
         oThr.IsBackground = True
@@ -89,6 +91,12 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            ' windows a failed test left open are closed first, the last opened first, so the program can end
+            For i = 1 To 10
+                If Not OnUi(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)) Then Exit For
+                Post(Sub() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Modal).Close())
+                Thread.Sleep(1000)
+            Next
             Post(Sub() MainWindow.Close())
             oThr.Join(30000)
         Catch ex As Exception
