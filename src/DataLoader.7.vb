@@ -150,18 +150,20 @@ Partial Module DataLoader
         LoadParseRecord = True
     End Function
     ''' <summary>
-    ''' Loads the kind 0 password from the database at index 0 into qPwdSve. Only the first row is
-    ''' used; with no row qPwdSve is left unchanged.
+    ''' Loads the kind 0 password from the database at index 0 into qPwdSve (kind 1, the admin password of
+    ''' the group passwords, into o1App.PasswordManagerValue). Only the first row is used; with no row the
+    ''' value is left unchanged.
     ''' </summary>
     Private Function LoadPassword( _
         Optional ByRef nRetErr As Integer = 0 _
         , Optional ByRef qRetErr As String = "" _
+        , Optional ByVal nKnd As Integer = 0 _
         ) As Boolean
         LoadPassword = False
         Dim qSql As String = ""
         Try
             qSql = "SELECT * FROM TblPwd WHERE " _
-                & "[nKnd]=0" _
+                & "[nKnd]=" & nKnd _
                 & ";"
             Dim cnTbl As New OleDbConnection
             Dim cmTbl As New OleDbCommand
@@ -173,7 +175,11 @@ Partial Module DataLoader
                 Dim dr As OleDbDataReader = .ExecuteReader()
                 If dr.Read() Then
                     ' ToString turns a null column into an empty string instead of throwing.
-                    SheetHelpers.PasswordState.SavedPassword = dr("qPwd").ToString().TrimEnd()
+                    If nKnd = 0 Then
+                        SheetHelpers.PasswordState.SavedPassword = dr("qPwd").ToString().TrimEnd()
+                    Else
+                        o1App.PasswordManagerValue = dr("qPwd").ToString().TrimEnd()
+                    End If
                 End If
                 dr.Close()
                 .Dispose()
@@ -209,47 +215,9 @@ Partial Module DataLoader
             LinkStringArray(nGrp) = qPwd
         Next
         ' 管理パスワード
-        If Not LoadManagerPassword(nRetErr, qRetErr) Then Exit Function
+        o1App.PasswordManagerValue = ""
+        If Not LoadPassword(nRetErr, qRetErr, 1) Then Exit Function
         LoadGroupPasswords = True
-    End Function
-    ''' <summary>
-    ''' Reads the admin password of the group passwords, the kind 1 row of TblPwd in the database at
-    ''' index 0 (kind 0 is the operating password), into o1App.PasswordManagerValue; with no row it
-    ''' is empty.
-    ''' </summary>
-    Private Function LoadManagerPassword( _
-          Optional ByRef nRetErr As Integer = 0 _
-        , Optional ByRef qRetErr As String = "" _
-        ) As Boolean
-        LoadManagerPassword = False
-        Try
-            Dim cnTbl As New OleDbConnection
-            Dim cmTbl As New OleDbCommand
-            If Not MdbHelper.bMdb_Open(cnTbl, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then Exit Function
-            o1App.PasswordManagerValue = ""
-            With cmTbl
-                .Connection = cnTbl
-                .CommandText = "SELECT * FROM TblPwd WHERE [nKnd]=1;"
-                .CommandType = CommandType.Text
-                Dim dr As OleDbDataReader = .ExecuteReader()
-                If dr.Read() Then
-                    o1App.PasswordManagerValue = dr("qPwd").ToString().TrimEnd()
-                End If
-                dr.Close()
-                .Dispose()
-            End With
-            With cnTbl
-                .Close()
-                .Dispose()
-            End With
-        Catch ex As Exception
-            With Err()
-                nRetErr = .Number
-                qRetErr = .Description
-            End With
-            Exit Function
-        End Try
-        LoadManagerPassword = True
     End Function
     ''' <summary>
     ''' Reads the kind 0 row of TblPwg from group nGrp's database, not the main one. qRetPwd is
