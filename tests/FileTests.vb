@@ -18,7 +18,7 @@ Public Class FileTests
 #Region "helpers"
     ''' <summary>A value typed into a cell (1-based column / row), stored as the grid stores what the user enters.</summary>
     Private Sub TypeInto(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer, ByVal qTxt As String)
-        P.OnUi(Sub() GetType(Sheet).GetMethod("UserSetValue", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oXta, New Object() {nCol - 1, nRow - 1, qTxt}))
+        P.OnUi(Sub() oXta.UserSetValue(nCol - 1, nRow - 1, qTxt))
     End Sub
 
     ''' <summary>The customers of a group as its database holds them (0 = id, 1..36 = text fields).</summary>

@@ -41,7 +41,7 @@ Public Class PrintTests
         ' the failed print's message comes up while the progress window still holds the document
         P.WaitForm(Of MessageDialog)()
         Dim fPri = P.WaitForm(Of PrintProgressForm)()
-        Dim aPge = P.OnUi(Function() PageTexts(fPri.ReportDocument))
+        Dim aPge = P.OnUi(Function() ProgramFixture.PageTexts(fPri.ReportDocument))
         Dim oPrs = P.OnUi(Function() fPri.PreviewControl.PreviewPane.PrinterSettings)
         Try
             Assert.Equal(2, aPge.Count)                                  ' the list's columns run onto a second page
@@ -394,29 +394,8 @@ Public Class PrintTests
     ''' <summary>A click on a button cell of a grid, as the mouse gives it.</summary>
     Private Shared Sub ClickCell(ByVal oXta As GrapeCity.Win.ElTabelleSheet.Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
         oXta.CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(nCol, nRow)
-        oXta.GetType().GetMethod("ActivateCell", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oXta, New Object() {nCol, nRow})
+        oXta.ActivateCell(nCol, nRow)
     End Sub
-
-    ''' <summary>The text the print code put on each page: direct texts and table cells.</summary>
-    Private Shared Function PageTexts(ByVal oDoc As C1PrintDocument) As List(Of String)
-        Dim aRet As New List(Of String)
-        For Each oPag As Page In oDoc.Pages
-            Dim oTxt As New StringBuilder
-            For Each oItm In oPag.Items
-                If TypeOf oItm Is TextItem Then oTxt.AppendLine(CType(oItm, TextItem).Text)
-                Dim oTbl = If(TypeOf oItm Is ObjectItem, TryCast(CType(oItm, ObjectItem).Obj, RenderTable), Nothing)
-                If oTbl Is Nothing Then Continue For
-                For r = 0 To oTbl.RowCount - 1
-                    For c = 0 To oTbl.ColCount - 1
-                        Dim oCel = TryCast(oTbl.Cells(r, c).RenderObject, RenderText)
-                        If oCel IsNot Nothing Then oTxt.AppendLine(oCel.Text)
-                    Next
-                Next
-            Next
-            aRet.Add(oTxt.ToString())
-        Next
-        Return aRet
-    End Function
 
     ''' <summary>The text of each page of a PDF file (pdftotext).</summary>
     Private Shared Function PdfPages(ByVal qPdf As String) As List(Of String)

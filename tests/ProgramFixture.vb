@@ -1,4 +1,5 @@
 Imports System.Threading
+Imports C1.C1Preview
 Imports Deposits
 
 ''' <summary>
@@ -87,6 +88,27 @@ Public Class ProgramFixture
                         End If
                         Return q
                     End Function)
+    End Function
+
+    ''' <summary>The text the print code put on each page: direct texts and table cells.</summary>
+    Public Shared Function PageTexts(ByVal oDoc As C1PrintDocument) As List(Of String)
+        Dim aRet As New List(Of String)
+        For Each oPag As Page In oDoc.Pages
+            Dim oTxt As New Text.StringBuilder
+            For Each oItm In oPag.Items
+                If TypeOf oItm Is TextItem Then oTxt.AppendLine(CType(oItm, TextItem).Text)
+                Dim oTbl = If(TypeOf oItm Is ObjectItem, TryCast(CType(oItm, ObjectItem).Obj, RenderTable), Nothing)
+                If oTbl Is Nothing Then Continue For
+                For r = 0 To oTbl.RowCount - 1
+                    For c = 0 To oTbl.ColCount - 1
+                        Dim oCel = TryCast(oTbl.Cells(r, c).RenderObject, RenderText)
+                        If oCel IsNot Nothing Then oTxt.AppendLine(oCel.Text)
+                    Next
+                Next
+            Next
+            aRet.Add(oTxt.ToString())
+        Next
+        Return aRet
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -453,19 +453,15 @@ Public Class ScreenTests
 
     ' The grid stand-in's own entry points for a click on a button / check cell, a double click and a key.
     Private Shared Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
-        Friendly(oXta, "ActivateCell", nCol, nRow)
+        oXta.ActivateCell(nCol, nRow)
     End Sub
 
     Private Shared Sub DoubleClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
-        Friendly(oXta, "RaiseCellDoubleClick", nCol, nRow)
+        oXta.RaiseCellDoubleClick(nCol, nRow)
     End Sub
 
     Private Shared Sub KeyDown(ByVal oXta As Sheet, ByVal nKey As Keys)
-        Friendly(oXta, "GridKeyDown", New KeyEventArgs(nKey))
-    End Sub
-
-    Private Shared Sub Friendly(ByVal oXta As Sheet, ByVal qName As String, ByVal ParamArray oArgs() As Object)
-        GetType(Sheet).GetMethod(qName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oXta, oArgs)
+        oXta.GridKeyDown(New KeyEventArgs(nKey))
     End Sub
 #End Region
 End Class

@@ -162,7 +162,7 @@ Public Class SearchTests
         P.OnUi(Sub() SheetHelper.MoveActive(oPra.KindSheet, 1, 21))
         Dim oPrv = Open(Of PrintPreviewForm)(Sub() oPra.PreviewButton.PerformClick())
         WaitFor(Function() oPrv.PreviewDocument.Pages.Count > 0)
-        Dim qPge = P.OnUi(Function() PageText(oPrv.PreviewDocument))
+        Dim qPge = P.OnUi(Function() String.Concat(ProgramFixture.PageTexts(oPrv.PreviewDocument)))
         Assert.Contains("山田太郎", qPge)
         Assert.DoesNotContain("鈴木花子", qPge)
         P.OnUi(Sub() oPrv.BtnClo1.PerformClick())
@@ -514,29 +514,8 @@ Public Class SearchTests
 
     ''' <summary>A click on a button or check cell (0-based column and row), through the grid stand-in's own entry point.</summary>
     Private Shared Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
-        GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(oXta, New Object() {nCol, nRow})
+        oXta.ActivateCell(nCol, nRow)
     End Sub
-
-    ''' <summary>The text drawn on every page of a print document, texts and table cells (the C1 stand-in keeps what is drawn).</summary>
-    Private Shared Function PageText(ByVal oDoc As C1.C1Preview.C1PrintDocument) As String
-        Dim oSb As New Text.StringBuilder
-        Dim nf = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Dim Friendly = Function(o As Object, q As String) o.GetType().GetField(q, nf)?.GetValue(o)
-        For Each oPag In oDoc.Pages
-            For Each oItm In CType(Friendly(oPag, "Items"), IEnumerable)
-                If Friendly(oItm, "Text") IsNot Nothing Then oSb.AppendLine(CStr(Friendly(oItm, "Text")))
-                Dim oTbl = TryCast(Friendly(oItm, "Obj"), C1.C1Preview.RenderTable)
-                If oTbl Is Nothing Then Continue For
-                For r = 0 To CInt(Friendly(oTbl, "RowCount")) - 1
-                    For c = 0 To CInt(Friendly(oTbl, "ColCount")) - 1
-                        Dim oCel = TryCast(oTbl.Cells(r, c).RenderObject, C1.C1Preview.RenderText)
-                        If oCel IsNot Nothing Then oSb.AppendLine(oCel.Text)
-                    Next
-                Next
-            Next
-        Next
-        Return oSb.ToString
-    End Function
 
     ''' <summary>A condition: the field's row in the 選択 list and what to do in the 条件 window.</summary>
     Private Class Condition

@@ -35,12 +35,12 @@ Public Class SettingsTests
 
     ''' <summary>A value typed into a cell (1-based column and row), as the grid hands it on to the form.</summary>
     Private Shared Sub TypeCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer, ByVal v As Object)
-        GetType(Sheet).GetMethod("UserSetValue", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oXta, {nCol - 1, nRow - 1, v})
+        oXta.UserSetValue(nCol - 1, nRow - 1, v)
     End Sub
 
     ''' <summary>A click on a button or check box cell (1-based).</summary>
     Private Shared Sub ClickCell(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
-        GetType(Sheet).GetMethod("ActivateCell", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oXta, {nCol - 1, nRow - 1})
+        oXta.ActivateCell(nCol - 1, nRow - 1)
     End Sub
 
     ''' <summary>Picks a row (1-based) in the selection dialog.</summary>
@@ -437,7 +437,7 @@ Public Class SettingsTests
         P.Post(Sub() P.MainWindow.VbisMenuItem.PerformClick())
         ChooseFile(qPic)
         WaitUntil(Function() File.Exists(qImg), "photo")
-        P.Post(Sub() GetType(Sheet).GetMethod("RaiseCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(DialogLauncher.AboutWindow.XtaAab1, {10, 0}))
+        P.Post(Sub() DialogLauncher.AboutWindow.XtaAab1.RaiseCellDoubleClick(10, 0))
         Dim z = P.WaitForm(Of ImageZoomForm)()
         Assert.Equal(qImg, P.OnUi(Function() z.PicImg1.ImageLocation))
         CloseForm(z, Function() z.BtnClo1)

@@ -419,7 +419,7 @@ Public Class TransferTests
 
     Private Shared Sub Click(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer)
         oXta.ActivePosition = New Position(nCol, nRow)
-        GetType(Sheet).GetMethod("ActivateCell", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oXta, New Object() {nCol, nRow})
+        oXta.ActivateCell(nCol, nRow)
     End Sub
 
     ''' <summary>Types a full path into Mono's open / save file dialog and presses its Open / Save button.</summary>
