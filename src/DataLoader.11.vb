@@ -546,7 +546,7 @@ Partial Friend Module DataLoader
 #End Region
 #Region "SQL　PWD //'###########################################################################################'##################################################"
 
-    Private Function qZzf_SetSqlPwd() As String
+    Private Function qZzf_SetSqlPwd(Optional ByVal nKnd As Integer = 0) As String
 
         Dim s, v As String
         s = ""
@@ -556,14 +556,15 @@ Partial Friend Module DataLoader
         s = "'1000000000000000'"
 
         v += ",[nKnd]"
-        s += "," + "0"
+        s += "," + nKnd.ToString
 
         v += ",[qPcNme]"
         s += ",''"
         v += ",[qUsrNme]"
         s += ",''"
         v += ",[qPwd]"
-        s += ",'" + ReplaceApostrophes(SheetHelpers.PasswordState.SavedPassword) + "'"
+        ' 1 = グループパスワードの管理パスワード
+        s += ",'" + ReplaceApostrophes(If(nKnd = 0, SheetHelpers.PasswordState.SavedPassword, o1App.PasswordManagerValue & "")) + "'"
         v += ",[qExt]"
         s += ",''"
         v += ",[qExtX]"

@@ -618,7 +618,7 @@ Partial Module DataLoader
 
     End Function
 
-    Private Function SavePasswordTable(ByRef nRetErr As Integer, ByRef qRetErr As String) As Boolean
+    Private Function SavePasswordTable(ByRef nRetErr As Integer, ByRef qRetErr As String, Optional ByVal nKnd As Integer = 0) As Boolean
         SavePasswordTable = False
         Dim qSetSql As String = ""
         Dim oTrn As OleDbTransaction
@@ -646,9 +646,9 @@ Partial Module DataLoader
                 .CommandType = CommandType.Text
 
                 'SQLを作成
-                qSetSql = qZzf_SetSqlPwd()
+                qSetSql = qZzf_SetSqlPwd(nKnd)
                 'クリア
-                .CommandText = "DELETE FROM TblPwd WHERE [nKnd]=0;"
+                .CommandText = "DELETE FROM TblPwd WHERE [nKnd]=" & nKnd & ";"
                 .ExecuteNonQuery()
 
                 '追加
@@ -693,7 +693,7 @@ Partial Module DataLoader
             End If
         Next nCls
         ' 管理パスワード
-        If Not SaveManagerPassword(nRetErr, qRetErr) Then
+        If Not SavePasswordTable(nRetErr, qRetErr, 1) Then
             bArrErr = True
         End If
         If bArrErr Then
@@ -702,50 +702,6 @@ Partial Module DataLoader
 
         SavePasswordGroups = True
 
-    End Function
-
-    ''' <summary>
-    ''' Writes o1App.PasswordManagerValue, the admin password of the group passwords, as the kind 1
-    ''' row of TblPwd in the database at index 0 (kind 0 is the operating password).
-    ''' </summary>
-    Private Function SaveManagerPassword(ByRef nRetErr As Integer, ByRef qRetErr As String) As Boolean
-        SaveManagerPassword = False
-        Dim oTrn As OleDbTransaction = Nothing
-        Dim oCmd As New OleDbCommand
-        Dim oCnn As New OleDbConnection
-        Try
-            If Not bMdb_Open(oCnn, q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) Then
-                Exit Try
-            End If
-            With oCmd
-                .Connection = oCnn
-                oTrn = oCnn.BeginTransaction
-                .Transaction = oTrn
-                .CommandType = CommandType.Text
-                .CommandText = "DELETE FROM TblPwd WHERE [nKnd]=1;"
-                .ExecuteNonQuery()
-                .CommandText = "INSERT INTO TblPwd ([qIdz],[nKnd],[qPcNme],[qUsrNme],[qPwd],[qExt],[qExtX],[nUpdDte],[nUpdTme])" _
-                             & " VALUES ('1000000000000000',1,'','','" & ReplaceApostrophes(o1App.PasswordManagerValue & "") & "','',''," _
-                             & n_Dte("now").ToString & "," & ParseTime("now").ToString & ");"
-                .ExecuteNonQuery()
-                oTrn.Commit()
-                .Dispose()
-            End With
-            If Not bMdb_Close(oCnn, nRetErr, qRetErr) Then
-                Exit Try
-            End If
-            SaveManagerPassword = True
-        Catch ex As Exception
-            nRetErr = Err.Number
-            qRetErr = Err.Description
-        End Try
-        Try
-            With oTrn
-                If Not SaveManagerPassword Then .Rollback()
-                .Dispose()
-            End With
-        Catch ex As Exception
-        End Try
     End Function
 
 
