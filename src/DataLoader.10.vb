@@ -295,11 +295,11 @@ Z16LstSve2_Err:
 
             qClpCpyA(1) = AppUtilities.ReplaceApostrophes(.TxtMyn1.Text)
             bUpd = .ChkUpd1.Checked
-            ' With the box unchecked, the update date and time already in column 11, rows 12 and
-            ' 13, are kept.
+            ' With the box unchecked, the update date in column 11, row 12, and the time kept by
+            ' the load (q1UpdTme) are kept.
             If bUpd = False Then
                 qRetUpdDte = SheetHelper.qXta_Get(.XtaAab1, 11, 12, 1, False)
-                qRetUpdTme = SheetHelper.qXta_Get(.XtaAab1, 11, 13, 1, False)
+                qRetUpdTme = q1UpdTme
             Else
                 qRetUpdDte = AppUtilities.FormatDate(-1, False, 11)
                 qRetUpdTme = AppUtilities.FormatTime(-1)

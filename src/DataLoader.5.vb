@@ -339,6 +339,8 @@ LodAas_Exit:
         Return bRet
     End Function
 
+    Private q1UpdTme As String = ""             '前回更新時刻（読込・保存で控える。日付は 11列 12行）
+
     '------------------------------------------------------------------------------------------------------------------------------------------
     Private Function LoadRecordDetail(
                      Optional ByRef nRetErr As Integer = 0, _
@@ -496,8 +498,9 @@ LodAas_Exit:
                 .TxtMyn1.Text = qRslAah3(1)
 
 
-                '2018/5/15 前回更新日時の書込み
+                '2018/5/15 前回更新日時の書込み（時刻はシートに置かず、保存のために控える）
                 SheetHelper.aXta_SetTxt(.XtaAab1, 11, 12, qUpdDte, 1)
+                q1UpdTme = qUpdTme
 
                 '年齢の計算
                 SheetHelpers.aZzc_AgeYearS()

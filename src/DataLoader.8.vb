@@ -83,6 +83,7 @@ Partial Module DataLoader
 
                     Dim oFrmAab As Aab1Form = AboutWindow
                     SheetHelper.aXta_SetTxt(oFrmAab.XtaAab1, 11, 12, qCmtXtd, 1)
+                    q1UpdTme = qZipXtd
 
                 End With
             End With

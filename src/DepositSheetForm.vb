@@ -206,8 +206,9 @@ Public Class DepositSheetForm
                                        sDat,                        '情報入力ＣＤ
                                        sVal) = False Then Exit Function  '中止指定の時は終了
 
-        ' nCnt is the row count, or -1 on error. Entries 1 through nCnt of vRowAry are read.
-        a_ClpAryRow(sVal, nCnt, vRowAry)            '行データをコピー、件数セット
+        ' nCnt is the row count, or -1 on error. Entries 1 through nCnt of vRowAry are read. The
+        ' marks are kept as one TAB-separated line (one cell per year), so each TAB starts a row.
+        a_ClpAryRow(Replace(sVal, vbTab, vbCrLf), nCnt, vRowAry)            '行データをコピー、件数セット
 
         '行データを取得できないときは、フォームを閉じる
         If nCnt = -1 Then                       'データ取得でエラーがあった時

@@ -333,6 +333,7 @@ Public Class MyNumberForm
         CurrentSettings.bResizeCol = False                               '列幅変更の許可（False:許可しない）
         CurrentSettings.nScrBar = 0                                      'シートバーの非表示
         CurrentSettings.BorderStyleIndex = 2                                      '境界線
+        CurrentSettings.nRowS = o1Max.nMynRowS                           '行数（読み書きする行数）
         Call InitializeSheet(Me.EditSheet)                               '初期化
         ' Position 1 gets a fixed text format of width 13. Positions 2 to 4 get free text of up to
         ' 60.

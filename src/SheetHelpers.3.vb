@@ -506,10 +506,8 @@ Partial Friend Module SheetHelpers
                 Case "", "____/__/__"
                 Case Else
                     Try
-                        ' DateDiff with Year counts calendar-year boundaries, not completed years.
-                        ' Someone born in December is already 1 on January 1 of the next year, and
-                        ' a future date gives a negative number.
-                        qY = DateDiff(DateInterval.Year, CDate(qDteAge), Now, , FirstWeekOfYear.Jan1)
+                        ' yyyyMMdd の数の差を 10000 で割り、満了した年数を数える（誕生日の前は前の年数）
+                        qY = (CLng(Format(Now, "yyyyMMdd")) - CLng(Format(CDate(qDteAge), "yyyyMMdd"))) \ 10000
                         qRetAge = CStr(qY)
                     Catch ex As Exception
                     End Try
@@ -519,7 +517,7 @@ Partial Friend Module SheetHelpers
                 Case "", "____/__/__"
                 Case Else
                     Try
-                        qY = DateDiff(DateInterval.Year, CDate(qDteYearS), Now, , FirstWeekOfYear.Jan1)
+                        qY = (CLng(Format(Now, "yyyyMMdd")) - CLng(Format(CDate(qDteYearS), "yyyyMMdd"))) \ 10000
                         qRetYearS = CStr(qY)
                     Catch ex As Exception
                     End Try

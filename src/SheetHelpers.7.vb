@@ -15,7 +15,8 @@ Partial Module SheetHelpers
         ' Returns the 1-based last row that has any of these: text in columns 2 to 5, a date in
         ' column 1, a nonzero amount in column 6, or, up to o1Max.nAahRowS, a check value of 1 in
         ' column 0. Returns 0 if there is none. nRetDteLast and dRetNum2 keep the caller's values
-        ' unless a date or amount is found.
+        ' unless a date or amount is found; dRetNum2 is the running total (column 7) of the last
+        ' row with an amount.
         Dim iRowSousa As Integer, c1Chk As String, d1Chk As Double
 
         nZzc_AahRowS = 0
@@ -89,6 +90,7 @@ Partial Module SheetHelpers
                 ' not extend the result.
                 If d1Chk = 0 Then
                 Else
+                    .CellPosition = New Position(7, iRowSousa - 1)     '7:累計
                     dRetNum2 = d_Cchg(.CellText)     'セル内容を数値に変換
                     If iRowSousa > nZzc_AahRowS Then nZzc_AahRowS = iRowSousa
                     Exit For

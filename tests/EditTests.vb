@@ -2,10 +2,10 @@ Imports Deposits
 Imports GrapeCity.Win.ElTabelleSheet
 
 ''' <summary>
-''' Editing on the grids: the 編集 commands inside a cell, the 履歴 row commands and the check count,
-''' masters (lookup, register, edit, maintenance), postcode, memo, extended input, list change,
-''' extracted-list change, My Number, age and barcode management. Each test starts and ends on the
-''' list screen and puts back the customer data it changed.
+''' Editing on the grids: the 編集 commands inside a cell, the 履歴 row commands, the check count and
+''' the running total, masters (lookup, register, edit, maintenance), postcode, memo, extended input,
+''' list change, extracted-list change, My Number, update date, deposit marks, age and barcode
+''' management. Each test starts and ends on the list screen and puts back the customer data it changed.
 ''' </summary>
 <Collection("program")>
 Public Class EditTests
@@ -285,6 +285,28 @@ Public Class EditTests
         Assert.Contains("（計：0）", P.OnUi(Function() Aah.ColumnHeaders(0).Caption))
         ToList()
     End Sub
+
+    <Fact>
+    Public Sub HistoryRunningTotalIsSavedForTheList()
+        P.OnUi(Sub() W.AnalysisItemThree.PerformClick())
+        P.OnUi(Sub()
+                   Type(Aah, 2, 0, "one") : Type(Aah, 6, 0, "900")
+                   Type(Aah, 2, 1, "two") : Type(Aah, 6, 1, "5000")
+                   W.SaveFileMenuItem.PerformClick()
+               End Sub)
+        ToList()
+        ' 履歴累計数値 (dAahNum2): the last running total, not the last 数値1
+        Assert.Equal(5900.0, AppUtilities.d_Cchg(ListCell(79)))
+        P.OnUi(Sub()
+                   W.AnalysisItemThree.PerformClick()
+                   For n = 1 To 2
+                       Aah.ActivePosition = New Position(2, 0)
+                       W.RecentDeleteMenuItem.PerformClick()
+                   Next
+                   W.SaveFileMenuItem.PerformClick()
+               End Sub)
+        ToList()
+    End Sub
 #End Region
 
 #Region "マスタ"
@@ -514,16 +536,18 @@ Public Class EditTests
         P.OnUi(Sub()
                    Type(f.EditSheet, 0, 0, "123456789012")
                    Type(f.EditSheet, 1, 0, "Hanako")
+                   Type(f.EditSheet, 1, f.EditSheet.MaxRows - 1, "Taro")     'the last row shown is kept too
                    f.BtnClo1.PerformClick()
                End Sub)
         Finish(t)
         SaveAndReload(W.AnalysisItemTwo)
         t = Begin(Sub() W.DMynMenuItem.PerformClick())
         f = P.WaitForm(Of MyNumberForm)()
-        Assert.Equal("123456789012 Hanako", P.OnUi(Function() f.EditSheet(0, 0).Text & " " & f.EditSheet(1, 0).Text))
+        Assert.Equal("123456789012 Hanako Taro", P.OnUi(Function() f.EditSheet(0, 0).Text & " " & f.EditSheet(1, 0).Text & " " & f.EditSheet(1, f.EditSheet.MaxRows - 1).Text))
         P.OnUi(Sub()
                    f.EditSheet(0, 0).Text = ""
                    f.EditSheet(1, 0).Text = ""
+                   f.EditSheet(1, f.EditSheet.MaxRows - 1).Text = ""
                    f.BtnClo1.PerformClick()
                End Sub)
         Finish(t)
@@ -540,17 +564,59 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub UpdateDateAndTimeStayWhenSavedWithoutUpdating()
+        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+        SaveAndReload(W.AnalysisItemTwo)
+        Dim qUpd = P.OnUi(Function() DialogLauncher.AboutWindow.LblDtx1.Text)
+        P.OnUi(Sub() DialogLauncher.AboutWindow.ChkUpd1.Checked = False)    '保存時に更新日時を更新する: off
+        SaveAndReload(W.AnalysisItemTwo)
+        P.OnUi(Sub() DialogLauncher.AboutWindow.ChkUpd1.Checked = True)
+        Assert.Equal(qUpd, P.OnUi(Function() DialogLauncher.AboutWindow.LblDtx1.Text))
+        ToList()
+    End Sub
+
+    <Fact>
+    Public Sub DepositInfoShowsEachYearsMarkInItsRow()
+        ' the 入金 windows belong to this customer build
+        Dim qCst = P.OnUi(Function() AppData.q1Cst)
+        P.OnUi(Sub() AppData.q1Cst = "サンプル商事-1代理店")
+        Dim qIdz = ListCell(P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxColumns) - 1)
+        Dim nYer = Now.Year - 2016                          'mark columns and rows start at 2016
+        Dim Marks = Sub(q2016 As String, qNow As String)
+                        Dim t = Begin(Sub() DialogLauncher.RunCommand("z161", ""))      '入金一覧
+                        Dim l = P.WaitForm(Of DepositListForm)(Function(x) x.GridSheet.Visible)
+                        P.OnUi(Sub()
+                                   Dim r = Enumerable.Range(0, l.GridSheet.MaxRows).First(Function(n) l.GridSheet(20, n).Text = qIdz)
+                                   l.GridSheet(25, r).Text = q2016
+                                   l.GridSheet(25 + nYer, r).Text = qNow
+                                   l.BtnSve1.PerformClick()
+                                   l.BtnClo1.PerformClick()
+                               End Sub)
+                        Finish(t)
+                    End Sub
+        Marks("○○", "○×")
+        Dim tInf = Begin(Sub() DialogLauncher.RunCommand("z163", ""))          '入金情報
+        Dim f = P.WaitForm(Of DepositSheetForm)(Function(x) x.DataSheet.Visible)
+        Assert.Equal("○○|○×", P.OnUi(Function() f.DataSheet(0, 10).Text & "|" & f.DataSheet(0, 10 + nYer).Text))
+        P.OnUi(Sub() f.BtnClo1.PerformClick())
+        Finish(tInf)
+        Marks("", "")
+        P.OnUi(Sub() AppData.q1Cst = qCst)
+    End Sub
+
+    <Fact>
     Public Sub AgeAndYearsAreWorkedOutFromTheDateItems()
         AssignItem(20, 1)                                   '年齢を計算する日付項目 = 日付１
         AssignItem(21, 2)                                   '年数を計算する日付項目 = 日付２
         P.OnUi(Sub()
                    W.AnalysisItemTwo.PerformClick()
-                   Type(Aab, 7, 0, "1990/04/01")
-                   Type(Aab, 7, 1, "2015/10/01")
+                   ' completed years: the 36th birthday and the first full year are tomorrow
+                   Type(Aab, 7, 0, Today.AddYears(-36).AddDays(1).ToString("yyyy\/MM\/dd"))
+                   Type(Aab, 7, 1, Today.AddYears(-1).AddDays(1).ToString("yyyy\/MM\/dd"))
                End Sub)
         SaveAndReload(W.AnalysisItemTwo)
-        Assert.Equal("年齢： " & (Now.Year - 1990) & "歳", P.OnUi(Function() Aab(10, 12).Text))
-        Assert.Equal("年数： " & (Now.Year - 2015) & "年", P.OnUi(Function() Aab(10, 13).Text))
+        Assert.Equal("年齢： 35歳", P.OnUi(Function() Aab(10, 12).Text))
+        Assert.Equal("年数： 0年", P.OnUi(Function() Aab(10, 13).Text))
         P.OnUi(Sub()
                    Aab(7, 0).Value = Nothing
                    Aab(7, 1).Value = Nothing
