@@ -422,12 +422,26 @@ Public Class EditTests
 
 #Region "機能・拡張"
     <Fact>
-    Public Sub PostcodeConversionWithoutTheDictionarySaysSo()
-        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+    Public Sub PostcodeAndAddressConvertThroughTheShippedDictionary()
+        AssignItem(8, 1)                                    '郵便番号の項目 = 文字１
+        AssignItem(9, 2)                                    '住所の項目 = 文字２
+        P.OnUi(Sub()
+                   W.AnalysisItemTwo.PerformClick()
+                   Type(Aab, 1, 0, "100-0001")
+               End Sub)
         Dim t = Begin(Sub() W.ExportUpdatesMenuItem.PerformClick())
-        Assert.Contains("郵便番号辞書ファイルがないか", P.Answer())
+        Assert.Contains("郵便番号（100-0001）より住所を変換します。", P.Answer())
         Finish(t)
+        ' 都道府県を含めない (the local setting's start): the dictionary's 4-character prefecture is dropped
+        Assert.Equal("千代田区千代田", P.OnUi(Function() Aab(1, 1).Text))
+        P.OnUi(Sub() Type(Aab, 1, 1, "大阪府大阪市北区梅田３丁目１－１"))
+        t = Begin(Sub() W.ExportSettingsMenuItem.PerformClick())
+        P.Answer()
+        Finish(t)
+        Assert.Equal("530-0001", P.OnUi(Function() Aab(1, 0).Text))
         ToList()
+        AssignItem(8, 0)
+        AssignItem(9, 0)
     End Sub
 
     <Fact>
