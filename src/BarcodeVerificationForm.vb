@@ -336,7 +336,7 @@ Public Class BarcodeVerificationForm
         'ADD 照合に対しチェックデジットをいれるかいれないかの管理項目を追加 2014/04/09 ---BGN
         'バーコード桁数
         Call SheetHelper.aXta_SetNum(XtaSet1, 1, 1, DataLoader.LocalSettings.nBcfLenS.ToString())
-        '照合末尾１桁無視
+        '見つけたら「基本入力」を表示
         Call SheetHelper.aXta_SetBol(XtaSet1, 1, 2, DataLoader.LocalSettings.BcfAabEnabled)
         '使用する桁区間
         Call SheetHelper.aXta_SetCbo(XtaSet1, 1, 3, (DataLoader.LocalSettings.BcfEditComboIndex + 1))

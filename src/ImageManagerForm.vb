@@ -659,6 +659,8 @@ Public Class ImageManagerForm
 
         '最大印刷領域（用紙のサイズから余白を差し引いた領域）の取得
         Dim zRctPrn As RectangleF = PrnDoc1.DefaultPageSettings.PrintableArea
+        ' 印刷可能領域が取れない（空の）ときは、用紙の余白内の領域を使う
+        If zRctPrn.IsEmpty Then zRctPrn = e.MarginBounds
         o1PrnWid = zRctPrn.Width
         o1PrnHgt = zRctPrn.Height
 

@@ -75,6 +75,19 @@ Public Class MapForm
     ''************************************************************************************************
     Private Sub aMap_SetCon()
 
+        Dim xieUrl As String = qMap_Url()
+
+        If xieUrl <> "" Then BrwMap1.Navigate(xieUrl)
+
+    End Sub
+
+    ''************************************************************************************************
+    ''機能      :「基本入力」の住所項目から地図のアドレスを作る（地図ウインドウ／ブラウザ共通）
+    ''
+    ''返り値    :地図のアドレス（住所項目が未設定なら ""）
+    ''************************************************************************************************
+    Public Shared Function qMap_Url() As String
+
         Dim xieAdd As String = "", xieUrl As String = ""
 
         Dim xyhAab1 As Aab1Form = DialogLauncher.AboutWindow
@@ -89,13 +102,13 @@ Public Class MapForm
 
         ' This exits only when no address column index is above zero; blank cell values still add
         ' a space and navigate.
-        If xieAdd = "" Then Exit Sub
+        If xieAdd = "" Then Return ""
 
         ' UrlEncode turns each separating space into "+" and percent-encodes the Japanese text as
         ' UTF-8, matching the ie=UTF-8 parameter.
         xieUrl = "http://maps.google.co.jp/maps?hl=ja&q=" & HttpUtility.UrlEncode(xieAdd) & "&lr=lang_ja&um=1&ie=UTF-8&sa=N&tab=wl&z=15"
-        BrwMap1.Navigate(xieUrl)
+        Return xieUrl
 
-    End Sub
+    End Function
 
 End Class

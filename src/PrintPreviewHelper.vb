@@ -337,7 +337,6 @@ Module PrintPreviewHelper
                 For nXPgeLp = 1 To nXMaxS
                     nPge += 1
 
-                    Call aZzp_Exp(oXpd)         ' 体験版用
                     ' 印刷タイトル
                     sFrmHei = sCoT
                     Call aZzp_ItiTtl(oXpd, nClrLin, sCoL, sCoT, sPit, nPge, nPgeM, nXPgeLp, nXPgeA, qClpColA, qClpHedA, sFrmWid, sFrmHei)
@@ -360,6 +359,7 @@ Module PrintPreviewHelper
                     ' 外枠のBox
                     DummyFlag = RenderBox(oXpd, s2SttLft + sCoL, s2SttTop + sCoT, sFrmWid, sFrmHei - sCoT, nClrLin, -1, s2LinOut)
 
+                    Call aZzp_Exp(oXpd)         ' 体験版用（表の行の背景に隠れないよう、表の後に描く）
                     ' The only way out of this Do is reaching nPgeM. The exit comes before
                     ' NewPage, so the document never ends with an empty page.
                     If nPge >= nPgeM Then Exit Do

@@ -435,7 +435,10 @@ Msg:
             AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
             Exit Sub
         Else
+            ' 編集中の顧客は先に保存（または破棄）し、一括設定の後は保存された内容を読み直す
+            If ConfirmSaveChanges() = False Then Exit Sub
             DialogLauncher.RunCommand("bcd1", "")
+            AppUtilities.DummyFlag = LoadAaxFile()
         End If
     End Sub
 

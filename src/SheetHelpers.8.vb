@@ -878,6 +878,15 @@ Exi__:
     '*  表示 : 地図表示
     '**********************************************************
     Public Sub aZzc_Map()
+        Dim qUrl As String = ""
+
+        ' 初期値設定「地図の表示」がブラウザ（2）なら、同じ地図のアドレスをブラウザで開く
+        If DataLoader.LocalSettings.nCboMap = 2 Then
+            qUrl = MapForm.qMap_Url()
+            If qUrl <> "" Then aZzc_Sit(False, qUrl)
+            Exit Sub
+        End If
+
         ' MapForm builds the address from the basic-entry sheet and shows the map.
         DialogLauncher.RunCommand("map1", "")
     End Sub

@@ -107,7 +107,7 @@ Partial Module SheetHelpers
     '　引数　　：bStt --- True=起動時、False=メニュ／ツールバー
     '　戻り値　：なし
     '　機能説明：起動時は、「事前お知らせを開始時に表示」が指定され、日付項目が設定されているときだけ
-    '　　　　　　事前お知らせを表示する。メニュ／ツールバーからは、そのまま表示する。
+    '　　　　　　事前お知らせを表示する。メニュ／ツールバーからは、日付項目が未設定ならその旨を表示する。
     '-------------------------------------------------------------------------------
     Public Sub aZzc_Skd(ByVal bStt As Boolean)
 
@@ -117,6 +117,13 @@ Partial Module SheetHelpers
             If DataLoader.LocalSettings.ScheduleStartChecked = False Then Exit Sub
             ' 日付項目（nDte01～12）が未設定なら、起動時は何もしない
             If DataLoader.LocalSettings.HedScheduleComboIndex < 1 Then Exit Sub
+        ElseIf DataLoader.LocalSettings.HedScheduleComboIndex < 1 Then
+            ' メニュ／ツールバーからは、日付項目の未設定を知らせる
+            AppUtilities.q0Msg = "事前お知らせの日付項目が設定されていません。" & vbCrLf & vbCrLf _
+                        & "（まず「初期値設定」で、事前お知らせの日付項目を設定してください）"
+            AppUtilities.q0Ttl = "■ 日付項目未設定 ■"
+            AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+            Exit Sub
         End If
 
         Call RunCommand("skd1", "")

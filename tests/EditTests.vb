@@ -592,6 +592,38 @@ Public Class EditTests
         ChangeList(3, "", True)
         AssignItem(6, 0)
     End Sub
+
+    <Fact>
+    Public Sub BarcodeManagementLeavesTheSavedCodeInTheOpenCustomer()
+        AssignItem(6, 2)                                    'バーコードにする項目１ = 文字２
+        P.OnUi(Sub()
+                   W.AnalysisItemTwo.PerformClick()
+                   Type(Aab, 1, 7, "unsaved")               '文字８
+               End Sub)
+        ' the open customer is saved first; then it shows the code it was given, and its next save keeps it
+        Dim t = Begin(Sub() W.DBcdMenuItem.PerformClick())
+        Assert.Contains("保存しますか", P.Answer())
+        Dim f = P.WaitForm(Of BulkCopyDialog)()
+        P.Post(Sub()
+                   f.EmptyOnlyCheckBox.Checked = False
+                   f.StartNumeric.Value = 501
+                   f.DigitsNumeric.Value = 4
+                   f.BtnEnt1.PerformClick()
+               End Sub)
+        P.Answer()
+        P.Answer()
+        Finish(t)
+        Dim qBcd = Format(501 + P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row), "0000")
+        Assert.Equal(qBcd & " unsaved", P.OnUi(Function() Aab(1, 1).Text & " " & Aab(1, 7).Text))
+        P.OnUi(Sub()
+                   Aab(1, 7).Text = ""
+                   W.SaveFileMenuItem.PerformClick()
+               End Sub)
+        ToList()
+        Assert.Equal(qBcd, ListCell(3))
+        ChangeList(3, "", True)
+        AssignItem(6, 0)
+    End Sub
 #End Region
 
 End Class

@@ -58,6 +58,21 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub ListPreviewDrawsTheBannerOverTheTable()
+        NameCustomer(1, "田中一夫", "東京都千代田区")
+        P.Post(Sub() P.MainWindow.PrintPreviewFileMenuItem.PerformClick())
+        Dim fPra = Opened(Of ShippingPrintForm)()
+        P.OnUi(Sub() SheetHelper.MoveActive(fPra.KindSheet, 1, 21))
+        P.Post(Sub() fPra.PreviewButton.PerformClick())
+        Dim fPrv = Opened(Of PrintPreviewForm)()
+        ' drawn after the table (items are drawn in order), the banner is not covered by its rows' fills
+        Dim aPag = P.OnUi(Function() fPrv.PreviewDocument.Pages.Cast(Of Page)().Select(Function(g) g.Items).ToList())
+        P.OnUi(Sub() fPrv.Close())
+        WaitClosed(Of PrintPreviewForm)()
+        Assert.All(aPag, Sub(a) Assert.True(a.FindLastIndex(Function(i) TypeOf i Is ObjectItem) < a.FindIndex(Function(i) TypeOf i Is TextItem AndAlso CType(i, TextItem).Text.Contains(Banner))))
+    End Sub
+
+    <Fact>
     Public Sub PreviewPutsTheRangeFromTheStartSlotAndItsPdfButtonWritesThePages()
         NameCustomer(1, "田中一夫", "東京都千代田区")
         Dim nRow0 = P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)

@@ -377,6 +377,14 @@ Public Class SearchTests
         SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 21, 1))
     End Sub
 
+    <Fact>
+    Public Sub AdvanceNoticeWithoutADateItemSaysSo()
+        ' 初期値設定: 事前お知らせの日付項目 ＜指定なし＞
+        SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 21, 1))
+        P.Post(Sub() P.MainWindow.ToolSkipButton.PerformClick())
+        Assert.Contains("事前お知らせの日付項目が設定されていません。", P.Answer())
+    End Sub
+
     ''' <summary>初期値設定 ローカル row 7: 1 = quick search, 2 = barcode match each time the list comes up.</summary>
     <Fact>
     Public Sub QuickSearchOrBarcodeMatchStartsWhenTheListComesUp()

@@ -321,10 +321,30 @@ Public Class SettingsTests
         Assert.Contains("「www.example.com」", P.Answer())
         Assert.Contains("ブラウザ起動中にエラー", P.Answer())
         ' 表示>地図表示 opens the map window for the address (its WebBrowser shows nothing under Mono)
+        P.OnUi(Sub() DataLoader.LocalSettings.nCboMap = 1)       ' 初期値設定 地図の表示: 地図ウインドウ
         Dim f = Open(Of MapForm)(Function(m) m.MnuVMap)
         Assert.Contains("地図表示", P.OnUi(Function() f.Text))
         CloseForm(f, Function() f.BtnClo1)
         P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub MapWithTheBrowserSettingHandsTheMapToTheBrowser()
+        AssignFields(18, 3)                             ' 地図の住所１ = 文字３
+        Dim nMap = P.OnUi(Function() DataLoader.LocalSettings.nCboMap)
+        P.OnUi(Sub()
+                   DataLoader.LocalSettings.nCboMap = 2     ' 初期値設定 地図の表示: ブラウザ
+                   P.MainWindow.AnalysisItemTwo.PerformClick()
+               End Sub)
+        ' this machine has no browser: the browser call's error message, and no map window
+        P.Post(Sub() P.MainWindow.MnuVMap.PerformClick())
+        Assert.Contains("ブラウザ起動中にエラー", P.Answer())
+        Assert.Empty(P.OnUi(Function() Application.OpenForms.OfType(Of MapForm)().ToList()))
+        P.OnUi(Sub()
+                   DataLoader.LocalSettings.nCboMap = nMap
+                   P.MainWindow.AnalysisItemOne.PerformClick()
+               End Sub)
+        AssignFields(18, 0)
     End Sub
 
     <Fact>
