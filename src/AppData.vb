@@ -91,11 +91,14 @@ Module AppData
         '＜二重起動の確認＞
         If AppUtilities.b_AppOne("stt", z1AppId, z1AppNme) = False Then Exit Sub
 
+        '＜アプリ情報（前回保存分）＞（どこでも『顧客番』の期限は、ライセンスファイルがあればそちら）
+        Call aZza_IniApp()
+
         '＜ライセンス＞（使用不可ならば終了）
         If bZza_IniLic() = False Then GoTo EndRtn
 
-        '＜アプリ情報（前回保存分）＞
-        Call aZza_IniApp()
+        '＜顧客様仕様＞
+        Call aZza_IniCst()
 
         '＜最大数・機能＞
         Call aZza_IniMax()
@@ -123,6 +126,8 @@ Module AppData
         '（確認済みでマイナンバー管理が開く）
         If SheetHelpers.CheckPassword("chk") = False Then GoTo EndRtn
         SheetHelpers.PasswordState.SameAsSaved = True
+        ' マイナンバー管理（確認画面の「マイナンバー管理で確認」で 2／3 に決まる。パスワードがなければ 2）
+        If SheetHelpers.Features.MynumberKind = 1 Then SheetHelpers.Features.MynumberKind = 2
 
         '＜初期メニュ＞（起動コマンドラインの１件目が "/fst" のとき。閉じると起動を続ける）
         If AppUtilities.q_Cmd1().ToLower = "/fst" Then
@@ -144,6 +149,17 @@ Module AppData
             .ClipboardAabWidth = DataLoader.o1ColA(1).AabClipboardWidth
             .ClipboardAahWidth = DataLoader.o1ColA(1).AahClipboardWidth
             .ClipboardXpdWidth = DataLoader.o1ColA(1).XpdClipboardWidth
+            ' 選択・長さの値（初期値設定の各セルの選択肢。各処理が 0 のときに使う値と同じ）
+            .JumpAasIndex = SheetHelpers.o1Max.MaxJumpAas           'ジャンプ移動の行数
+            .JumpPreviousIndex = SheetHelpers.o1Max.MaxJumpPrevious 'ページジャンプ移動の行数
+            .nCboImgSiz = 2                                         '画像の大きさ（中）
+            .nCboImgMod = 4                                         '拡大画像表示方法（拡大縮小比率保持表示）
+            .nCboBakAuto = 1                                        '自動バックアップの間隔（保存毎）
+            .ConsoleBackupComboIndex = 1                            '初期メニュのバックアップ（しない）
+            .ScheduleGroupComboIndex = 1                            '事前お知らせのグループ（現在のグループ）
+            .AabMailComboIndex = 1                                  '基本入力起動メーラ種類（ＰＣ設定のメールソフト）
+            .nCboMap = 2                                            '地図の表示（ブラウザ）
+            .nBcfLenS = 13                                          'バーコード照合の桁数（ＪＡＮコード）
         End With
         If DataLoader.LoadData("lcl") = False Then GoTo EndRtn
         If DataLoader.LoadData("col") = False Then GoTo EndRtn
@@ -194,10 +210,10 @@ EndRtn:
 
         bZza_IniLic = False
 
-        ' 体験版
+        ' 体験版（版は lit。aZza_IniMax の値で動き、どこでも『顧客番』のコピーもこの版で動く）
         With SheetHelpers.o1App
             .nKndApp = 0
-            .Edition = ""
+            .Edition = "lit"
             .UserCount = 1
         End With
 
@@ -219,7 +235,7 @@ EndRtn:
     '-------------------------------------------------------------------------------
     '　処理概要：アプリ情報の初期値
     '　機能説明：作業グループ・印刷種類・ウインドウ位置の既定値を設定し、レジストリに保存された
-    '　　　　　　製品番号・ウインドウ位置・自動バックアップ日で置き換える。
+    '　　　　　　製品番号・ウインドウ位置・自動バックアップ日・どこでも『顧客番』の状態で置き換える。
     '-------------------------------------------------------------------------------
     Private Sub aZza_IniApp()
 
@@ -241,7 +257,27 @@ EndRtn:
             .UpdateLevel = 0
         End With
 
+        ' 一発検索・バーコード照合は、最初は画面の中央（以後は前回の位置）
+        SheetHelpers.InputFormState.IsFirst = True
+        SheetHelpers.Barcode.IsFirst = True
+
         Call aZza_RegGet()
+
+    End Sub
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：顧客様仕様名
+    '　機能説明：プログラムのフォルダに kob5.cst（Shift-JIS のテキスト１行）があれば、その行を
+    '　　　　　　顧客様仕様名（q1Cst）とする。標準版にはファイルがなく、空のまま。
+    '　　　　　　（どこでも『顧客番』のコピーは、*.cst をプログラムと一緒に運ぶ）
+    '-------------------------------------------------------------------------------
+    Public Sub aZza_IniCst()
+
+        Dim qClp As String = ""
+
+        If AppUtilities.TryReadTextFile(AppUtilities.q_AppPth(True) & z1AppId & ".cst", qClp) = True Then
+            q1Cst = Split(qClp.Replace(vbLf, vbCr), vbCr)(0).Trim
+        End If
 
     End Sub
 
@@ -250,7 +286,7 @@ EndRtn:
     '　機能説明：コードは版（pro／hyp／ace／lit）と体験版で読む値を区別していないので、どれも同じ
     '　　　　　　値とする。値は、各処理が動く最小のもの。
     '-------------------------------------------------------------------------------
-    Private Sub aZza_IniMax()
+    Public Sub aZza_IniMax()
 
         With SheetHelpers.o1Max
             .MaxGroups = 2              'グループ数（1 ではグループ間のコピー／移動ができない）
@@ -293,7 +329,7 @@ EndRtn:
             .SkdEnabled = True
             .UnicodeEnabled = True
             .bZipAdr = True
-            .MynumberKind = 2           '0：なし、1：表示のみ、2：使用、3：使用（パスワード確認）
+            .MynumberKind = 1           '0：なし、1：起動時の確認画面で決める、2：使用、3：使用（パスワード確認）
         End With
 
     End Sub
@@ -519,7 +555,8 @@ EndRtn:
 #Region "レジストリ"
     '-------------------------------------------------------------------------------
     '　処理概要：レジストリの設定
-    '　引数　　：nKnd --- 11：ウインドウ位置、21：自動バックアップ日、61：製品番号
+    '　引数　　：nKnd --- 11：ウインドウ位置、21：自動バックアップ日、61：製品番号、
+    '　　　　　　　　　　　71：どこでも『顧客番』（体験済み・期限・ユーザ数）
     '　戻り値　：なし
     '-------------------------------------------------------------------------------
     Public Sub aZza_RegSet(ByVal nKnd As Integer)
@@ -538,6 +575,10 @@ EndRtn:
                             oKey.SetValue("UpdateLevel", .UpdateLevel)
                         Case 61
                             oKey.SetValue("Apn", .ApnCode)
+                        Case 71
+                            oKey.SetValue("DkoExpired", .DkoExpired.ToString)
+                            oKey.SetValue("DkoUse", .nDkoUse)
+                            oKey.SetValue("DkoUserCount", .DkoUserCount)
                     End Select
                 End With
             End Using
@@ -547,10 +588,10 @@ EndRtn:
     End Sub
 
     '-------------------------------------------------------------------------------
-    '　処理概要：レジストリの取得（製品番号・ウインドウ位置・自動バックアップ日）
+    '　処理概要：レジストリの取得（製品番号・ウインドウ位置・自動バックアップ日・どこでも『顧客番』）
     '　機能説明：値がないときは、今の値のまま。
     '-------------------------------------------------------------------------------
-    Private Sub aZza_RegGet()
+    Public Sub aZza_RegGet()
 
         Try
             Using oKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(z1RegKey)
@@ -563,6 +604,9 @@ EndRtn:
                     .MdiWidth = CInt(oKey.GetValue("MdiWidth", .MdiWidth))
                     .MdiHeight = CInt(oKey.GetValue("MdiHeight", .MdiHeight))
                     .UpdateLevel = CInt(oKey.GetValue("UpdateLevel", .UpdateLevel))
+                    .DkoExpired = CBool(oKey.GetValue("DkoExpired", .DkoExpired))
+                    .nDkoUse = CInt(oKey.GetValue("DkoUse", .nDkoUse))
+                    .DkoUserCount = CInt(oKey.GetValue("DkoUserCount", .DkoUserCount))
                 End With
             End Using
         Catch ex As Exception

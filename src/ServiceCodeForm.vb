@@ -110,7 +110,8 @@ Public Class ServiceCodeForm
             DummyCount = n_MsgBox(3, q0Msg, q0Ttl, 30, True)
             CustomerSheet.Focus()
         Else
-            ' 正常処理
+            ' 正常処理（どこでも『顧客番』の状態は、再起動後も覚えておく）
+            Call aZza_RegSet(71)
             Close()
         End If
     End Sub

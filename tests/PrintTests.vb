@@ -57,6 +57,30 @@ Public Class PrintTests
         WaitClosed(Of PrintProgressForm)()
     End Sub
 
+    ''' <summary>The courier slips of 印刷前 belong to one customer's build: its name in kob5.cst in the program folder,
+    ''' which the start reads.</summary>
+    <Fact>
+    Public Sub CourierSlipButtonsComeWithTheirCustomersFileAndPrintTheSlip()
+        NameCustomer(1, "田中一夫", "東京都千代田区")
+        Dim qCst = Path.Combine(P.DataFolder, "kob5.cst")
+        File.WriteAllText(qCst, "prinodex" & vbCrLf, Encoding.GetEncoding("shift_jis"))
+        Try
+            P.OnUi(Sub() AppData.aZza_IniCst())
+            P.Post(Sub() P.MainWindow.PrintFileMenuItem.PerformClick())
+            Dim fPra = Opened(Of ShippingPrintForm)()
+            Assert.True(P.OnUi(Function() fPra.ShippingGroup.Visible))
+            P.Post(Sub() fPra.BtnX17T.PerformClick())                       ' 宅急便
+            P.WaitForm(Of MessageDialog)()
+            Dim fPri = P.WaitForm(Of PrintProgressForm)()
+            Assert.Contains("田中一夫", P.OnUi(Function() ProgramFixture.PageTexts(fPri.ReportDocument))(0))
+            Assert.Contains("印刷中にエラーがありました", P.Answer())
+            WaitClosed(Of PrintProgressForm)()
+        Finally
+            File.Delete(qCst)
+            P.OnUi(Sub() AppData.q1Cst = "")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PreviewPutsTheRangeFromTheStartSlotAndItsPdfButtonWritesThePages()
         NameCustomer(1, "田中一夫", "東京都千代田区")

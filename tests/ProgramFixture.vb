@@ -111,6 +111,17 @@ Public Class ProgramFixture
         Return aRet
     End Function
 
+    ''' <summary>Removes what the program keeps of the portable service (the one-time 7-day code) in Mono's registry, which
+    ''' every run on this machine shares, so the next start finds it as a fresh machine has it.</summary>
+    Public Sub ForgetPortableService()
+        Using oKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\kob5", True)
+            If oKey Is Nothing Then Return
+            For Each q In {"DkoExpired", "DkoUse", "DkoUserCount"}
+                oKey.DeleteValue(q, False)
+            Next
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             ' windows a failed test left open are closed first, the last opened first, so the program can end

@@ -234,6 +234,14 @@ Public Class ScreenTests
             For Each q In {"kob5x001.mdb", "kob5x002.mdb", "dko1.lic", "Deposits.exe"}
                 Assert.True(File.Exists(Path.Combine(qDko, q)), q)
             Next
+            ' the copy starts: the start's licence check takes the dko1.lic made under the trial, till its date
+            File.Copy(Path.Combine(qDko, "dko1.lic"), Path.Combine(P.DataFolder, "dko1.lic"))
+            Dim bUse = False
+            Assert.True(P.OnUi(Function() SheetHelpers.CheckDkoLicense(bUse)))
+            File.Delete(Path.Combine(P.DataFolder, "dko1.lic"))
+            Assert.True(bUse)
+            Assert.Equal(3, P.OnUi(Function() SheetHelpers.o1App.nKndApp))
+            P.OnUi(Sub() SheetHelpers.o1App.nKndApp = oApp.nKndApp)
             ' group 1: a customer added here, the drive's file newer; group 2: the drive's file older
             AddCustomers(1)
             File.SetLastWriteTime(Path.Combine(qDko, "kob5x001.mdb"), Now.AddDays(1))
@@ -274,8 +282,10 @@ Public Class ScreenTests
                        With SheetHelpers.o1App
                            .nDkoUse = oApp.nDkoUse : .DkoExpired = oApp.DkoExpired : .DkoUserCount = oApp.DkoUserCount
                            .ApnCode = oApp.ApnCode : .DkoPath = oApp.DkoPath
+                           .nKndApp = oApp.nKndApp : .Edition = oApp.Edition : .UserCount = oApp.UserCount
                        End With
                    End Sub)
+            P.ForgetPortableService()
             DeleteLastCustomers(ListRows() - nRowS)
             Directory.Delete(qDrv, True)
         End Try

@@ -278,11 +278,8 @@ Public Class SearchTests
         EditCustomer("鈴木花子", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 2, "4901234567894", 1))
         P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("山田太郎")))
         Dim oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())
-        ' the code is taken as soon as the set length is read
-        CloseWith(oBcf, Sub()
-                            SheetHelper.aXta_SetNum(oBcf.XtaSet1, 1, 1, "13")
-                            oBcf.BarcodeTextBox.Text = "4901234567894"
-                        End Sub)
+        ' the code is taken as soon as the set length (a JAN code's, from the start) is read
+        CloseWith(oBcf, Sub() oBcf.BarcodeTextBox.Text = "4901234567894")
         Assert.Equal(RowOf("鈴木花子"), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
         ' a code no customer has: the message, then the window again
         oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())

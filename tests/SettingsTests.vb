@@ -129,6 +129,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub LocalSettingsOfAFreshDataFolderHoldAChoiceInEveryRow()
+        Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
+        Dim aTxt = P.OnUi(Function() Enumerable.Range(0, f.LocalSheet.MaxRows).Select(Function(r) f.LocalSheet(0, r).Text).ToArray())
+        ' the jump rows within their ranges (1-10), each list row on one of its items
+        Assert.Equal({"10", "10"}, aTxt.Take(2))
+        For Each r In {3, 14, 15, 18, 19, 21, 24, 26}
+            Assert.True(aTxt(r) <> "", "row " & (r + 1))
+        Next
+        CloseForm(f, Function() f.BtnClo1)
+    End Sub
+
+    <Fact>
     Public Sub InitialSettingsHeldByAnotherSessionAskBeforeOpening()
         ' 排他警告を使う, then a mark left for 初期値設定 as another session leaves it
         Dim f = Open(Of InitialSettingsForm)(Function(m) m.SettingsInitMenuItem)
@@ -363,6 +375,50 @@ Public Class SettingsTests
         Assert.Contains("削除します", P.Answer())
         Assert.Contains("削除しました", P.Answer())
         WaitUntil(Function() f.IsDisposed, "pwd1")
+    End Sub
+
+    ''' <summary>The start's password check with 「マイナンバー管理で確認」: with it on, マイナンバー管理 asks for the password.</summary>
+    <Fact>
+    Public Sub MyNumberAsksForThePasswordWhenTheStartsCheckSaysSo()
+        Dim f = Open(Of PasswordForm)(Function(m) m.PasswordMenuItem)
+        P.OnUi(Sub()
+                   TypeCell(f.SaveSheet, 1, 2, "pw1")
+                   TypeCell(f.SaveSheet, 1, 3, "pw1")
+               End Sub)
+        P.Post(Sub() f.BtnEnt1.PerformClick())
+        Assert.Contains("正常に保存しました", P.Answer())
+        WaitUntil(Function() f.IsDisposed, "pwd1")
+        Try
+            ' the start's values and its check
+            Dim bRes As Boolean = False
+            P.OnUi(Sub() AppData.aZza_IniMax())
+            P.Post(Sub() bRes = SheetHelpers.CheckPassword("chk"))
+            Dim c = P.WaitForm(Of PasswordForm)()
+            P.OnUi(Sub()
+                       TypeCell(c.CheckSheet, 1, 2, "pw1")
+                       SheetHelper.aXta_SetBol(c.CheckSheet, 1, 3, True)
+                       c.BtnEnt1.PerformClick()
+                   End Sub)
+            WaitUntil(Function() bRes, "chk")
+            P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
+            P.Post(Sub() P.MainWindow.DMynMenuItem.PerformClick())
+            Dim pw = P.WaitForm(Of PasswordForm)()
+            P.OnUi(Sub() pw.BtnEsc1.PerformClick())
+            WaitUntil(Function() pw.IsDisposed, "pwd1")
+            Assert.False(P.OnUi(Function() Application.OpenForms.OfType(Of MyNumberForm)().Any()))
+        Finally
+            P.OnUi(Sub()
+                       SheetHelpers.Features.MynumberKind = 2
+                       SheetHelpers.PasswordState.SameAsSaved = True
+                       P.MainWindow.AnalysisItemOne.PerformClick()
+                   End Sub)
+            f = Open(Of PasswordForm)(Function(m) m.PasswordMenuItem)
+            P.OnUi(Sub() TypeCell(f.SaveSheet, 1, 1, "pw1"))
+            P.Post(Sub() f.DeletePasswordButton.PerformClick())
+            Assert.Contains("削除します", P.Answer())
+            Assert.Contains("削除しました", P.Answer())
+            WaitUntil(Function() f.IsDisposed, "pwd1")
+        End Try
     End Sub
 
     <Fact>
