@@ -396,6 +396,30 @@ Public Class EditTests
         ToList()
         File.Delete(MasterFile())
     End Sub
+
+    <Fact>
+    Public Sub MasterEditGoesOnAfterTidying()
+        P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
+        Dim tEdit = Begin(Sub() W.ToolsMseMenuItem.PerformClick())
+        PickClass(0)
+        Dim m = P.WaitForm(Of MasterForm)()
+        P.OnUi(Sub()
+                   Type(m.XtaGen1, 1, 0, "Tokyo")
+                   Press(m.MasterSheet, 2, 3)                                          '行追加
+                   Type(m.XtaGen1, 1, 1, "Tokyo")
+               End Sub)
+        Dim t = Begin(Sub() Press(m.MasterSheet, 0, 4))                                '整理
+        P.Answer(True)
+        P.Answer(True)
+        Finish(t)
+        P.OnUi(Sub() Type(m.XtaGen1, 1, 0, "Kyoto"))
+        Assert.Equal("Kyoto", P.OnUi(Function() EditBox(m.XtaGen1).Text))
+        t = Begin(Sub() m.BtnClo1.PerformClick())
+        Assert.Contains("保存しますか", P.Answer(False))
+        Finish(t)
+        Finish(tEdit)
+        ToList()
+    End Sub
 #End Region
 
 #Region "機能・拡張"
@@ -456,6 +480,33 @@ Public Class EditTests
         P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
         Assert.Equal("Sapporo", P.OnUi(Function() Aab(1, 0).Text))
         ToList()
+        ChangeList(2, "")
+        Assert.Equal("", ListCell(2))
+    End Sub
+
+    <Fact>
+    Public Sub EnterInTheRangeWindowConfirmsTheTypedRow()
+        Dim t = Begin(Sub() W.DChangeMenuItem.PerformClick())
+        Dim r = P.WaitForm(Of RangeSelectionForm)()
+        P.OnUi(Sub()
+                   Type(r.RangeSheet, 0, 0, "1")
+                   Key(EditBox(r.RangeSheet), Keys.Enter)
+               End Sub)
+        Dim f = P.WaitForm(Of ListEditForm)()
+        P.OnUi(Sub() f.BtnClo1.PerformClick())
+        Finish(t)
+    End Sub
+
+    <Fact>
+    Public Sub ListChangeShowsInTheCellTheListCursorLeft()
+        ChangeList(2, "Sapporo")
+        Dim oAas = DialogLauncher.SplashWindow.GridSheet
+        P.OnUi(Sub()
+                   oAas.ActivePosition = New Position(2, oAas.ActivePosition.Row)
+                   oAas.ActivePosition = New Position(3, oAas.ActivePosition.Row)
+               End Sub)
+        ChangeList(2, "Obihiro")
+        Assert.Equal("Obihiro", ListCell(2))
         ChangeList(2, "")
         Assert.Equal("", ListCell(2))
     End Sub

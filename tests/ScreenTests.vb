@@ -47,6 +47,17 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ListCellShowsItsValueAfterALoadWithTextOnTheClipboard()
+        P.OnUi(Sub() Clipboard.SetText("clipboard text"))
+        Refresh()
+        ' the load ends with SendKeys("^{Down}") to the active window: Xvfb without a window manager has none, so the list gets it here
+        Dim oAas = DialogLauncher.SplashWindow.GridSheet
+        P.OnUi(Sub() GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oAas.Controls.OfType(Of DataGridView)().First(), {New KeyEventArgs(Keys.Down Or Keys.Control)}))
+        Dim a = P.OnUi(Function() {oAas(oAas.ActivePosition.Column, oAas.ActivePosition.Row).Text, AppData.q1AasA(oAas.ActivePosition.Column + 1, oAas.ActivePosition.Row + 1)})
+        Assert.Equal(a(1), a(0))
+    End Sub
+
+    <Fact>
     Public Sub NavigateCustomersByMenuAndNavBar()
         Dim nRowS = ListRows()
         AddCustomers(2)

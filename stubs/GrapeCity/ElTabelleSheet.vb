@@ -25,6 +25,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Friend bColHeadVisible As Boolean = True
         Friend bRowHeadVisible As Boolean = True
         Friend ReadOnly oRowHeadCols As New List(Of HeaderColumn)
+        Friend ReadOnly oSpans As New List(Of Rectangle)           ' blocks shown as one cell (X,Y = column,row of the top-left cell)
         Private ReadOnly oColumnsApi As ColumnCollection
         Private ReadOnly oRowsApi As RowCollection
         Private ReadOnly oColHeads As ColumnHeaderCollection
@@ -40,6 +41,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Private bRedraw As Boolean = True
         Private bProtect As Boolean = True
         Private bVirtual As Boolean
+        Private nFreezeCols As Integer
+        Private nFreezeRows As Integer
         Private oDocument As PrintDocument
         Private oData As SheetData
 
@@ -245,6 +248,14 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Return RowList(row).GetCell(col, create)
         End Function
 
+        ' The span that holds a cell, or an empty rectangle.
+        Friend Function SpanAt(ByVal col As Integer, ByVal row As Integer) As Rectangle
+            For Each sp In oSpans
+                If sp.Contains(col, row) Then Return sp
+            Next
+            Return Rectangle.Empty
+        End Function
+
         Friend Function EffectiveEditor(ByVal col As Integer, ByVal row As Integer) As Editor
             Dim d = CellAt(col, row, False)
             If d IsNot Nothing AndAlso d.Editor IsNot Nothing Then Return d.Editor
@@ -328,9 +339,9 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Return te.MaskText(DisplayText(col, row))
         End Function
 
-        ' The text to show for a cell (virtual mode asks CellValueNeeded first).
+        ' The text to show for a cell (virtual mode asks CellValueNeeded first: what it gives wins over a written value).
         Friend Function DisplayText(ByVal col As Integer, ByVal row As Integer) As String
-            If bVirtual AndAlso GetCellValue(col, row) Is Nothing Then
+            If bVirtual Then
                 Dim e As New CellValueEventArgs(New Position(col, row))
                 RaiseEvent CellValueNeeded(Me, e)
                 If e.Value IsNot Nothing AndAlso Not TypeOf e.Value Is DBNull Then
@@ -343,7 +354,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
         End Function
 
         Friend Function DisplayValue(ByVal col As Integer, ByVal row As Integer) As Object
-            If bVirtual AndAlso GetCellValue(col, row) Is Nothing Then
+            If bVirtual Then
                 Dim e As New CellValueEventArgs(New Position(col, row))
                 RaiseEvent CellValueNeeded(Me, e)
                 If e.Value IsNot Nothing AndAlso Not TypeOf e.Value Is DBNull Then
@@ -968,7 +979,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 If t IsNot Nothing Then t.Paste()
                 Return
             End If
-            If ColumnList.Count = 0 OrElse RowList.Count = 0 OrElse IsLocked(nActCol, nActRow) Then Return
+            ' a cell the user can't edit (locked, or a view-only sheet) takes no paste
+            If Not CanEdit(nActCol, nActRow) Then Return
             Try
                 If Clipboard.ContainsText() Then
                     Dim s = Clipboard.GetText().TrimEnd(ControlChars.Cr, ControlChars.Lf)
@@ -1139,7 +1151,6 @@ Namespace GrapeCity.Win.ElTabelleSheet
             box.Font = EffectiveFont(nActCol, nActRow)
             Dim back = EffectiveBackColor(nActCol, nActRow)
             box.BackColor = If(back.IsEmpty, SystemColors.Window, back)
-            Dim ime = CellImeMode
             nEditCol = nActCol
             nEditRow = nActRow
             oEditBox = box
@@ -1303,7 +1314,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 Case Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.Delete, Keys.Back, Keys.F2
                     Return
             End Select
-            If oEditBox Is oComboBox AndAlso oComboBox.DroppedDown AndAlso (k = Keys.Up OrElse k = Keys.Down OrElse k = Keys.Enter) Then Return
+            If oEditBox IsNot Nothing AndAlso oEditBox Is oComboBox AndAlso oComboBox.DroppedDown AndAlso (k = Keys.Up OrElse k = Keys.Down OrElse k = Keys.Enter) Then Return
             If ProcessSheetKey(k) Then
                 e.Handled = True
                 e.SuppressKeyPress = True
@@ -1493,8 +1504,27 @@ Namespace GrapeCity.Win.ElTabelleSheet
         Public Property EditType As EditType = ElTabelleSheet.EditType.SingleClick
         Public Property ViewMode As ViewMode = ElTabelleSheet.ViewMode.Normal
 
+        ' The leading columns / rows that stay in place when the grid scrolls (the grid paints them over the scrolled cells).
         Public Property FreezeColumns As Integer
+            Get
+                Return nFreezeCols
+            End Get
+            Set(value As Integer)
+                nFreezeCols = Math.Max(0, value)
+                InvalidateCells()
+            End Set
+        End Property
+
         Public Property FreezeRows As Integer
+            Get
+                Return nFreezeRows
+            End Get
+            Set(value As Integer)
+                nFreezeRows = Math.Max(0, value)
+                InvalidateCells()
+            End Set
+        End Property
+
         Public Property AllowClipboard As Boolean = True
         Public Property ClipMode As DataTransferMode = DataTransferMode.Value
         Public Property AllowUserToOrderColumns As Boolean

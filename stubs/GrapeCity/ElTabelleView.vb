@@ -165,6 +165,12 @@ Namespace GrapeCity.Win.ElTabelleSheet
         ' ------------------------------------------------------------
         Friend Sub ShowCurrent(ByVal c As Integer, ByVal r As Integer)
             If c < 0 OrElse r < 0 OrElse c >= Columns.Count OrElse r >= RowCount Then Return
+            ' a frozen cell over the scrolled cells is not made the grid's current cell (that would scroll back)
+            If FrozenCols().Exists(Function(a) a(0) = c) OrElse FrozenRows().Exists(Function(a) a(0) = r) Then
+                ClearSelection()
+                Invalidate()
+                Return
+            End If
             nSyncing += 1
             Try
                 If Columns(c).Visible AndAlso Rows(r).Visible Then
@@ -181,9 +187,18 @@ Namespace GrapeCity.Win.ElTabelleSheet
             MyBase.OnCurrentCellChanged(e)
             If nSyncing > 0 Then Return
             Dim p = CurrentCellAddress
-            If p.X >= 0 AndAlso p.Y >= 0 Then oSheet.OnGridCurrentMoved(p.X, p.Y)
+            If p.X >= 0 AndAlso p.Y >= 0 Then
+                p = Anchor(p.X, p.Y)
+                oSheet.OnGridCurrentMoved(p.X, p.Y)
+            End If
             Invalidate()
         End Sub
+
+        ' A cell of a span stands for the span's top-left cell.
+        Private Function Anchor(ByVal c As Integer, ByVal r As Integer) As Point
+            Dim sp = oSheet.SpanAt(c, r)
+            Return If(sp.IsEmpty, New Point(c, r), sp.Location)
+        End Function
 
         Friend Function TopLeftCell() As Position
             Return New Position(Math.Max(0, FirstDisplayedScrollingColumnIndex), Math.Max(0, FirstDisplayedScrollingRowIndex))
@@ -274,7 +289,11 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
         Friend Sub InvalidateModelCell(ByVal c As Integer, ByVal r As Integer)
             If bBulk Then Return
-            If c >= 0 AndAlso r >= 0 AndAlso c < Columns.Count AndAlso r < RowCount Then InvalidateCell(c, r)
+            If Not oSheet.SpanAt(c, r).IsEmpty Then
+                Invalidate()
+            ElseIf c >= 0 AndAlso r >= 0 AndAlso c < Columns.Count AndAlso r < RowCount Then
+                InvalidateCell(c, r)
+            End If
         End Sub
 
         Friend Sub InvalidateModelRow(ByVal r As Integer)
@@ -338,14 +357,37 @@ Namespace GrapeCity.Win.ElTabelleSheet
                     PaintRowHeader(e.Graphics, e.CellBounds, e.RowIndex)
                 ElseIf e.ColumnIndex < 0 AndAlso e.RowIndex < 0 Then
                     PaintHeaderBox(e.Graphics, e.CellBounds, "", Color.Empty, Color.Empty, TextFormatFlags.HorizontalCenter, Font)
-                Else
+                ElseIf oSheet.SpanAt(e.ColumnIndex, e.RowIndex).IsEmpty Then
                     PaintCell(e.Graphics, e.CellBounds, e.ColumnIndex, e.RowIndex, (e.State And DataGridViewElementStates.Selected) <> 0)
+                Else
+                    ' a cell of a span shows its part of the top-left cell painted over the whole block
+                    Dim sp = oSheet.SpanAt(e.ColumnIndex, e.RowIndex)
+                    Dim st = e.Graphics.Save()
+                    e.Graphics.SetClip(e.CellBounds, Drawing2D.CombineMode.Intersect)
+                    PaintCell(e.Graphics, SpanRect(sp, e.ColumnIndex, e.RowIndex, e.CellBounds), sp.X, sp.Y, (e.State And DataGridViewElementStates.Selected) <> 0)
+                    e.Graphics.Restore(st)
                 End If
                 e.Handled = True
             Catch ex As Exception
                 ' leave it to the grid
             End Try
         End Sub
+
+        ' The block of a span on screen, from the bounds of its cell (c, r).
+        Private Function SpanRect(ByVal sp As Rectangle, ByVal c As Integer, ByVal r As Integer, ByVal rc As Rectangle) As Rectangle
+            Dim x = rc.X, y = rc.Y, w = 0, h = 0
+            For i = sp.Left To Math.Min(sp.Right, Columns.Count) - 1
+                If Not Columns(i).Visible Then Continue For
+                If i < c Then x -= Columns(i).Width
+                w += Columns(i).Width
+            Next
+            For j = sp.Top To Math.Min(sp.Bottom, RowCount) - 1
+                If Not Rows(j).Visible Then Continue For
+                If j < r Then y -= Rows(j).Height
+                h += Rows(j).Height
+            Next
+            Return New Rectangle(x, y, w, h)
+        End Function
 
         Private Sub PaintHeaderBox(ByVal g As Graphics, ByVal rc As Rectangle, ByVal text As String, ByVal back As Color, ByVal fore As Color, ByVal align As TextFormatFlags, ByVal fnt As Font)
             Using b As New SolidBrush(If(back.IsEmpty, SystemColors.Control, back))
@@ -535,21 +577,165 @@ Namespace GrapeCity.Win.ElTabelleSheet
         End Sub
 
         ' ------------------------------------------------------------
+        ' Frozen columns / rows (the sheet's FreezeColumns / FreezeRows). Mono's grid scrolls every column
+        ' and row (it ignores Frozen), so while it is scrolled the frozen ones are painted again at their
+        ' place over the cells scrolled under them, and a click there is theirs.
+        ' ------------------------------------------------------------
+        Private ReadOnly Property CellsLeft As Integer
+            Get
+                Return If(RowHeadersVisible, RowHeadersWidth, 0) + If(BorderStyle = BorderStyle.None, 0, If(BorderStyle = BorderStyle.Fixed3D, 2, 1))
+            End Get
+        End Property
+
+        Private ReadOnly Property CellsTop As Integer
+            Get
+                Return If(ColumnHeadersVisible, ColumnHeadersHeight, 0) + If(BorderStyle = BorderStyle.None, 0, If(BorderStyle = BorderStyle.Fixed3D, 2, 1))
+            End Get
+        End Property
+
+        ' The frozen columns when the grid is scrolled sideways: {column, x, width} each.
+        Private Function FrozenCols() As List(Of Integer())
+            Dim a As New List(Of Integer())
+            If HorizontalScrollingOffset <= 0 Then Return a
+            Dim x = CellsLeft
+            For c = 0 To Math.Min(oSheet.FreezeColumns, Columns.Count) - 1
+                If Not Columns(c).Visible Then Continue For
+                a.Add({c, x, Columns(c).Width})
+                x += Columns(c).Width
+            Next
+            Return a
+        End Function
+
+        ' The frozen rows when the grid is scrolled down: {row, y, height} each.
+        Private Function FrozenRows() As List(Of Integer())
+            Dim a As New List(Of Integer())
+            If VerticalScrollingOffset <= 0 Then Return a
+            Dim y = CellsTop
+            For r = 0 To Math.Min(oSheet.FreezeRows, RowCount) - 1
+                If Not Rows.SharedRow(r).Visible Then Continue For
+                a.Add({r, y, Rows.SharedRow(r).Height})
+                y += Rows.SharedRow(r).Height
+            Next
+            Return a
+        End Function
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim aCol = FrozenCols(), aRow = FrozenRows()
+            If aCol.Count = 0 AndAlso aRow.Count = 0 Then Return
+            Dim g = e.Graphics
+            ' where the grid shows its columns and rows now; the frozen ones at their own place, last
+            Dim aScrCol As New List(Of Integer())
+            Dim x = CellsLeft - HorizontalScrollingOffset
+            For c = 0 To Columns.Count - 1
+                If Not Columns(c).Visible Then Continue For
+                If Not aCol.Exists(Function(a) a(0) = c) AndAlso x + Columns(c).Width > CellsLeft AndAlso x < ClientSize.Width Then aScrCol.Add({c, x, Columns(c).Width})
+                x += Columns(c).Width
+            Next
+            aScrCol.AddRange(aCol)
+            ' (rows scroll whole: the row that holds the offset is the first on screen)
+            Dim aScrRow As New List(Of Integer())
+            Dim y = CellsTop, nAbove = 0
+            For r = 0 To RowCount - 1
+                If y >= ClientSize.Height Then Exit For
+                Dim oRow = Rows.SharedRow(r)
+                If Not oRow.Visible Then Continue For
+                If nAbove + oRow.Height <= VerticalScrollingOffset Then
+                    nAbove += oRow.Height
+                    Continue For
+                End If
+                If Not aRow.Exists(Function(a) a(0) = r) Then aScrRow.Add({r, y, oRow.Height})
+                y += oRow.Height
+            Next
+            aScrRow.AddRange(aRow)
+            Dim st = g.Save()
+            Try
+                For Each a In aCol
+                    If ColumnHeadersVisible Then PaintColumnHeader(g, New Rectangle(a(1), CellsTop - ColumnHeadersHeight, a(2), ColumnHeadersHeight), a(0))
+                Next
+                For Each a In aRow
+                    If RowHeadersVisible Then PaintRowHeader(g, New Rectangle(CellsLeft - RowHeadersWidth, a(1), RowHeadersWidth, a(2)), a(0))
+                Next
+                g.SetClip(New Rectangle(CellsLeft, CellsTop, ClientSize.Width - CellsLeft, ClientSize.Height - CellsTop), Drawing2D.CombineMode.Intersect)
+                For Each ar In aScrRow
+                    For Each ac In aScrCol
+                        If aRow.Contains(ar) OrElse aCol.Contains(ac) Then PaintCell(g, New Rectangle(ac(1), ar(1), ac(2), ar(2)), ac(0), ar(0), Rows(ar(0)).Cells(ac(0)).Selected)
+                    Next
+                Next
+            Finally
+                g.Restore(st)
+            End Try
+        End Sub
+
+        ' The frozen cell painted at a point over the scrolled cells, or (-1, -1).
+        Private Function FrozenHit(ByVal pt As Point) As Point
+            Dim c = -1, r = -1
+            For Each a In FrozenCols()
+                If pt.X >= a(1) AndAlso pt.X < a(1) + a(2) Then c = a(0)
+            Next
+            For Each a In FrozenRows()
+                If pt.Y >= a(1) AndAlso pt.Y < a(1) + a(2) Then r = a(0)
+            Next
+            If c < 0 AndAlso r < 0 Then Return New Point(-1, -1)
+            Dim h = HitTest(pt.X, pt.Y)
+            If c < 0 Then c = h.ColumnIndex
+            If r < 0 Then r = h.RowIndex
+            If c < 0 OrElse r < 0 OrElse c >= oSheet.MaxColumns OrElse r >= oSheet.MaxRows Then Return New Point(-1, -1)
+            Return New Point(c, r)
+        End Function
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            Dim p = FrozenHit(e.Location)
+            If p.X < 0 Then
+                MyBase.OnMouseDown(e)
+                Return
+            End If
+            Focus()
+            If e.Button = MouseButtons.Left Then oSheet.MoveActive(p.X, p.Y)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            Dim p = FrozenHit(e.Location)
+            If p.X < 0 Then
+                MyBase.OnMouseUp(e)
+                Return
+            End If
+            If e.Button = MouseButtons.Left Then CellClicked(p.X, p.Y)
+        End Sub
+
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
+            Dim p = FrozenHit(e.Location)
+            If p.X < 0 Then
+                MyBase.OnMouseDoubleClick(e)
+                Return
+            End If
+            If e.Button <> MouseButtons.Left Then Return
+            oSheet.RaiseCellDoubleClick(p.X, p.Y)
+            oSheet.BeginEdit(Nothing)
+        End Sub
+
+        ' ------------------------------------------------------------
         ' Mouse
         ' ------------------------------------------------------------
         Protected Overrides Sub OnCellMouseClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseClick(e)
             If e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             If e.ColumnIndex >= oSheet.MaxColumns OrElse e.RowIndex >= oSheet.MaxRows Then Return
-            If e.ColumnIndex <> oSheet.ActiveColumnIndex OrElse e.RowIndex <> oSheet.ActiveRowIndex Then Return
-            Dim ed = oSheet.EffectiveEditor(e.ColumnIndex, e.RowIndex)
+            Dim p = Anchor(e.ColumnIndex, e.RowIndex)
+            CellClicked(p.X, p.Y)
+        End Sub
+
+        ' A left click on cell (c, r): check boxes and buttons act, CellClick, and the edit starts where a click starts it.
+        Private Sub CellClicked(ByVal c As Integer, ByVal r As Integer)
+            If c <> oSheet.ActiveColumnIndex OrElse r <> oSheet.ActiveRowIndex Then Return
+            Dim ed = oSheet.EffectiveEditor(c, r)
             Dim kind = If(ed Is Nothing, CellKind.Text, ed.Kind)
             If kind = CellKind.Check OrElse kind = CellKind.Button Then
-                oSheet.ActivateCell(e.ColumnIndex, e.RowIndex)
+                oSheet.ActivateCell(c, r)
             End If
-            oSheet.RaiseCellClick(e.ColumnIndex, e.RowIndex)
+            oSheet.RaiseCellClick(c, r)
             oSheet.dLastCellClick = DateTime.Now
-            If kind = CellKind.Combo AndAlso oSheet.CanEdit(e.ColumnIndex, e.RowIndex) Then
+            If kind = CellKind.Combo AndAlso oSheet.CanEdit(c, r) Then
                 oSheet.BeginEdit(Nothing)
             ElseIf oSheet.EditType = EditType.SingleClick AndAlso kind = CellKind.Text AndAlso ModifierKeys = Keys.None Then
                 oSheet.BeginEdit(Nothing)
@@ -560,7 +746,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
             MyBase.OnCellMouseDoubleClick(e)
             If e.Button <> MouseButtons.Left OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             If e.ColumnIndex >= oSheet.MaxColumns OrElse e.RowIndex >= oSheet.MaxRows Then Return
-            oSheet.RaiseCellDoubleClick(e.ColumnIndex, e.RowIndex)
+            Dim p = Anchor(e.ColumnIndex, e.RowIndex)
+            oSheet.RaiseCellDoubleClick(p.X, p.Y)
             oSheet.BeginEdit(Nothing)
         End Sub
 
@@ -582,6 +769,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
         Protected Overrides Sub OnScroll(e As ScrollEventArgs)
             MyBase.OnScroll(e)
+            If oSheet.FreezeColumns > 0 OrElse oSheet.FreezeRows > 0 Then Invalidate()
             oSheet.PlaceEditBox()
         End Sub
 

@@ -16,6 +16,7 @@
 '   Row(r).        Height=n  Hidden=True|False  Lock=True|False  Editor=<editor>  BackColor=<color>
 '                  Caption=text (header column 0)   Caption(c)=text (header column c)
 '   Cell(c,r).     Editor=<editor>  Text=text  Value=value  Lock=True|False  BackColor=<color>  ForeColor=<color>
+'                  Span=True (Cell(c1-c2,r1-r2): the block shows as one cell, the top-left cell's)
 '
 '   <editor>       Text | Label | Number | Date | CheckBox | Image | BarCode | Mask | ProgressBar | LinkLabel | Chart
 '                  Button(caption) | ComboBox(item|item|...) | SuperiorCombo(item|item|...) | RadioGroup(item|item|...)
@@ -108,6 +109,10 @@ Namespace GrapeCity.Win.ElTabelleSheet
                     ParseIndex(parts(1), r1, r2)
                     If c2 >= sheet.MaxColumns Then sheet.MaxColumns = c2 + 1
                     If r2 >= sheet.MaxRows Then sheet.MaxRows = r2 + 1
+                    If qProp = "Span" Then
+                        If ParseBool(qVal) Then sheet.oSpans.Add(New Rectangle(c1, r1, c2 - c1 + 1, r2 - r1 + 1))
+                        Return
+                    End If
                     For r = r1 To r2
                         For c = c1 To c2
                             ApplyCell(sheet, c, r, qProp, qVal, oEditor)
