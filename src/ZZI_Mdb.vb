@@ -265,6 +265,10 @@ Friend Module MdbHelper
             If Not bMdb_IdzChk(oCon, qTbl, qFldIdz, jIdz, bRetUnq, nRetErr, qRetErr) Then
                 Exit Function
             End If
+            '複数行の追加（インポート・コピー）は取得値＋１から使うので、＋１も空いていること
+            If bRetUnq AndAlso Not bMdb_IdzChk(oCon, qTbl, qFldIdz, jIdz + 1, bRetUnq, nRetErr, qRetErr) Then
+                Exit Function
+            End If
             If bRetUnq Then qRetIdz = jIdz.ToString : Exit Do        'Yes! Is valid.
             jIdz += 1000
             nCat += 1

@@ -21,6 +21,8 @@ Public Class ProgramFixture
         If Directory.Exists(Path.Combine(DataFolder, "img")) Then Directory.Delete(Path.Combine(DataFolder, "img"), True)
         ' Mono's file dialogs open on the desktop folder and stop on a message where it is missing (a new machine)
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+        ' what an earlier run left in the registry the start reads (window, backup stamp, portable service) is gone too
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\kob5", False)
         oThr = New Thread(Sub() AppData.Main())
         oThr.SetApartmentState(ApartmentState.STA)
         oThr.IsBackground = True
@@ -124,14 +126,17 @@ Public Class ProgramFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
-            ' windows a failed test left open are closed first, the last opened first, so the program can end
-            For i = 1 To 10
-                If Not OnUi(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal)) Then Exit For
-                Post(Sub() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Modal).Close())
-                Thread.Sleep(1000)
+            ' windows a failed test left open are closed first, the last opened first, then the program's own window; a
+            ' question on the way is answered so that nothing a failed test changed is saved and the end goes on
+            For i = 1 To 30
+                Dim oMsg = OnUi(Function() Application.OpenForms.OfType(Of MessageDialog)().FirstOrDefault(Function(f) f.Visible))
+                If oMsg IsNot Nothing Then
+                    Answer(Not OnUi(Function() oMsg.MessageLabel.Text).Contains("保存しますか"))
+                Else
+                    Post(Sub() Application.OpenForms.Cast(Of Form)().Last(Function(f) f.Modal OrElse f Is MainWindow).Close())
+                End If
+                If oThr.Join(2000) Then Exit For
             Next
-            Post(Sub() MainWindow.Close())
-            oThr.Join(30000)
         Catch ex As Exception
         End Try
     End Sub

@@ -181,6 +181,7 @@ Public Class SettingsTests
         WaitUntil(Function() f.ClassLabel.Text = AppData.q1ClaA(2), "class 2")
         P.Post(Sub() f.BtnPst1.PerformClick())
         Assert.Contains("貼り付けます", P.Answer())
+        WaitUntil(Function() SheetHelper.qXta_Get(f.BasicSheet, 4, 10, 1, False) = "担当者", "pasted")
         P.OnUi(Sub() f.BtnSve1.PerformClick())
         CloseForm(f, Function() f.BtnClo1)
         Assert.True(P.OnUi(Function() DataLoader.LoadData("hed")))
