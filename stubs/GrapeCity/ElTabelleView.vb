@@ -583,38 +583,41 @@ Namespace GrapeCity.Win.ElTabelleSheet
         ' ------------------------------------------------------------
         Private ReadOnly Property CellsLeft As Integer
             Get
-                Return If(RowHeadersVisible, RowHeadersWidth, 0) + If(BorderStyle = BorderStyle.None, 0, If(BorderStyle = BorderStyle.Fixed3D, 2, 1))
+                Return If(RowHeadersVisible, RowHeadersWidth, 0) + BorderSize
             End Get
         End Property
 
         Private ReadOnly Property CellsTop As Integer
             Get
-                Return If(ColumnHeadersVisible, ColumnHeadersHeight, 0) + If(BorderStyle = BorderStyle.None, 0, If(BorderStyle = BorderStyle.Fixed3D, 2, 1))
+                Return If(ColumnHeadersVisible, ColumnHeadersHeight, 0) + BorderSize
+            End Get
+        End Property
+
+        Private ReadOnly Property BorderSize As Integer
+            Get
+                Return If(BorderStyle = BorderStyle.None, 0, If(BorderStyle = BorderStyle.Fixed3D, 2, 1))
             End Get
         End Property
 
         ' The frozen columns when the grid is scrolled sideways: {column, x, width} each.
         Private Function FrozenCols() As List(Of Integer())
-            Dim a As New List(Of Integer())
-            If HorizontalScrollingOffset <= 0 Then Return a
-            Dim x = CellsLeft
-            For c = 0 To Math.Min(oSheet.FreezeColumns, Columns.Count) - 1
-                If Not Columns(c).Visible Then Continue For
-                a.Add({c, x, Columns(c).Width})
-                x += Columns(c).Width
-            Next
-            Return a
+            Return FrozenBands(HorizontalScrollingOffset, CellsLeft, Math.Min(oSheet.FreezeColumns, Columns.Count), Function(c) Columns(c).Visible, Function(c) Columns(c).Width)
         End Function
 
         ' The frozen rows when the grid is scrolled down: {row, y, height} each.
         Private Function FrozenRows() As List(Of Integer())
+            Return FrozenBands(VerticalScrollingOffset, CellsTop, Math.Min(oSheet.FreezeRows, RowCount), Function(r) Rows.SharedRow(r).Visible, Function(r) Rows.SharedRow(r).Height)
+        End Function
+
+        ' The first nCount visible columns or rows laid one after the other from nStart, once the grid is scrolled on that axis.
+        Private Shared Function FrozenBands(ByVal nOffset As Integer, ByVal nStart As Integer, ByVal nCount As Integer, ByVal fnVisible As Func(Of Integer, Boolean), ByVal fnSize As Func(Of Integer, Integer)) As List(Of Integer())
             Dim a As New List(Of Integer())
-            If VerticalScrollingOffset <= 0 Then Return a
-            Dim y = CellsTop
-            For r = 0 To Math.Min(oSheet.FreezeRows, RowCount) - 1
-                If Not Rows.SharedRow(r).Visible Then Continue For
-                a.Add({r, y, Rows.SharedRow(r).Height})
-                y += Rows.SharedRow(r).Height
+            If nOffset <= 0 Then Return a
+            Dim n = nStart
+            For i = 0 To nCount - 1
+                If Not fnVisible(i) Then Continue For
+                a.Add({i, n, fnSize(i)})
+                n += fnSize(i)
             Next
             Return a
         End Function
