@@ -210,10 +210,10 @@ EndRtn:
 
         bZza_IniLic = False
 
-        ' 体験版（版は lit。aZza_IniMax の値で動き、どこでも『顧客番』のコピーもこの版で動く）
+        ' 体験版
         With SheetHelpers.o1App
             .nKndApp = 0
-            .Edition = "lit"
+            .Edition = ""
             .UserCount = 1
         End With
 

@@ -670,6 +670,50 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub DepositListSimplePrintShowsEachRowsText()
+        Dim qCst = P.OnUi(Function() AppData.q1Cst)
+        P.OnUi(Sub() AppData.q1Cst = "サンプル商事-1代理店")
+        Dim t = Begin(Sub() DialogLauncher.RunCommand("z161", ""))             '入金一覧
+        Dim l = P.WaitForm(Of DepositListForm)(Function(x) x.GridSheet.Visible)
+        ' 簡易印刷: with no printer (tests/run) Mono refuses the page settings it sets first
+        Dim tPrn = Begin(Sub()
+                             Try
+                                 l.BtnPrn1.PerformClick()
+                             Catch ex As Drawing.Printing.InvalidPrinterException
+                             End Try
+                         End Sub)
+        Assert.Contains("表左部の印刷を実行します。", P.Answer())
+        Finish(tPrn)
+        ' so the list's print document draws page 1 into an A4 landscape page at 72 dpi (a printed page's unit, the
+        ' point), with the job's margins (15)
+        Dim oBmp As New Drawing.Bitmap(842, 595)
+        oBmp.SetResolution(72, 72)
+        Dim nRow = P.OnUi(Function()
+                              Dim oDoc = l.GridSheet.Document
+                              Using g = Drawing.Graphics.FromImage(oBmp)
+                                  g.Clear(Drawing.Color.White)
+                                  Dim e As New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(15, 15, 1139, 797), New Drawing.Rectangle(0, 0, 1169, 827), Nothing)
+                                  GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oDoc, {e})
+                              End Using
+                              l.BtnClo1.PerformClick()
+                              Return l.GridSheet.MaxRows
+                          End Function)
+        Finish(t)
+        P.OnUi(Sub() AppData.q1Cst = qCst)
+        ' the table's lines (dark across most of the width) bound the caption row and each customer's row; in each,
+        ' ink off the columns' lines (dark all the way down the row) is its text
+        Dim aDrk = Enumerable.Range(0, 595).Select(Function(y) Enumerable.Range(0, 842).Select(Function(x) oBmp.GetPixel(x, y).GetBrightness() < 0.5F).ToArray()).ToArray()
+        Dim aLin = Enumerable.Range(0, 595).Where(Function(y) aDrk(y).Count(Function(b) b) > 600).ToList()
+        Dim aBnd = aLin.Zip(aLin.Skip(1), Function(y0, y1) Tuple.Create(y0 + 1, y1)).Where(Function(b) b.Item2 - b.Item1 > 2).ToList()
+        Assert.Equal(nRow + 1, aBnd.Count)
+        For Each b In aBnd
+            Dim nInk = Enumerable.Range(0, 842).Where(Function(x) Not Enumerable.Range(b.Item1, b.Item2 - b.Item1).All(Function(y) aDrk(y)(x))).
+                                                 Sum(Function(x) Enumerable.Range(b.Item1, b.Item2 - b.Item1).Count(Function(y) aDrk(y)(x)))
+            Assert.True(nInk > 20, "row at " & b.Item1 & ": " & nInk)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AgeAndYearsAreWorkedOutFromTheDateItems()
         AssignItem(20, 1)                                   '年齢を計算する日付項目 = 日付１
         AssignItem(21, 2)                                   '年数を計算する日付項目 = 日付２

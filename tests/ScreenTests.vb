@@ -245,13 +245,15 @@ Public Class ScreenTests
             For Each q In {"kob5x001.mdb", "kob5x002.mdb", "dko1.lic", "Deposits.exe"}
                 Assert.True(File.Exists(Path.Combine(qDko, q)), q)
             Next
-            ' the copy starts: the start's licence check takes the dko1.lic made under the trial, till its date
+            ' the copy made under the trial does not start: its dko1.lic names no edition, 使用不可
             File.Copy(Path.Combine(qDko, "dko1.lic"), Path.Combine(P.DataFolder, "dko1.lic"))
-            Dim bUse = False
-            Assert.True(P.OnUi(Function() SheetHelpers.CheckDkoLicense(bUse)))
+            Dim bUse = True
+            Dim bRet As Boolean? = Nothing
+            P.Post(Sub() bRet = SheetHelpers.CheckDkoLicense(bUse))
+            Assert.Contains("不正ファイルです", P.Answer())
+            Until(Function() bRet.HasValue, "CheckDkoLicense")
             File.Delete(Path.Combine(P.DataFolder, "dko1.lic"))
-            Assert.True(bUse)
-            Assert.Equal(3, P.OnUi(Function() SheetHelpers.o1App.nKndApp))
+            Assert.False(bUse)
             P.OnUi(Sub() SheetHelpers.o1App.nKndApp = oApp.nKndApp)
             ' group 1: a customer added here, the drive's file newer; group 2: the drive's file older
             AddCustomers(1)

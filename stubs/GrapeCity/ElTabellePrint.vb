@@ -32,6 +32,14 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Dim c1, r1, c2, r2 As Integer
             GetArea(c1, r1, c2, r2)
             nNextRow = r1
+            ' Mono cuts each landscape page after the first at the portrait width: the pages go upright on a wide paper
+            With DefaultPageSettings
+                If .Landscape Then
+                    Dim ps = .PaperSize
+                    .Landscape = False
+                    If ps.Width < ps.Height Then .PaperSize = New PaperSize(ps.PaperName, ps.Height, ps.Width)
+                End If
+            End With
             MyBase.OnBeginPrint(e)
         End Sub
 
@@ -40,7 +48,10 @@ Namespace GrapeCity.Win.ElTabelleSheet
             Dim c1, r1, c2, r2 As Integer
             GetArea(c1, r1, c2, r2)
             Dim g = e.Graphics
-            Dim area = e.MarginBounds
+            ' drawn in points: Mono's printing takes the text's positions in the default unit (1/100 inch) as points
+            g.PageUnit = GraphicsUnit.Point
+            Dim mb = e.MarginBounds
+            Dim area = RectangleF.FromLTRB(mb.Left * 0.72F, mb.Top * 0.72F, mb.Right * 0.72F, mb.Bottom * 0.72F)
             Dim cols As New List(Of Integer)
             Dim nTotal = 0
             For c = c1 To c2
@@ -53,8 +64,8 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 e.HasMorePages = False
                 Return
             End If
-            ' pixels (96 dpi) -> 1/100 inch, shrunk to the page width when too wide (or PrintAutoFit)
-            Dim k = 100.0 / 96.0
+            ' pixels (96 dpi) -> points, shrunk to the page width when too wide (or PrintAutoFit)
+            Dim k = 72.0 / 96.0
             If nTotal * k > area.Width OrElse oSheet.PrintAutoFit Then k = area.Width / CDbl(nTotal)
             Dim bw = oSheet.PrintBlackWhite
             Using pen As New Pen(Color.Black, 0.5F)
@@ -130,7 +141,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
         Private Shared Sub DrawText(ByVal g As Graphics, ByVal s As String, ByVal fnt As Font, ByVal col As Color, ByVal rc As RectangleF, ByVal al As StringAlignment, ByVal k As Double)
             If String.IsNullOrEmpty(s) Then Return
-            Dim size = CSng(Math.Max(4.0, fnt.SizeInPoints * Math.Min(1.0, k / (100.0 / 96.0))))
+            Dim size = CSng(Math.Max(4.0, fnt.SizeInPoints * Math.Min(1.0, k / (72.0 / 96.0))))
             Using f As New Font(fnt.FontFamily, size, fnt.Style, GraphicsUnit.Point)
                 Using sf As New StringFormat()
                     sf.Alignment = al
