@@ -266,9 +266,15 @@ Public Class PrintTests
         Try
             ' another session holds 印刷値設定 (its mark in TblUni)
             P.OnUi(Function() DataLoader.HandleUniqueUsage(1, "prs", 0))
-            P.Post(Sub() P.MainWindow.SettingsPrintMenuItem.PerformClick())
+            ' the command runs to its end before the next click (under Mono a click posted sooner runs inside the
+            ' question's modal loop, and its answer becomes this one's)
+            Dim bDone = False
+            P.Post(Sub()
+                       P.MainWindow.SettingsPrintMenuItem.PerformClick()
+                       bDone = True
+                   End Sub)
             Assert.Contains("「印刷値設定」は、他のクライアントＰＣで使用されています。", P.Answer(False))
-            WaitClosed(Of MessageDialog)()
+            WaitUntil(Function() bDone)
             Assert.Empty(P.OnUi(Function() Application.OpenForms.OfType(Of PrintSettingsForm)().ToList()))
             ' 強制続行 opens it; closing it clears the marks of this PC
             P.Post(Sub() P.MainWindow.SettingsPrintMenuItem.PerformClick())

@@ -150,8 +150,14 @@ Public Class SettingsTests
                End Sub)
         CloseForm(f, Function() f.BtnClo1)
         Assert.True(P.OnUi(Function() DataLoader.HandleUniqueUsage(1, "ini", 0)))
-        P.Post(Sub() P.MainWindow.SettingsInitMenuItem.PerformClick())
+        ' the command runs to its end before the next click (a click posted sooner runs inside the question's modal loop)
+        Dim bDone = False
+        P.Post(Sub()
+                   P.MainWindow.SettingsInitMenuItem.PerformClick()
+                   bDone = True
+               End Sub)
         Assert.Contains("「初期値設定」は、他のクライアントＰＣで使用されています", P.Answer(False))
+        WaitUntil(Function() bDone, "the refused 初期値設定")
         Assert.False(P.OnUi(Function() Application.OpenForms.OfType(Of InitialSettingsForm).Any()))
         ' 強制続行 opens it; switched off again there
         P.Post(Sub() P.MainWindow.SettingsInitMenuItem.PerformClick())
