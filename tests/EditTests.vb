@@ -707,8 +707,8 @@ Public Class EditTests
         Dim aBnd = aLin.Zip(aLin.Skip(1), Function(y0, y1) Tuple.Create(y0 + 1, y1)).Where(Function(b) b.Item2 - b.Item1 > 2).ToList()
         Assert.Equal(nRow + 1, aBnd.Count)
         For Each b In aBnd
-            Dim nInk = Enumerable.Range(0, 842).Where(Function(x) Not Enumerable.Range(b.Item1, b.Item2 - b.Item1).All(Function(y) aDrk(y)(x))).
-                                                 Sum(Function(x) Enumerable.Range(b.Item1, b.Item2 - b.Item1).Count(Function(y) aDrk(y)(x)))
+            Dim aY = Enumerable.Range(b.Item1, b.Item2 - b.Item1).ToArray()
+            Dim nInk = Enumerable.Range(0, 842).Where(Function(x) Not aY.All(Function(y) aDrk(y)(x))).Sum(Function(x) aY.Count(Function(y) aDrk(y)(x)))
             Assert.True(nInk > 20, "row at " & b.Item1 & ": " & nInk)
         Next
     End Sub

@@ -10,6 +10,10 @@ Namespace GrapeCity.Win.ElTabelleSheet
     Friend Class SheetPrintDocument
         Inherits PrintDocument
 
+        ' the page is drawn in points: a screen pixel (96 dpi) and a hundredth of an inch in points
+        Private Const PointsPerPixel As Double = 72.0 / 96.0
+        Private Const PointsPerHundredth As Single = 0.72F
+
         Private ReadOnly oSheet As Sheet
         Private nNextRow As Integer
 
@@ -51,7 +55,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
             ' drawn in points: Mono's printing takes the text's positions in the default unit (1/100 inch) as points
             g.PageUnit = GraphicsUnit.Point
             Dim mb = e.MarginBounds
-            Dim area = RectangleF.FromLTRB(mb.Left * 0.72F, mb.Top * 0.72F, mb.Right * 0.72F, mb.Bottom * 0.72F)
+            Dim area = RectangleF.FromLTRB(mb.Left * PointsPerHundredth, mb.Top * PointsPerHundredth, mb.Right * PointsPerHundredth, mb.Bottom * PointsPerHundredth)
             Dim cols As New List(Of Integer)
             Dim nTotal = 0
             For c = c1 To c2
@@ -65,7 +69,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
                 Return
             End If
             ' pixels (96 dpi) -> points, shrunk to the page width when too wide (or PrintAutoFit)
-            Dim k = 72.0 / 96.0
+            Dim k = PointsPerPixel
             If nTotal * k > area.Width OrElse oSheet.PrintAutoFit Then k = area.Width / CDbl(nTotal)
             Dim bw = oSheet.PrintBlackWhite
             Using pen As New Pen(Color.Black, 0.5F)
@@ -141,7 +145,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
 
         Private Shared Sub DrawText(ByVal g As Graphics, ByVal s As String, ByVal fnt As Font, ByVal col As Color, ByVal rc As RectangleF, ByVal al As StringAlignment, ByVal k As Double)
             If String.IsNullOrEmpty(s) Then Return
-            Dim size = CSng(Math.Max(4.0, fnt.SizeInPoints * Math.Min(1.0, k / (72.0 / 96.0))))
+            Dim size = CSng(Math.Max(4.0, fnt.SizeInPoints * Math.Min(1.0, k / PointsPerPixel)))
             Using f As New Font(fnt.FontFamily, size, fnt.Style, GraphicsUnit.Point)
                 Using sf As New StringFormat()
                     sf.Alignment = al
