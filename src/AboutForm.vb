@@ -163,7 +163,7 @@ Partial Public Class AboutForm
         SheetHelper.CurrentSettings.nScrBar = 0
         SheetHelper.CurrentSettings.BorderStyleIndex = 0                         ''枠線設定
         Call SheetHelper.InitializeSheet(Me.InfoSheet)                    ' シート１（バージョン）
-        Call SheetHelper.SetCellFont(Me.InfoSheet, 2, -1, 1, 11, "ＭＳ Ｐゴシック")
+        Call SheetHelper.SetCellFont(Me.InfoSheet, 1, -1, 1, 11, "ＭＳ Ｐゴシック")
         Call SheetHelper.SetCellFont(Me.InfoSheet, 2, -1, 1, 11, "ＭＳ Ｐゴシック")
         Call SheetHelper.SetCellFont(Me.InfoSheet, 3, -1, 0, 9, "ＭＳ Ｐゴシック")
         ' Column 1 holds the captions, column 2 the values and column 3 the notes; aVer_Edi later
