@@ -40,7 +40,8 @@ Partial Module AppUtilities
         Try
             'パス分離
             If b_FilDiv(qPthFil, qPth, qFilNme, "", "", nRetErr, qRetErr) = False Then
-                Exit Try
+                b_Dir3 = False
+                Exit Function
             End If
 
             '配列作成
@@ -374,7 +375,8 @@ Partial Module AppUtilities
         Try
             'パス分離
             If b_FilDiv(qPthFil, qPth, "", qFilNme, qFilExt, nRetErr, qRetErr) = False Then
-                Exit Try
+                TryBackupFile = False
+                Exit Function
             End If
 
             qPth = q_AddYen(qPth)
@@ -1048,6 +1050,7 @@ Partial Module AppUtilities
                 nRetErr = .Number
                 qRetErr = .Description
             End With
+            FileClose(nFreeNum)
             b_FilTxtOA = False
             Exit Function
         End Try
