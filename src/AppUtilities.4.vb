@@ -304,10 +304,11 @@ Partial Module AppUtilities
         End Try
 
     End Function
+    Private ReadOnly oRndGen As New Random
     Public Function n_Rnd(ByVal nNumL As Integer, ByVal nNumU As Integer) As Integer
         'Ver120 ランダム取得
 
-        n_Rnd = (New Random).Next(nNumL, nNumU)
+        n_Rnd = oRndGen.Next(nNumL, nNumU)
 
     End Function
     Public Function n_TabDwn(ByVal oTab As TabControl, ByVal e As System.Windows.Forms.KeyEventArgs) As Integer
@@ -340,8 +341,7 @@ Partial Module AppUtilities
                 qTme = Now.ToString("HH:mm:ss")
             Case Else
                 ' Only the length is checked. The characters at positions 3 and 6 are never
-                ' inspected, and CInt throws on non-digit hour, minute or second text with no
-                ' handler here.
+                ' inspected, and non-digit hour, minute or second text returns 0.
                 If Len(qTme) <> 8 Then
                     'なし
                     GoTo ParseTime_Exit
@@ -349,9 +349,13 @@ Partial Module AppUtilities
         End Select
 
         '時分秒
-        nHou = CInt(Left(qTme, 2))
-        nMin = CInt(Mid(qTme, 4, 2))
-        nSec = CInt(Mid(qTme, 7, 2))
+        Try
+            nHou = CInt(Left(qTme, 2))
+            nMin = CInt(Mid(qTme, 4, 2))
+            nSec = CInt(Mid(qTme, 7, 2))
+        Catch ex As Exception
+            GoTo ParseTime_Exit
+        End Try
 
         Select Case nHou
             Case 0 To 23
@@ -695,6 +699,7 @@ ParseTime_Exit:
             End With
 
         Catch ex As Exception
+            If oImgBef IsNot Nothing Then oImgBef.Dispose()
         End Try
 
         Return oRetImg
