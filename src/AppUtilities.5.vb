@@ -91,6 +91,7 @@ Partial Module AppUtilities
 
         Try
 
+            If nLen > qTxt.Length - (nStt - 1) Then nLen = qTxt.Length - (nStt - 1)
             qRet = qTxt.Substring(nStt - 1, nLen)
 
         Catch ex As Exception
