@@ -333,9 +333,12 @@ Partial Module AppUtilities
                 oDI.Attributes = FileAttributes.Normal
             End If
             For Each oFI In oDI.GetFiles()
-                If (oFI.Attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
-                    oFI.Attributes = FileAttributes.Normal
-                End If
+                Try
+                    If (oFI.Attributes And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                        oFI.Attributes = FileAttributes.Normal
+                    End If
+                Catch exFil As Exception
+                End Try
             Next oFI
 
             For Each oSubDI In oDI.GetDirectories()
@@ -486,6 +489,7 @@ Partial Module AppUtilities
                                        oClr1, oClr2, oLGM)
         '全体にグラデーションを描く
         oGra.FillRectangle(oLGB, oGra.VisibleClipBounds)
+        oLGB.Dispose()
         oGra.Dispose()
     End Sub
 
@@ -545,15 +549,15 @@ Partial Module AppUtilities
         nKnd = nTaxKnd
         If jTaxRte <= 0 Then nKnd = 7
         Select Case nKnd
-            Case 1, 2, 3    '外消費
-                jRetInc = j_Num45(nKnd, jMny, nDigits)
-                jRetNon = jRetInc / (1 + jTaxRte)
-                jRetNon = j_Num45(nKnd, jRetNon, nDigits)
-                jRetTax = jRetInc - jRetNon
             Case 4, 5, 6    '内税
-                jRetNon = j_Num45(nKnd - 3, jMny, nDigits)
+                jRetInc = j_Num45(nKnd - 3, jMny, nDigits)
+                jRetNon = jRetInc / (1 + jTaxRte)
+                jRetNon = j_Num45(nKnd - 3, jRetNon, nDigits)
+                jRetTax = jRetInc - jRetNon
+            Case 1, 2, 3    '外消費
+                jRetNon = j_Num45(nKnd, jMny, nDigits)
                 jRetTax = jRetNon * jTaxRte
-                jRetTax = j_Num45(nKnd - 3, jRetTax, nDigits)
+                jRetTax = j_Num45(nKnd, jRetTax, nDigits)
                 jRetInc = jRetNon + jRetTax
             Case 7    '消費税なし
                 jRetInc = jMny
