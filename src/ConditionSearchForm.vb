@@ -497,7 +497,9 @@ Public Class ConditionSearchForm
                                     'この数値を & MOD 10000 で XX．YYYデータを取り出し。(右詰４桁)
                                     'そこに余りの３ケタ（YYY）を３桁落としより整数化。
                                     'そこから、上位１ケタのみをとり、それを以下にて表現。
-                                    qCon = qCon & "((" & qFld & " MOD 10000) / 100) BETWEEN " & qSch_Num(qClpHidVal1) & " AND " & qSch_Num(qClpHidVal1) & ".99"
+                                    Dim qUpp As String = qSch_Num(qClpHidVal1)
+                                    If qUpp <> "NULL" Then qUpp = (Decimal.Parse(qUpp, System.Globalization.CultureInfo.InvariantCulture) + 0.99D).ToString(System.Globalization.CultureInfo.InvariantCulture)
+                                    qCon = qCon & "((" & qFld & " MOD 10000) / 100) BETWEEN " & qSch_Num(qClpHidVal1) & " AND " & qUpp
                             End Select
 
                         Case 3
