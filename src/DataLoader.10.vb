@@ -39,10 +39,11 @@ Partial Friend Module DataLoader
 
         oTrn = Nothing
 
+        Dim cnMdb As OleDbConnection = Nothing
+        Dim cmMdb As OleDbCommand = Nothing
+
         Try
 
-            Dim cnMdb As OleDbConnection
-            Dim cmMdb As OleDbCommand
             cnMdb = New OleDbConnection
             cmMdb = New OleDbCommand
 
@@ -200,6 +201,8 @@ Z16LstSve2_Err:
         Catch ex As Exception
 
         End Try
+        If cmMdb IsNot Nothing Then cmMdb.Dispose()
+        If cnMdb IsNot Nothing Then cnMdb.Dispose()
         '+--------------------------------------------------------------------<<
         Return bRet
     End Function
