@@ -354,6 +354,7 @@ Lbl_Ret:
             End With
         Catch exc As Exception
         End Try
+        If bRet = False AndAlso cnn IsNot Nothing Then cnn.Dispose()
         ImportRows = bRet
         Exit Function
     End Function
@@ -418,6 +419,9 @@ Lbl_Ret:
         Catch exc As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            If dtr IsNot Nothing Then dtr.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cnn IsNot Nothing Then cnn.Dispose()
             GoTo Lbl_Ret
         End Try
         bRet = True
@@ -471,6 +475,9 @@ Lbl_Ret:
         Catch exc As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            If dtr IsNot Nothing Then dtr.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cnn IsNot Nothing Then cnn.Dispose()
             GoTo Lbl_Ret
         End Try
         bRet = True
@@ -527,6 +534,9 @@ Lbl_Ret:
         Catch exc As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            If dtr IsNot Nothing Then dtr.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cnn IsNot Nothing Then cnn.Dispose()
             GoTo Lbl_Ret
         End Try
         bRet = True
