@@ -30,15 +30,15 @@ Partial Module DataLoader
         '進捗率
         nRowPgb = 10
 
+        'オブジェクト
+        Dim o1Cnn As New System.Data.OleDb.OleDbConnection
+        Dim o1Cmd As New System.Data.OleDb.OleDbCommand
+
         Try
             '一覧
             qSQL = _
                     "SELECT * FROM TblAax ORDER BY " & _
                         qZzf_SrtStr() & ";"
-
-            'オブジェクト
-            Dim o1Cnn As New System.Data.OleDb.OleDbConnection
-            Dim o1Cmd As New System.Data.OleDb.OleDbCommand
 
             '接続
             If MdbHelper.bMdb_Open(
@@ -77,10 +77,10 @@ Partial Module DataLoader
                 '生成
                 With .ExecuteReader()
                     Do While .Read = True
-                        nRowNow += 1
                         ' Reading stops at the first row past o1Max.nAasRowS, and rows beyond it
                         ' are not stored.
-                        If nRowNow > SheetHelpers.o1Max.nAasRowS Then Exit Do
+                        If nRowNow >= SheetHelpers.o1Max.nAasRowS Then Exit Do
+                        nRowNow += 1
 
                         ' The bar moves in steps of nRowPgb. With 25 rows it shows 10 and 20
                         ' during the loop and reaches 25 only when set to Maximum after the loop.
@@ -323,6 +323,9 @@ Partial Module DataLoader
                 qRetErr = .Description
             End With
 
+            o1Cmd.Dispose()
+            o1Cnn.Dispose()
+
             GoTo LodAas_Exit
         End Try
 
@@ -384,10 +387,11 @@ LodAas_Exit:
         qSQL = _
                 "SELECT * FROM TblAax WHERE [qIdz]=?;"
 
+        'オブジェクト
+        Dim o1Cnn As New System.Data.OleDb.OleDbConnection
+        Dim o1Cmd As New System.Data.OleDb.OleDbCommand
+
         Try
-            'オブジェクト
-            Dim o1Cnn As New System.Data.OleDb.OleDbConnection
-            Dim o1Cmd As New System.Data.OleDb.OleDbCommand
 
             '接続
             If MdbHelper.bMdb_Open(
@@ -545,6 +549,9 @@ LodAas_Exit:
                 qRetErr = .Description
             End With
 
+            o1Cmd.Dispose()
+            o1Cnn.Dispose()
+
             GoTo LodAax_Exit
         End Try
 
@@ -591,7 +598,7 @@ LodAax_Exit:
         End If
 
         '読込み
-        Dim o1StmR As System.IO.StreamReader
+        Dim o1StmR As System.IO.StreamReader = Nothing
         Try
             ' The file is read as Shift_JIS, so it must be written with the same encoding.
             o1StmR = New System.IO.StreamReader(AppData.q1FilCol, System.Text.Encoding.GetEncoding("shift_jis"))
@@ -627,6 +634,7 @@ LodAax_Exit:
             End With
 
         Catch ex As Exception
+            If o1StmR IsNot Nothing Then o1StmR.Dispose()
             AppUtilities.q0Msg = C_qMsgNG
             AppUtilities.q0Ttl = C_qMsgTtl
             nBtn = AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
