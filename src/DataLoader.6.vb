@@ -10,11 +10,12 @@ Partial Module DataLoader
 
         LoadHeaders = False
         Dim q0Sql As String = ""
+        Dim oCon As New System.Data.OleDb.OleDbConnection
+        Dim oCmd As New System.Data.OleDb.OleDbCommand
+        Dim qReader As System.Data.OleDb.OleDbDataReader = Nothing
 
 
         Try
-            Dim oCon As New System.Data.OleDb.OleDbConnection
-            Dim oCmd As New System.Data.OleDb.OleDbCommand
 
 
             ' If the database cannot be opened, the function returns False, and the error slots
@@ -38,7 +39,7 @@ Partial Module DataLoader
                             ";"
 
                     .CommandText = q0Sql
-                    Dim qReader As System.Data.OleDb.OleDbDataReader = .ExecuteReader
+                    qReader = .ExecuteReader
                     ' Only the first matching row is used. A class with no row keeps its previous
                     ' Headers entry and is not treated as an error.
                     If qReader.Read = True Then
@@ -108,6 +109,10 @@ Partial Module DataLoader
                 nRetErr = .Number
                 qRetErr = .Description
             End With
+            If qReader IsNot Nothing Then qReader.Close()
+            oCmd.Dispose()
+            oCon.Close()
+            oCon.Dispose()
             Exit Function
         End Try
 
@@ -173,9 +178,10 @@ Partial Module DataLoader
         Dim q0Sql As String = "SELECT * FROM TblIni" & _
                               " WHERE [qIdz]='1000000000000000'" & _
                               ";"
+        Dim oCon As New System.Data.OleDb.OleDbConnection
+        Dim oCmd As New System.Data.OleDb.OleDbCommand
+        Dim qReader As System.Data.OleDb.OleDbDataReader = Nothing
         Try
-            Dim oCon As New System.Data.OleDb.OleDbConnection
-            Dim oCmd As New System.Data.OleDb.OleDbCommand
 
             If MdbHelper.bMdb_Open(oCon, AppData.q1FilA(0), MdbHelper.z2PwdKob5, nRetErr, qRetErr) = False Then Exit Function
 
@@ -184,7 +190,7 @@ Partial Module DataLoader
                 .CommandText = q0Sql
                 .CommandType = CommandType.Text
 
-                Dim qReader As System.Data.OleDb.OleDbDataReader = .ExecuteReader
+                qReader = .ExecuteReader
                 ' With no row, IniData is left unchanged and the load still counts as successful.
                 If qReader.Read() = True Then
                     'データを取得する
@@ -207,6 +213,10 @@ Partial Module DataLoader
                 nRetErr = .Number
                 qRetErr = .Description
             End With
+            If qReader IsNot Nothing Then qReader.Close()
+            oCmd.Dispose()
+            oCon.Close()
+            oCon.Dispose()
             Exit Function
         End Try
 
@@ -231,8 +241,9 @@ Partial Module DataLoader
             Exit Function
         End If
 
+        Dim oFil As System.IO.StreamReader = Nothing
         Try
-            Dim oFil As New System.IO.StreamReader(AppData.q1FilLcl, System.Text.Encoding.GetEncoding("shift_jis"))
+            oFil = New System.IO.StreamReader(AppData.q1FilLcl, System.Text.Encoding.GetEncoding("shift_jis"))
             With oFil
                 ' The file is positional, one value per line in exactly this order. Adding,
                 ' removing or moving a line here shifts every later value into the wrong field, so
@@ -333,6 +344,7 @@ Partial Module DataLoader
                 .Dispose()
             End With
         Catch ex As Exception
+            If oFil IsNot Nothing Then oFil.Close()
             ' Error 13 is the VB type-mismatch code, raised when a line cannot be converted to its
             ' field's type. The function then returns True without asking the user, keeping the
             ' fields read before that line and leaving the rest as they were.
