@@ -104,6 +104,13 @@ Partial Module DataLoader
         Catch ex As Exception
         End Try
 
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SaveAaxRecord AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
+        Catch ex As Exception
+        End Try
+
     End Function
 
     Private Function SaveChangedRows(ByRef nRetErr As Integer, ByRef qRetErr As String) As Boolean
@@ -175,11 +182,18 @@ Partial Module DataLoader
         Catch ex As Exception
         End Try
 
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SaveChangedRows AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
+        Catch ex As Exception
+        End Try
+
     End Function
 
     Private Function bZzf_SveCol(Optional ByRef nRetErr As Integer = 0, Optional ByRef qRetErr As String = "") As Boolean
         bZzf_SveCol = False
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
         Dim nCls As Integer
         Try
             sw = New StreamWriter(q1FilCol, False, System.Text.Encoding.GetEncoding("shift_jis"))
@@ -197,6 +211,10 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+            Catch
+            End Try
             Exit Function
 
         End Try
@@ -269,13 +287,20 @@ Partial Module DataLoader
         Catch ex As Exception
         End Try
 
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SaveHeaderTable AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
+        Catch ex As Exception
+        End Try
+
     End Function
 
     Private Function bZzf_SveImg(ByVal qClp As String, Optional ByRef nRetErr As Integer = 0, Optional ByRef qRetErr As String = "") As Boolean
         bZzf_SveImg = False
         Dim qFilPth As String = ""
         Dim qIdz As String = ""
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
 
         Try
             qIdz = GetCurrentId()
@@ -292,6 +317,10 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -362,11 +391,18 @@ Partial Module DataLoader
         Catch ex As Exception
         End Try
 
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SaveIniTable AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
+        Catch ex As Exception
+        End Try
+
     End Function
 
     Private Function SaveLocalSettings(Optional ByRef nRetErr As Integer = 0, Optional ByRef qRetErr As String = "") As Boolean
         SaveLocalSettings = False
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
 
         Try
             sw = New StreamWriter(q1FilLcl, False, System.Text.Encoding.GetEncoding("shift_jis"))
@@ -459,6 +495,10 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -467,7 +507,7 @@ Partial Module DataLoader
 
     Private Function SaveMailBody(Optional ByRef nRetErr As Integer = 0, Optional ByRef qRetErr As String = "") As Boolean
         SaveMailBody = False
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
 
         Try
             sw = New StreamWriter(q1FilMal, False, System.Text.Encoding.GetEncoding("shift_jis"))
@@ -481,6 +521,10 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -492,7 +536,7 @@ Partial Module DataLoader
         SaveMasterFile = False
         Dim bKeySec As Boolean = False
         Dim qFilPth As String = ""
-        Dim sw As StreamWriter
+        Dim sw As StreamWriter = Nothing
 
         'パスを取得
         qFilPth = BuildMasterFileName(MasterData.MasterKind, MasterData.MasterClass, False)
@@ -511,6 +555,10 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -522,7 +570,7 @@ Partial Module DataLoader
         Dim qFilPth As String = ""
         Dim qFilPthT As String = ""
         Dim qIdz As String = ""
-        Dim sw, swt As StreamWriter
+        Dim sw As StreamWriter = Nothing, swt As StreamWriter = Nothing
 
         Try
             qIdz = GetCurrentId()
@@ -548,6 +596,11 @@ Partial Module DataLoader
         Catch ex As Exception
             nRetErr = Err.Number
             qRetErr = Err.Description
+            Try
+                If sw IsNot Nothing Then sw.Dispose()
+                If swt IsNot Nothing Then swt.Dispose()
+            Catch
+            End Try
             Exit Function
         End Try
 
@@ -617,6 +670,13 @@ Partial Module DataLoader
         Catch ex As Exception
         End Try
 
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SavePresetTable AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
+        Catch ex As Exception
+        End Try
+
     End Function
 
     Private Function SavePasswordTable(ByRef nRetErr As Integer, ByRef qRetErr As String, Optional ByVal nKnd As Integer = 0) As Boolean
@@ -678,6 +738,13 @@ Partial Module DataLoader
                 If Not SavePasswordTable Then .Rollback()
                 .Dispose()
             End With
+        Catch ex As Exception
+        End Try
+
+        'コマンド・接続解放
+        Try
+            If oCmd IsNot Nothing Then oCmd.Dispose()
+            If Not SavePasswordTable AndAlso oCnn IsNot Nothing Then oCnn.Dispose()
         Catch ex As Exception
         End Try
 
