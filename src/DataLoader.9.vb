@@ -59,6 +59,7 @@ EndProc:
             End With
         Catch ex As Exception
         End Try
+        If Acs IsNot Nothing Then Acs.Dispose()
     End Function
 
     Private Function SaveSheetChanges( _
@@ -129,6 +130,7 @@ EndProc:
             End With
         Catch ex As Exception
         End Try
+        If Acs IsNot Nothing Then Acs.Dispose()
     End Function
 
 #Region "排他"
@@ -321,6 +323,8 @@ EndProc:
         End If
         CheckExclusiveLock = True '強制改行
 EndProc:
+        If Dr IsNot Nothing Then Dr.Close()
+        If Acs IsNot Nothing Then Acs.Dispose()
     End Function
 
     '■UNI 書き込み■
@@ -404,6 +408,7 @@ EndProc:
             End With
         Catch ex As Exception
         End Try
+        If Acs IsNot Nothing Then Acs.Dispose()
     End Function
 
 #End Region
@@ -529,6 +534,8 @@ EndProc:
         End Try
         LoadListToSheet = True '強制改行
 EndProc:
+        If Dr IsNot Nothing Then Dr.Close()
+        If Acs IsNot Nothing Then Acs.Dispose()
     End Function
 
     Public Function SaveSheetToList(ByRef oXta As Sheet, ByVal nColIdz As Integer, ByRef nRetErr As Integer, ByRef qRetErr As String) As Boolean
@@ -618,6 +625,8 @@ EndProc:
         ReadClipboardValues = True
 
 EndProc:
+        If Dr IsNot Nothing Then Dr.Close()
+        If Acs IsNot Nothing Then Acs.Dispose()
 
     End Function
 
