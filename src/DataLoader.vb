@@ -692,7 +692,10 @@ Partial Module DataLoader
                     If MdbHelper.CreateDatabase(AppData.q1FilA(nMyn), MdbHelper.z2PwdKob5, False, nRetErr, qRetErr) = False Then Exit Function
                     Select Case nMyn
                         Case 0
-                            If CreateDatabaseTables(nRetErr, qRetErr) = False Then Exit Function
+                            If CreateDatabaseTables(nRetErr, qRetErr) = False Then
+                                AppUtilities.DummyFlag = AppUtilities.b_FilDel(AppData.q1FilA(nMyn))
+                                Exit Function
+                            End If
                             ' A new group 0 file is seeded by saving the current ini, header and
                             ' user-information data. Results are ignored because each SaveData
                             ' call runs its own retry prompt.
@@ -702,7 +705,10 @@ Partial Module DataLoader
                         Case Else
                             ' A new file for any other group gets only the tables that
                             ' EnsureDatabaseTables builds for that group number.
-                            If EnsureDatabaseTables(nMyn, nRetErr, qRetErr) = False Then Exit Function
+                            If EnsureDatabaseTables(nMyn, nRetErr, qRetErr) = False Then
+                                AppUtilities.DummyFlag = AppUtilities.b_FilDel(AppData.q1FilA(nMyn))
+                                Exit Function
+                            End If
                     End Select
                 End If
             Next
