@@ -239,6 +239,8 @@ Partial Module DataLoader
                 nRetErr = .Number
                 qRetErr = .Description
             End With
+            If o1Sqlr IsNot Nothing Then o1Sqlr.Close()
+            If o1Cnct IsNot Nothing Then o1Cnct.Close()
             Exit Function
 
         End Try
@@ -307,6 +309,9 @@ Partial Module DataLoader
                     o1Sqlr = .ExecuteReader()
                     If o1Sqlr.Read Then
                         BuildInsertSql(o1Sqlr, qIdzN(nFldS), qFldA, qFldZ)
+                    Else
+                        o1Sqlr.Close()
+                        Throw New InvalidOperationException("顧客ファイル（" & qIdzA(nFldS) & "）が見つかりません。")
                     End If
                     o1Sqlr.Close()
                     ' Cleared so the DELETE below carries exactly one parameter for its one
@@ -383,6 +388,7 @@ Partial Module DataLoader
             Catch o1Ex
                 'leave old rollbacks alone
             End Try
+            If o1Cnct IsNot Nothing Then o1Cnct.Close()
         End Try
 
     End Function
@@ -403,6 +409,7 @@ Partial Module DataLoader
 
         Dim o1Sqlc1 As OleDbCommand
         Dim o1Sqlc2 As OleDbCommand
+        Dim o1Trn1 As OleDbTransaction
         Dim o1Sqlr As OleDbDataReader
         Dim o1Cnct1 As OleDbConnection
         Dim o1Cnct2 As OleDbConnection
@@ -415,6 +422,7 @@ Partial Module DataLoader
         qIdz1 = ""
         ReDim qIdzN(nIdzS + 1)
         o1Trn = Nothing
+        o1Trn1 = Nothing
 
         Try
 
@@ -434,10 +442,12 @@ Partial Module DataLoader
             o1Sqlc1.CommandType = CommandType.Text
             o1Sqlc2.CommandType = CommandType.Text
 
-            ' Only the target connection has a transaction. The source DELETE runs outside it, so
-            ' the Rollback below does not restore source rows.
+            ' Each connection has its own transaction. The target is committed first, so a failure
+            ' before both commits leaves the source rows in place.
             o1Trn = o1Cnct2.BeginTransaction()
             o1Sqlc2.Transaction = o1Trn
+            o1Trn1 = o1Cnct1.BeginTransaction()
+            o1Sqlc1.Transaction = o1Trn1
 
             For nFldS = 1 To nIdzS
                 qIdzN(nFldS) = (dIdz1 + nFldS).ToString
@@ -445,8 +455,12 @@ Partial Module DataLoader
                 o1Sqlc1.CommandText = "SELECT * FROM TblAax WHERE [qIdz]=?;"
                 o1Sqlc1.Parameters.AddWithValue("@qIdz", If(qIdzA(nFldS), ""))
                 o1Sqlr = o1Sqlc1.ExecuteReader()
-                ' qFldA and qFldZ are only rebuilt when the source row is found.
-                If o1Sqlr.Read Then BuildInsertSql(o1Sqlr, qIdzN(nFldS), qFldA, qFldZ)
+                If o1Sqlr.Read Then
+                    BuildInsertSql(o1Sqlr, qIdzN(nFldS), qFldA, qFldZ)
+                Else
+                    o1Sqlr.Close()
+                    Throw New InvalidOperationException("顧客ファイル（" & qIdzA(nFldS) & "）が見つかりません。")
+                End If
                 o1Sqlr.Close()
 
                 o1Sqlc2.CommandText = "INSERT INTO TblAax(" & qFldA & ") VALUES (" & qFldZ & ");"
@@ -462,6 +476,7 @@ Partial Module DataLoader
             Next nFldS
             'now commit the changes before closing everythign down
             o1Trn.Commit()
+            o1Trn1.Commit()
             o1Sqlc2.Dispose()
             o1Sqlc1.Dispose()
             bRetNav = bMdb_Close(o1Cnct2, nRetErr, qRetErr)
@@ -505,6 +520,17 @@ Partial Module DataLoader
             Catch o1Ex
                 'leave current rollback as is.
             End Try
+            Try
+                With o1Trn1
+                    If TryCopyOrMoveRecordsBetweenDbs = False Then .Rollback()
+                    .Dispose()
+                End With
+
+            Catch o1Ex
+                'leave current rollback as is.
+            End Try
+            If o1Cnct2 IsNot Nothing Then o1Cnct2.Close()
+            If o1Cnct1 IsNot Nothing Then o1Cnct1.Close()
         End Try
 
     End Function
@@ -586,6 +612,7 @@ Partial Module DataLoader
             Catch o1Ex
                 'leave current rollback alone.
             End Try
+            If o1Cnct IsNot Nothing Then o1Cnct.Close()
         End Try
 
     End Function
