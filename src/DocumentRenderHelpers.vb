@@ -118,8 +118,8 @@ Module DocumentRenderHelpers
                 ' before conversion; a left edge of 25 becomes 0.25 inch.
                 sRetMarL = AppUtilities.s_FromInchToMm(oRc.Left / 100)
                 sRetMarT = AppUtilities.s_FromInchToMm(oRc.Top / 100)
-                sRetMarR = AppUtilities.s_FromInchToMm((oRc.Right - oRc.Width) / 100)
-                sRetMarB = AppUtilities.s_FromInchToMm((oRc.Bottom - oRc.Height) / 100)
+                sRetMarR = AppUtilities.s_FromInchToMm((oPS.Bounds.Width - oRc.Right) / 100)
+                sRetMarB = AppUtilities.s_FromInchToMm((oPS.Bounds.Height - oRc.Bottom) / 100)
                 sRetWid = AppUtilities.s_FromInchToMm(oRc.Width / 100)
                 sRetHei = AppUtilities.s_FromInchToMm(oRc.Height / 100)
             End With
