@@ -355,13 +355,14 @@ Public Class ImageManagerForm
 
             ' Re-encodes any readable source image as PNG under the next free number. The bitmap
             ' is disposed immediately so the source file is released.
-            Dim zBtm1 As Bitmap = New Bitmap(zFilSrc)
-            With zBtm1
+            Using zBtm1 As Bitmap = New Bitmap(zFilSrc)
+                With zBtm1
 
-                .Save(zFilOut, System.Drawing.Imaging.ImageFormat.Png)
-                .Dispose()
+                    .Save(zFilOut, System.Drawing.Imaging.ImageFormat.Png)
+                    .Dispose()
 
-            End With
+                End With
+            End Using
 
             n1W = n2Siz
             n1H = n2Siz
@@ -839,11 +840,15 @@ Public Class ImageManagerForm
 
                         n2ImgS += 1
 
-                        zImg = Image.FromFile(zImgOut)
-                        zTmb = oImg_Thumbnail(zImg, n1W, n1H)
-                        ' Image.FromFile keeps the file open until the image is disposed.
-                        ' Disposing each one here lets later deletes and renames succeed.
-                        zImg.Dispose()
+                        Try
+                            zImg = Image.FromFile(zImgOut)
+                            zTmb = oImg_Thumbnail(zImg, n1W, n1H)
+                            ' Image.FromFile keeps the file open until the image is disposed.
+                            ' Disposing each one here lets later deletes and renames succeed.
+                            zImg.Dispose()
+                        Catch
+                            zTmb = New Bitmap(n1W, n1H)
+                        End Try
                         ImgLst1.Images.Add(zTmb)
 
                         .Items.Add("", i1I - 1)
@@ -896,7 +901,7 @@ Public Class ImageManagerForm
         Try
 
             g.FillRectangle(
-                New SolidBrush(Color.Gainsboro), 0, 0, nWid, nHei)
+                Brushes.Gainsboro, 0, 0, nWid, nHei)
             Dim hirW As Double = nWid / oImg.Width
             Dim hirH As Double = nHei / oImg.Height
             Dim hir As Double = Math.Min(hirW, hirH)
@@ -975,13 +980,14 @@ Public Class ImageManagerForm
 
             Try
 
-                Dim zBtm1 As Bitmap = New Bitmap(zFil(i1I))
-                With zBtm1
+                Using zBtm1 As Bitmap = New Bitmap(zFil(i1I))
+                    With zBtm1
 
-                    .Save(zFilOut, System.Drawing.Imaging.ImageFormat.Png)
-                    .Dispose()
+                        .Save(zFilOut, System.Drawing.Imaging.ImageFormat.Png)
+                        .Dispose()
 
-                End With
+                    End With
+                End Using
 
                 n1W = n2Siz
                 n1H = n2Siz
