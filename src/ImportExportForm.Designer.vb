@@ -182,7 +182,7 @@ Partial Class ImportExportForm
 		Me.ExportUpdateCheck.Name = "ExportUpdateCheck"
 		Me.ExportUpdateCheck.Size = New System.Drawing.Size(172, 17)
 		Me.ExportUpdateCheck.TabIndex = 7
-		Me.ExportUpdateCheck.Text = "更新日をエクスポートする(&R)"
+		Me.ExportUpdateCheck.Text = "更新日をエクスポートする(&U)"
 		Me.ExportUpdateCheck.UseVisualStyleBackColor = True
 		'
 		'ExportHistoryCheck
