@@ -958,12 +958,12 @@ Partial Public Class InitialSettingsForm
         With DialogLauncher.SplashWindow
             SheetHelpers.aZzc_AasFixCol(.GridSheet)                       ' ＥｘＰｒｏ表示
         End With
-        ' Only this save decides the result: if it returns False, the function returns False with
-        ' b2Chg still set, and a close from FormClosing is canceled. The "lcl" and "mal" saves
-        ' below run only after it succeeds, and their results do not change the return value.
+        ' If any of these saves returns False, the function returns False with b2Chg still set,
+        ' and a close from FormClosing is canceled. The "lcl" and "mal" saves below run only
+        ' after the ones before them succeed.
         If DataLoader.SaveData("ini", "", "") = False Then Return b1Rtn  ' 一覧保存
-        AppUtilities.DummyFlag = DataLoader.SaveData("lcl", "", "")       ' 初期値保存
-        AppUtilities.DummyFlag = DataLoader.SaveData("mal", "", "")       ' 初期値保存（メールアドレス）
+        If DataLoader.SaveData("lcl", "", "") = False Then Return b1Rtn  ' 初期値保存
+        If DataLoader.SaveData("mal", "", "") = False Then Return b1Rtn  ' 初期値保存（メールアドレス）
         SheetHelpers.aZzc_KeyCelMve(0)                                    ' [ENTER]キーを考慮してセル移動
         ' The flag is cleared only after the "ini" save has succeeded. An early return above
         ' leaves it set, so the save prompt comes up again on close.
