@@ -240,6 +240,10 @@ Public Class ItemMoveForm
                 n_RowS = n_Row + 1
         End Select
 
+        ' The neighbour must lie on the sheet and, in the second block, in the same group of 12.
+        If n_RowS < 1 OrElse n_RowS > 36 Then Exit Sub
+        If n_ColS = 8 AndAlso (n_Row - 1) \ 12 <> (n_RowS - 1) \ 12 Then Exit Sub
+
         'セル入れ替え
         qClpT = GetClipboardText(Me.ItemSheet, n_ColS, n_Row, n_ColS + 2, n_Row, 1)
         ' Both rows are read before either is written, so neither overwrites the other.
