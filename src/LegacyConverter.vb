@@ -397,6 +397,9 @@ Module LegacyConverter
 
         '異常終了
 Exit_:
+        If cOleRdr IsNot Nothing Then cOleRdr.Close()
+        If cOleCnm IsNot Nothing Then cOleCnm.Dispose()
+        If cOleCnx IsNot Nothing Then cOleCnx.Dispose()
         bZzv_Cnv35Aax = bRet
     End Function
 
@@ -1269,6 +1272,11 @@ Exit_:
                 .Dispose()
             End With
 
+            With cOleCnm
+                .Close()
+                .Dispose()
+            End With
+
         Catch ex As Exception
             GoTo Exit_
         End Try
@@ -1401,6 +1409,9 @@ Exit_:
 
         '異常終了
 Exit_:
+        If cOleRdr IsNot Nothing Then cOleRdr.Close()
+        If cOleCnm IsNot Nothing Then cOleCnm.Dispose()
+        If cOleCnx IsNot Nothing Then cOleCnx.Dispose()
         bZzv_Cnv45Aax = bRet
     End Function
 
@@ -2271,6 +2282,11 @@ Exit_:
                 End With
 
                 cOleRdr.Close()
+                .Dispose()
+            End With
+
+            With cOleCnm
+                .Close()
                 .Dispose()
             End With
 
