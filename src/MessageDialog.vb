@@ -43,8 +43,8 @@ Public Class MessageDialog
         '一応エンコーディングも指定する必要あり
         Dim sjis As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift_jis")
         ' Subject and body are URL-encoded as Shift_JIS bytes for the mailto link.
-        qSubject = System.Web.HttpUtility.UrlEncode(qSubject, sjis)
-        qBody = System.Web.HttpUtility.UrlEncode(qBody, sjis)
+        qSubject = System.Web.HttpUtility.UrlEncode(qSubject, sjis).Replace("+", "%20")
+        qBody = System.Web.HttpUtility.UrlEncode(qBody, sjis).Replace("+", "%20")
         If qMsg <> "" Then
             AppUtilities.q0Msg = qMsg
             AppUtilities.q0Ttl = "■ メーラ起動 ■"
