@@ -284,7 +284,13 @@ Public Class PdfForm
 
       Else
         'PDFファイルの消去
-        AppUtilities.DummyFlag = AppUtilities.b_FilDel(qFilPdf, nErr, qErr)
+        If AppUtilities.b_FilDel(qFilPdf, nErr, qErr) = False Then
+          AppUtilities.q0Msg = vbTab & "ＰＤＦファイルエラーです。" & _
+          vbCrLf & vbCrLf & "エラー内容(" & nErr & ")： " & qErr
+          AppUtilities.q0Ttl = "■ ＰＤＦファイルエラー ■"
+          AppUtilities.DummyCount = AppUtilities.n_MsgBox(4, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+          Exit Sub
+        End If
 
         'ＰＤＦにへのパス情報削除
         SheetHelper.aXta_SetBol(XtaPdf1, 1, nRow, False)
@@ -326,25 +332,23 @@ Public Class PdfForm
 
         ' PDFファイルを開く
         p.StartInfo = psi
-        ' Start returns False when no new process was started, and that case is reported as a
-        ' launch failure. The form waits here until the viewer process exits.
+        ' Start returns False when an already running viewer opened the file without a new
+        ' process. The form waits here only when a new viewer process was started.
         If p.Start() Then
           ' プロセスの終了を待つ
           p.WaitForExit()
-        Else
-          bErr = True
-          nErr = Err.Number
-          qErr = "起動に失敗しました。"
         End If
       Catch ex As Exception
         bErr = True
         nErr = Err.Number
         qErr = Err.Description
+      Finally
+        p.Dispose()
       End Try
 
     End If
 
-    ' Launch failures and exceptions both lead to the same error message.
+    ' An exception while opening the file leads to the error message.
     If bErr = True Then
       AppUtilities.q0Msg = vbTab & "ＰＤＦファイルエラーです。" & _
       vbCrLf & vbCrLf & "　＜ご不便をおかけして申し訳ございません＞" & _
