@@ -772,6 +772,7 @@ Public Class PrintSettingsForm
       '
       Call SheetHelper.aXta_SetTxt(FormatSheet, 1, 2, q2CbNme, 1)
       Call SheetHelper.aXta_SetClpFlx(FormatSheet, 1, 1, FormatSheet.MaxColumns, FormatSheet.MaxRows, q2CbClp, 1, False)
+      Call aPrs_ClrPaint(FormatSheet)
       '
       ' 編集中
       '
