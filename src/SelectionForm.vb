@@ -366,9 +366,9 @@ Public Class SelectionForm
         Dim n1Spc As Long = 0           '空き容量
         Dim n1Add As Integer = 0        '追加番号
         Dim q1Spc As String = ""        '空き容量
-        ' The value 1 also means nothing has been chosen yet, so row 1 stays preselected when no
+        ' The value 0 means nothing has been chosen yet, and row 1 is then preselected when no
         ' removable drive is listed.
-        Dim n1Sel As Integer = 1        '選択番号（ＵＳＢ） 
+        Dim n1Sel As Integer = 0        '選択番号（ＵＳＢ） 
 
         Dim q1Usb As String             'ＵＳＢドライブレター
         Dim q1Typ2 As String = ""       'ドライブタイプ
@@ -420,7 +420,7 @@ Public Class SelectionForm
                                     q1Typ2 = "光ディスク等"
                                 Case System.IO.DriveType.Removable  'USBメモリ等
                                     q1Typ2 = "★ＵＳＢメモリ等★"
-                                    If (n1Sel = 1) Then         '選択番号なしなら
+                                    If (n1Sel = 0) Then         '選択番号なしなら
                                         n1Sel = n1Add           '選択番号セット
                                     End If
                                 Case Else                       'その他
@@ -459,7 +459,7 @@ Public Class SelectionForm
 
             ' When no other drive is ready, this leaves zero rows.
             .MaxRows = n1Add                            '最大行数セット
-            SheetHelper.MoveActive(SelectionSheet, 1, n1Sel)    '移動
+            SheetHelper.MoveActive(SelectionSheet, 1, Math.Max(n1Sel, 1))    '移動
             .Focus()                                    'フォーカスセット
 
         End With
