@@ -2199,9 +2199,9 @@ Module SheetHelper
         '   Ｉ．処理項目の定義　
         '   ------------------------------------------------------------
         Dim nColS As Integer = 0
-        ' nVal is 1-based and stored 0-based, so 1 selects the first item. When exactly one of
-        ' nCol and nRow is -1, the range spans every column or every row. When neither is -1, the
-        ' range is the single cell.
+        ' nVal is 1-based and stored 0-based, so 1 selects the first item. When nCol or nRow is
+        ' -1, the range spans every column or every row (both -1: the whole sheet). When neither
+        ' is -1, the single cell at CellPosition is set.
         Dim nColE As Integer = 0
         Dim nRowS As Integer = 0
         Dim nRowE As Integer = 0
@@ -2209,7 +2209,7 @@ Module SheetHelper
         With oXta
             .TransformEditor = True
 
-            If nCol <> -1 Or nRow <> -1 Then
+            If nCol = -1 Or nRow = -1 Then
 
                 nColS = nCol
                 nColE = nCol
@@ -2442,7 +2442,7 @@ Module SheetHelper
             oImg = AppUtilities.o_ImgBase64(qImg)
             oVew = New GrapeCity.Win.ElTabelleSheet.Editors.ImageEditor
             With oVew
-                .Image = oImg
+                .Image = New System.Drawing.Bitmap(oImg)
                 Select Case nStretch
                     Case 1
                         .DisplayMode = GrapeCity.Win.ElTabelleSheet.Editors.ImageDisplayMode.Stretch
@@ -2773,6 +2773,7 @@ Module SheetHelper
             End If
             For nRow = nRowS To nRowF Step nRowP
                 If Not .Rows(nRow - 1).Hidden Then
+                    dmyString = True
                     AppUtilities.DummyText = GetCellType(oXta, nColNow, nRow, dmyString)
                     If dmyString Then
                         nRtn = nRow
@@ -2808,6 +2809,10 @@ Module SheetHelper
                 oCbo = .CellEditor
                 Do
                     ncacRow = oCbo.FindString(.CellText, ncacRow) + 1
+                    If ncacRow = 0 Then
+                        ncacRow = 1
+                        Exit Do
+                    End If
                     If oCbo.Items(ncacRow - 1).ToString = .CellText Then Exit Do
 
                     ncacRow = ncacRow - 1
@@ -2916,7 +2921,7 @@ Module SheetHelper
 
         '   Ｉ．処理前の前処理　
         Dim oBtn As GrapeCity.Win.ElTabelleSheet.Editors.ButtonEditor
-        oBtn = oXta.ActiveCell.Editor
+        oBtn = oXta(nCol - 1, nRow - 1).Editor
 
         '   Ｉ．本処理　
         '   ------------------------------------------------------------
