@@ -59,6 +59,7 @@ Partial Module SheetHelpers
     Public Sub aZzc_BakResA(ByVal qKnd As String)
 
         Dim blExi As Boolean
+        Dim blCpy As Boolean
 
         Dim lDatDif As Long
 
@@ -116,7 +117,8 @@ Partial Module SheetHelpers
                 End Select
 
                 ' MaxGroups is inclusive, so MaxGroups + 1 files are written, one per group. The
-                ' update stamp after the loop is set whether or not each copy returned True.
+                ' update stamp after the loop is set only when every copy returned True.
+                blCpy = True
                 For nGrp = 0 To o1Max.MaxGroups
 
                     ' Prefixing "000" and keeping the right three characters gives a fixed-width
@@ -124,12 +126,12 @@ Partial Module SheetHelpers
                     qGrp = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)
                     qFil = o1App.NotifyDatabase & "kob5x" & qGrp & ".bak"
 
-                    AppUtilities.DummyFlag = AppUtilities.TryCopyFile(True, AppData.q1FilA(nGrp), qFil, 0, "")
+                    If AppUtilities.TryCopyFile(True, AppData.q1FilA(nGrp), qFil, 0, "") = False Then blCpy = False
 
                 Next nGrp
 
                 '更新した旨、更新日時を登録する
-                o1App.UpdateLevel = AppUtilities.n_Dte("now")
+                If blCpy Then o1App.UpdateLevel = AppUtilities.n_Dte("now")
 
 
                 '《 手動リストア 》
@@ -137,8 +139,8 @@ Partial Module SheetHelpers
 
                 aZzc_SetMdb()
 
-                ' Only group 000's backup is checked for existence and dated. The other group
-                ' files are not checked before the restore copies them.
+                ' Only group 000's backup is checked for existence and dated here. The other group
+                ' files are checked for existence before the restore copies them.
                 qFil = o1App.NotifyDatabase & "kob5x000.bak"
                 AppUtilities.DummyFlag = AppUtilities.b_Dir1(qFil, blExi, 0, "")
                 If blExi = False Then
@@ -184,15 +186,36 @@ Rtr:
                 If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then Exit Sub
 
                 For nGrp = 0 To o1Max.MaxGroups
+                    qGrp = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)
+                    qFil = o1App.NotifyDatabase & "kob5x" & qGrp & ".bak"
+                    AppUtilities.DummyFlag = AppUtilities.b_Dir1(qFil, blExi, 0, "")
+                    If blExi = False Then
+                        AppUtilities.q0Msg = "自動バックアップしたＤＢファイルが存在しません。"
+                        AppUtilities.q0Ttl = "■ 自動リストア ■"
+                        AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+                        Exit Sub
+                    End If
+                Next nGrp
+
+                blCpy = True
+
+                For nGrp = 0 To o1Max.MaxGroups
 
                     qGrp = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)
                     qFil = o1App.NotifyDatabase & "kob5x" & qGrp & ".bak"
 
                     ' These are the same file names as in the backup loop, copied the other way
                     ' over the live group files.
-                    AppUtilities.DummyFlag = AppUtilities.TryCopyFile(True, qFil, AppData.q1FilA(nGrp), 0, "")
+                    If AppUtilities.TryCopyFile(True, qFil, AppData.q1FilA(nGrp), 0, "") = False Then blCpy = False
 
                 Next nGrp
+
+                If blCpy = False Then
+                    AppUtilities.q0Msg = "自動リストア（復元）途中で、エラーがありました。"
+                    AppUtilities.q0Ttl = "■ 自動リストア ■"
+                    AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+                    Exit Sub
+                End If
 
                 AppUtilities.q0Msg = "自動リストア（復元）を完了いたしました。"
                 AppUtilities.q0Ttl = "■ 自動リストア ■"
