@@ -74,7 +74,7 @@ Partial Friend Module SheetHelpers
         ReDim HeaderState.AahImeEnabled(9)                      'ＡＡＨ見出しＩＭＥモード
         ReDim HeaderState.AahKetaCounts(9)                      'ＡＡＨ小数点桁数
         ReDim HeaderState.AahCommaEnabled(9)                    'ＡＡＨカンマ編集
-        ReDim HeaderState.ExportHeaderNames(5)                  '見出し文字列
+        ReDim HeaderState.ExportHeaderNames(9)                  '見出し文字列
         ReDim qArg(0)
         AppUtilities.a_ClpAryRow(DataLoader.Headers(nClaA).ClipboardAas1, nFld, qArg) 'ＡＡＳ１行目
         If nFld <> -1 Then
