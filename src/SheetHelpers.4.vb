@@ -24,6 +24,7 @@ Partial Module SheetHelpers
             ' Columns 50 to 61 receive header numbers 1 to 12. The digit count comes from
             ' j1KtaNum; 10 and any unlisted value fall to Case Else and get 10 digits.
             For nIdx = 1 To 12
+                cEdi = New GrapeCity.Win.ElTabelleSheet.Editors.NumberEditor
                 If HeaderState.NumberCommaEnabled(nIdx) = True Then
                     Select Case AppData.j1KtaNum
                         Case 1 : qFmt = "#"
