@@ -771,7 +771,10 @@ L_Exit:
                 If SearchState.FollowMode = 1 Then
                     '最終滞留比較ランクを取得
 
-                    If DataLoader.RunDataOperation("sc1", 0, nSc1Knd) = False Then GoTo L_Exit
+                    If DataLoader.RunDataOperation("sc1", 0, nSc1Knd) = False Then
+                        .Redraw = True
+                        GoTo L_Exit
+                    End If
 
                     ' In FollowMode 1 the status set from Screens(1) is replaced: nSc1Knd 1 gives
                     ' Screens(2), any other value Screens(3).
