@@ -41,6 +41,7 @@ Partial Friend Module SheetHelpers
         ' With a single group there is no group to pick and no confirmation, so the move runs at
         ' once.
         If o1Max.MaxGroups = 1 Then
+            nSelGrp = o1App.nGrpNow
             GoTo PostSection
         End If
 
