@@ -713,7 +713,9 @@ ExitSub__:
         Dim nRowNow As Integer = DialogLauncher.HelpWindow.Grid.ActivePosition.Row + 1
 
         '数値が逆転（現在位置が検索長さを超える）
+        If nRowLst < 1 Then : Return bFnd : End If
         If nRowNow > nRowLst Then : nColNow = nColLst : nRowNow = nRowLst : End If
+        If nColNow > nColLst Then : nColNow = nColLst : End If
 
         '<検索開始位置の確定>
         nCg = nColNow       '初期検索Ｃｏｌは現在位置

@@ -241,6 +241,16 @@ Public Class SearchTests
         Assert.Equal(New Drawing.Point(3, 1), P.OnUi(Function() New Drawing.Point(DialogLauncher.HelpWindow.Grid.ActivePosition.Column, DialogLauncher.HelpWindow.Grid.ActivePosition.Row)))
         P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 4, 2, "", 1))
         ToList()
+        ' a customer without history rows: no hit, the find ends
+        OpenHistory("鈴木花子")
+        oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
+        P.Post(Sub()
+                   SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "電話", 1)
+                   oFnd.BtnEnt1.PerformClick()
+               End Sub)
+        Assert.Contains("検索文字が見つかりません。", P.Answer())
+        WaitGone(oFnd)
+        ToList()
     End Sub
 
     <Fact>
