@@ -163,11 +163,12 @@ Partial Module SheetHelpers
                     ' Any image format that Bitmap can read is accepted and re-saved as PNG under
                     ' the record's file name, replacing an earlier picture. An unreadable file or
                     ' a failed save shows the error message instead.
-                    Dim o1Bmp As New System.Drawing.Bitmap(qImgFil)
-                    With o1Bmp
-                        .Save(q1Fil, System.Drawing.Imaging.ImageFormat.Png)
-                        .Dispose()
-                    End With
+                    Using o1Bmp As New System.Drawing.Bitmap(qImgFil)
+                        With o1Bmp
+                            .Save(q1Fil, System.Drawing.Imaging.ImageFormat.Png)
+                            .Dispose()
+                        End With
+                    End Using
                     With DialogLauncher.AboutWindow
                         SheetHelper.aXta_SetImgFil(.XtaAab1, 11, 1, q1Fil, 2)     'ＸＸマジック:画像データ入力列
                     End With
