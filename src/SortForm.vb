@@ -180,13 +180,15 @@ Public Class SortForm
             nSelFld = nCnt
         Else
             ' Turns a stored column number into its combo position through nColA. For example, if
-            ' column 2 is hidden, column 5 is the fourth entry.
+            ' column 2 is hidden, column 5 is the fourth entry. A hidden column falls back to nCnt.
+            Dim nFndPos As Integer = nCnt
             For j% = 1 To nCnt
                 If nSelFld = nColA(j%) Then
-                    nSelFld = j%
+                    nFndPos = j%
                     Exit For
                 End If
             Next
+            nSelFld = nFndPos
         End If
         aXta_SetCbo(DataSheet, 1, 1, nSelFld)
 
@@ -230,12 +232,15 @@ Public Class SortForm
             Select Case nSelFld
                 Case 1, 2
                 Case Else
+                    ' A column that is no longer listed falls back to 2, the "no key" entry.
+                    Dim nFndPos As Integer = 2
                     For j% = 3 To nCnt
                         If nSelFld = nColA(j%) Then
-                            nSelFld = j%
+                            nFndPos = j%
                             Exit For
                         End If
                     Next
+                    nSelFld = nFndPos
             End Select
             Select Case i%
                 Case 1
