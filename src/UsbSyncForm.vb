@@ -716,10 +716,15 @@ Public Class UsbSyncForm
 
         'DBをコピーする
         sDkf = SheetHelpers.o1App.DkoPath & "kob5x000.mdb"
-        ' The backup and copy results are not checked, and the completion message appears
-        ' regardless.
+        ' The backup result is not checked. The completion message appears only when the copy
+        ' succeeds.
         AppUtilities.DummyFlag = AppUtilities.TryCopyFile(True, sDkf, sDkf & ".bkd", 0, "")       'バックアップを取る
-        AppUtilities.DummyFlag = AppUtilities.TryCopyFile(True, AppData.q1FilA(0), sDkf, 0, "")   'コピーする
+        If Not AppUtilities.TryCopyFile(True, AppData.q1FilA(0), sDkf, 0, "") Then   'コピーする
+            AppUtilities.q0Msg = "コピーできませんでした。"
+            AppUtilities.q0Ttl = "■ マスタ／設定関連をＵＳＢへコピー ■"
+            AppUtilities.DummyCount = AppUtilities.n_MsgBox(3, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+            Exit Sub
+        End If
 
         AppUtilities.q0Msg = "コピーいたしました。"
         AppUtilities.q0Ttl = "■ マスタ／設定関連をＵＳＢへコピー ■"
@@ -928,6 +933,7 @@ Public Class UsbSyncForm
         Dim sCpy As String = ""                                             'コピー元　日付
         Dim sOK1 As String = ""                                             'エラー時に利用
         Dim sOld As String = ""                                             '元のステータス
+        Dim nUpd As Integer = 0                                             '更新数
         Dim sInx As String = ""                                             'グループインデックス
         Dim sFrm As String = ""                                             'コピー元
         Dim sTo As String = ""                                              'コピー先
@@ -1012,7 +1018,7 @@ Public Class UsbSyncForm
                             bFil = SheetHelper.qXta_Get(GroupSheet, 4, nRow, 1, False) = "●"
 
                             '画像等も更新する
-                            If nGrp > 0 Then Call aDko_UpdImg(nGrp, True)
+                            If nGrp > 0 AndAlso bFil Then Call aDko_UpdImg(nGrp, True)
                         Case Is = 3    'ＵＳＢから
                             sFrm = SheetHelpers.o1App.DkoPath & "kob5x" & sInx & ".mdb"      'コピー元
                             sTo = AppData.q1FilA(nGrp)      'コピー先
@@ -1023,7 +1029,7 @@ Public Class UsbSyncForm
                             bFil = SheetHelper.qXta_Get(GroupSheet, 8, nRow, 1, False) = "●"
 
                             '画像等も更新する
-                            If nGrp > 0 Then Call aDko_UpdImg(nGrp, False)
+                            If nGrp > 0 AndAlso bFil Then Call aDko_UpdImg(nGrp, False)
                         Case Else
                             'チェックのある行は新しい方で上書きする
                             If SheetHelper.qXta_Get(GroupSheet, 4, nRow, 1, False) = "●" Then       '「顧客番」が新しい
@@ -1065,6 +1071,7 @@ Public Class UsbSyncForm
                                 Exit Sub
                             End If
                         Loop
+                        nUpd += 1
 
                         'コントロール更新
                         With GroupSheet
@@ -1087,6 +1094,12 @@ Public Class UsbSyncForm
         End With
         'カーソルを変更する
         Me.Cursor = Cursors.Default
+        If nUpd = 0 Then
+            AppUtilities.q0Msg = "いずれも最新でないため、更新は行っておりません。"
+            AppUtilities.q0Ttl = "■ 更新対象なし ■"
+            AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
+            Exit Sub
+        End If
         AppUtilities.q0Msg = "更新いたしました。"
         AppUtilities.q0Ttl = "■ 更新成功 ■"
         AppUtilities.DummyCount = AppUtilities.n_MsgBox(1, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True)
