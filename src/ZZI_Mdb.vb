@@ -94,6 +94,7 @@ Friend Module MdbHelper
             Dim x As New ADOX.Catalog
             With x
                 .Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & qFilDbx & ";Jet OLEDB:Database Password=" & qPwd & ";Jet OLEDB:Engine Type=5")
+                .ActiveConnection.Close()
             End With
 
             x = Nothing
@@ -724,6 +725,8 @@ Friend Module MdbHelper
                 nRetErr = .Number
                 qRetErr = .Description
             End With
+            If oCom IsNot Nothing Then oCom.Dispose()
+            If oCon IsNot Nothing Then oCon.Close() : oCon.Dispose()
             Exit Function
         End Try
 
