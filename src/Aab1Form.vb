@@ -1,5 +1,5 @@
 ''' <summary>
-''' 基本入力（顧客ファイル1件）の画面。MainForm にドッキングされる MDI 子フォーム（DialogLauncher.AboutWindow）。
+''' 基本入力（顧客ファイル1件）の画面。MainForm にドッキングされる MDI 子フォーム（DialogLauncher.EntryWindow）。
 ''' XtaAab1 は行 = 項目で、2列の1～36行が文字項目1～36、8列の1～12行が日付、13～24行が数値、25～36行が
 ''' チェック、9列の1～12行が年号、11列の1行が画像、12行が更新日、13・14行が年齢・年数。1・7列の見出しと
 ''' 3・10列のマークは FormatHeaders("aab") が書く。読込み・保存は DataLoader（"aax"）が行い、TxtObo1～3、

@@ -245,7 +245,7 @@ Public Class AdvanceNoticeForm
         Dim q_UsrCon As New System.Text.StringBuilder
 
         ' Slots 0, 1 and 87 stay unused. Slot n2Ctr maps to sheet column n2Ctr - 1, so sheet
-        ' columns 1 to 85 are copied from SplashWindow.XtaAas1.
+        ' columns 1 to 85 are copied from ListWindow.XtaAas1.
         ReDim b_HedHid(87)
         ReDim n_HedWid(87)
         ReDim q_HedTtl(87)
@@ -272,7 +272,7 @@ Public Class AdvanceNoticeForm
 
         End If
 
-        With SplashWindow.GridSheet
+        With ListWindow.GridSheet
 
             ' ヘッダーエリア
 

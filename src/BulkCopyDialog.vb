@@ -86,7 +86,7 @@ Public Class BulkCopyDialog
         Dim lMax As Long = 0                '数字バーコードの最大値
         Dim qBcd As String = ""             'バーコード
 
-        nMaxRow = DialogLauncher.SplashWindow.GridSheet.MaxRows
+        nMaxRow = DialogLauncher.ListWindow.GridSheet.MaxRows
 
         'バーコード入力済み数、数字バーコードの最大値
         For nRow = 1 To nMaxRow
@@ -160,7 +160,7 @@ Public Class BulkCopyDialog
         bBcd_Ent = False
 
         nColBcd = SheetHelpers.HeaderState.BarcodeColumn + 2
-        nMaxRow = DialogLauncher.SplashWindow.GridSheet.MaxRows
+        nMaxRow = DialogLauncher.ListWindow.GridSheet.MaxRows
 
         If nMaxRow < 1 Then
             AppUtilities.q0Msg = "バーコードを設定する顧客データがありません。"
@@ -239,7 +239,7 @@ Public Class BulkCopyDialog
         bBcd_Ent = DataLoader.SaveData("chg", "", "")
 
         '一覧を再表示
-        DialogLauncher.SplashWindow.GridSheet.Refresh()
+        DialogLauncher.ListWindow.GridSheet.Refresh()
 
         Cursor = Cursors.Default
         BottomLabel.Text = "一覧の顧客のバーコードを、一括で設定します。"

@@ -219,7 +219,7 @@ Public Class ConditionListForm
         ' Indexes start at 1, so entry 0 of each dimension stays unused.
         Dim qCttA(87, (SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt + 1) + 1) As String
 
-        Dim n0XtaSvr As Integer = DialogLauncher.SplashWindow.GridSheet.MaxRows
+        Dim n0XtaSvr As Integer = DialogLauncher.ListWindow.GridSheet.MaxRows
 
         'キー SvrNo の Row を抽出する
 
@@ -245,7 +245,7 @@ Public Class ConditionListForm
 
         'Xtaの列幅・列非表示などを設定します
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             ' Only columns 3 to 74 take their width, visibility and caption from the source sheet.
             ' Columns 75 to 86 stay hidden as set in aScc_Prp.
             For nX = 3 To 74
@@ -299,7 +299,7 @@ Public Class ConditionListForm
         ReDim AppUtilities.LinkIntArray((SheetHelpers.ChangeRange.nRowEnd - SheetHelpers.ChangeRange.nRowStt + 1) + 1)
 
         With DataSheet
-            For nY = 1 To DialogLauncher.SplashWindow.GridSheet.MaxRows
+            For nY = 1 To DialogLauncher.ListWindow.GridSheet.MaxRows
 
                 '抽出条件. キー SvrNo の Row を抽出する
 

@@ -245,7 +245,7 @@ Z16LstSve2_Err:
 
 
         qRetIdz = SheetHelpers.GetCurrentId()
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
 
             ' These values already have their apostrophes doubled, so the qStr lines below insert
             ' them without escaping again.
@@ -310,7 +310,7 @@ Z16LstSve2_Err:
 
         End With
 
-        With DialogLauncher.HelpWindow
+        With DialogLauncher.HistoryWindow
 
             nRetAahChkS = SheetHelpers.CountCheckedRows()
             ' The row count also limits how many history grid rows are copied below.

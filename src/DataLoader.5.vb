@@ -59,7 +59,7 @@ Partial Module DataLoader
                 nRowMax = AppUtilities.n_Cchg(.ExecuteScalar().ToString())
 
                 '進捗バー
-                With DialogLauncher.SplashWindow.ProgressBar
+                With DialogLauncher.ListWindow.ProgressBar
                     .Maximum = nRowMax
                     .Step = 1
                     .Value = 0
@@ -85,7 +85,7 @@ Partial Module DataLoader
                         ' The bar moves in steps of nRowPgb. With 25 rows it shows 10 and 20
                         ' during the loop and reaches 25 only when set to Maximum after the loop.
                         If nRowNow Mod nRowPgb = 0 Then
-                            With DialogLauncher.SplashWindow.ProgressBar
+                            With DialogLauncher.ListWindow.ProgressBar
                                 If .Value < nRowMax Then
                                     .Value += nRowPgb
                                 End If
@@ -292,7 +292,7 @@ Partial Module DataLoader
                 .Dispose()
             End With
 
-            With DialogLauncher.SplashWindow.GridSheet
+            With DialogLauncher.ListWindow.GridSheet
                 .Redraw = False
                 .MaxRows = 0
                 ' MaxRows is set to 0 first so the existing rows are dropped before the new count
@@ -305,7 +305,7 @@ Partial Module DataLoader
                 ' not necessarily this sheet.
                 System.Windows.Forms.SendKeys.Send("^{Down}")
 
-                With DialogLauncher.SplashWindow.ProgressBar
+                With DialogLauncher.ListWindow.ProgressBar
                     .Value = .Maximum
                     ' The half-second pause keeps the full bar on screen before LodAas_Exit resets
                     ' it to 0.
@@ -334,7 +334,7 @@ Partial Module DataLoader
 
 LodAas_Exit:
         ' This runs on success and failure alike, so the bar is always left at 0.
-        With DialogLauncher.SplashWindow.ProgressBar
+        With DialogLauncher.ListWindow.ProgressBar
             .Value = 0
             .Refresh()
         End With
@@ -462,7 +462,7 @@ LodAas_Exit:
             End With
 
             '書き込み
-            With DialogLauncher.AboutWindow
+            With DialogLauncher.EntryWindow
                 'comp.書き込み
                 '文字
                 SheetHelper.aXta_SetClpFlx(.XtaAab1, 2, 1, 2, 36, qRslAab(1), 1, False)
@@ -523,7 +523,7 @@ LodAas_Exit:
             End With
 
             '最大行の設定
-            With DialogLauncher.HelpWindow
+            With DialogLauncher.HistoryWindow
                 .Grid.Redraw = False
                 SheetHelper.aXta_Row0Max(.Grid, SheetHelpers.o1Max.nAahRowS)
                 SheetHelper.aXta_GridLin(.Grid)

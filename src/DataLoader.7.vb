@@ -581,7 +581,7 @@ Partial Module DataLoader
         qNot = GetFieldName(HeaderState.nHedNot)
         ' Headers above 36 are read from the second block with the index shifted down by 36, so
         ' header 40 reads index 4.
-        With AboutWindow
+        With EntryWindow
             Select Case HeaderState.nHedNot
                 Case 1 To 36
                     qRetDat = SheetHelper.qXta_Get(.XtaAab1, 2, HeaderState.nHedNot, 1, False)

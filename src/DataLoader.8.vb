@@ -66,7 +66,7 @@ Partial Module DataLoader
                 End If
 
                 'グリッド描画
-                With SplashWindow.GridSheet
+                With ListWindow.GridSheet
                     '書込み行
                     nWrtRow = .ActivePosition.Row + 1
                     'グリッドに格納する列配列値を作成する
@@ -81,7 +81,7 @@ Partial Module DataLoader
                     q1AasA(85, nWrtRow) = nSgn.ToString
                     q1AasA(86, nWrtRow) = qIdz
 
-                    Dim oFrmAab As Aab1Form = AboutWindow
+                    Dim oFrmAab As Aab1Form = EntryWindow
                     SheetHelper.aXta_SetTxt(oFrmAab.XtaAab1, 11, 12, qCmtXtd, 1)
                     q1UpdTme = qZipXtd
 

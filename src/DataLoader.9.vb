@@ -88,7 +88,7 @@ EndProc:
                 .Transaction = Trn
                 .CommandType = CommandType.Text
                 ''------------------------------
-                For nRowC = 1 To SplashWindow.GridSheet.MaxRows
+                For nRowC = 1 To ListWindow.GridSheet.MaxRows
                     Pwg1q = False
                     ' Each sheet row is looked up in the changed rows, so the work grows with rows
                     ' times changes.

@@ -334,7 +334,7 @@ Partial Module DataLoader
 
             bRetNav = bMdb_Close(o1Cnct, nRetErr, qRetErr)
             If bRetNav = False Then Exit Function
-            With SplashWindow.GridSheet
+            With ListWindow.GridSheet
                 nRowC = .MaxRows
                 ' ReDim Preserve can only grow the last dimension, so the 87 fields stay and rows
                 ' are added. For example, MaxRows 10 with 2 records fills rows 11 and 12.

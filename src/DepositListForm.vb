@@ -519,7 +519,7 @@ Public Class DepositListForm
         '■----- スプレッドシートのプロパティをセット
         SheetHelper.aXta_IniStr(AppData.o1XtaClrA(1), AppData.o1XtaClrA(2), AppData.o1XtaClrA(3))    ' 共通部品変数をセット
         SheetHelper.CurrentSettings.nOprMod = 11 : SheetHelper.CurrentSettings.CellEditEnabled = False                   ' 単一セル選択に設定
-        SheetHelper.CurrentSettings.bResizeCol = True : SheetHelper.CurrentSettings.nScrBar = 5 : SheetHelper.CurrentSettings.BorderStyleIndex = 2 : SheetHelper.CurrentSettings.nRowS = DialogLauncher.SplashWindow.GridSheet.MaxRows  ' 印刷時枠スタイル＝点線（2）用にセット
+        SheetHelper.CurrentSettings.bResizeCol = True : SheetHelper.CurrentSettings.nScrBar = 5 : SheetHelper.CurrentSettings.BorderStyleIndex = 2 : SheetHelper.CurrentSettings.nRowS = DialogLauncher.ListWindow.GridSheet.MaxRows  ' 印刷時枠スタイル＝点線（2）用にセット
         SheetHelper.InitializeSheet(GridSheet)                           ' シート初期化
         For n2Col = 1 To z2ColBik
             Select Case n2Col

@@ -134,7 +134,7 @@ Public Class DepositSheetForm
         Dim vItmAry(11) As String               '項目データ配列
         Dim vRowAry(0) As String                '対象行データ配列
 
-        With DialogLauncher.SplashWindow.GridSheet    '請求書入力のシート
+        With DialogLauncher.ListWindow.GridSheet    '請求書入力のシート
 
             '明細行の位置を取得
             nRow = .ActivePosition.Row + 1      '明細行セット(1オリジン)

@@ -8,9 +8,9 @@ Module DialogLauncher
     ''' aZzb_Aaa1.
     ''' </summary>
     Public MainWindow As New MainForm
-    Public SplashWindow As New DepositSelectionForm
-    Public AboutWindow As New Aab1Form
-    Public HelpWindow As New SheetForm
+    Public ListWindow As New DepositSelectionForm
+    Public EntryWindow As New Aab1Form
+    Public HistoryWindow As New SheetForm
     ' *********************************************************************************
     '　処理概要：メニュー起動処理(1)
     '　関 数 名：Public Sub RunCommand(String, Optional String)
@@ -155,9 +155,9 @@ Module DialogLauncher
         MainWindow.ShowDialog()
 
         ' ウインドウ破棄
-        HelpWindow.Dispose()
-        AboutWindow.Dispose()
-        SplashWindow.Dispose()
+        HistoryWindow.Dispose()
+        EntryWindow.Dispose()
+        ListWindow.Dispose()
         MainWindow.Dispose()
     End Sub
 

@@ -239,7 +239,7 @@ Partial Public Class ExtendedInputForm
 
         ' Events stay off while the fields fill the sheet and are turned back on after the last
         ' column.
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             SheetHelper.aXta_SetClpFlx(DataSheet, 1, 1, 1, SheetHelpers.o1Max.MaxExports, .TxtXpd1.Text, 1, False) 'Xtaにデータ設定
             SheetHelper.aXta_SetClpFlx(DataSheet, 2, 1, 2, SheetHelpers.o1Max.MaxExports, .TxtXpd2.Text, 1, False) 'Xtaにデータ設定
             SheetHelper.aXta_SetClpFlx(DataSheet, 3, 1, 3, SheetHelpers.o1Max.MaxExports, .TxtXpd3.Text, 1, False) 'Xtaにデータ設定
@@ -263,7 +263,7 @@ Partial Public Class ExtendedInputForm
         ' TxtXpd0 gets the counted rows, but the columns are always read over rows 1 to nXpdS.
         n1RCn = nXpd_RowS()                 '現在の行数取得
 
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             '個数
             .TxtXpd0.Text = n1RCn.ToString
             '文字１

@@ -650,9 +650,9 @@ ExpEnd:
         Dim n1Row As Integer = 0                                        'AAS 行位置
         Dim n1RowMax As Integer = 0                                     'AAS 行最大数
 
-        With DialogLauncher.SplashWindow.GridSheet                        'AAS
+        With DialogLauncher.ListWindow.GridSheet                        'AAS
             ' This copies the visibility, width and caption of sheet columns 2-85 from the XtaAas1
-            ' sheet of DialogLauncher.SplashWindow. Columns 0 and 1 keep this sheet's own
+            ' sheet of DialogLauncher.ListWindow. Columns 0 and 1 keep this sheet's own
             ' settings.
             For n1ClwNum = 3 To 86 '列（項目）毎
                 b1Hid(n1ClwNum) = .Columns(n1ClwNum - 1).Hidden

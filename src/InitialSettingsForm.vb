@@ -955,7 +955,7 @@ Partial Public Class InitialSettingsForm
         SheetHelpers.aZzc_ClpDiv()                                        ' クラス取得を分解
         ' Read after aZzc_ClpDiv, so the label shows the group name as it stands after that call.
         DialogLauncher.MainWindow.GroupLabel.Text = SheetHelpers.Groups(SheetHelpers.o1App.nGrpNow).GroupName   ' グループ名表示
-        With DialogLauncher.SplashWindow
+        With DialogLauncher.ListWindow
             SheetHelpers.aZzc_AasFixCol(.GridSheet)                       ' ＥｘＰｒｏ表示
         End With
         ' If any of these saves returns False, the function returns False with b2Chg still set,

@@ -340,7 +340,7 @@ Public Class ListEditForm
         Dim nRow As Integer = 0         '行
         Dim nRowCnt As Integer = 0 '行
         '
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
 
             '列情報を退避
             For nCol = 3 To 74

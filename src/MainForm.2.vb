@@ -31,7 +31,7 @@ Partial Public Class MainForm
 
         ' The mode is set to "aas" before aAaa_SetCon and RunCommand("xxx1") run.
         ChangeMode("aas")
-        SplashWindow.GridSheet.Visible = False
+        ListWindow.GridSheet.Visible = False
         aAaa_SetCon()
         ' The sheets are made visible only after aAaa_SetCon and before RunCommand("xxx1"). This
         ' undoes the hiding done in Load.
@@ -54,10 +54,10 @@ Partial Public Class MainForm
             .Height = o1App.MdiHeight
         End With
         bXlsLod = LoadDataFile()
-        ' SplashWindow.GridSheet stays hidden from the start of Shown until the file has loaded.
+        ' ListWindow.GridSheet stays hidden from the start of Shown until the file has loaded.
         ' It is shown and focused only on success.
         If (bXlsLod = True) Then
-            With SplashWindow.GridSheet
+            With ListWindow.GridSheet
                 .Visible = True
                 .Focus()
             End With
@@ -202,8 +202,8 @@ Partial Public Class MainForm
     End Sub
     '*** MainForm.MnuFAse -----------------------------------------------------------------------------------------------------
     Private Sub MnuFAse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsFileMenuItem.Click
-        ' Code 12 passes the row count of SplashWindow.GridSheet. Code 11 passes 0.
-        TransferData(12, SplashWindow.GridSheet.MaxRows)
+        ' Code 12 passes the row count of ListWindow.GridSheet. Code 11 passes 0.
+        TransferData(12, ListWindow.GridSheet.MaxRows)
         FocusActiveControl()
     End Sub
     '*** MainForm.MnuFAsi -----------------------------------------------------------------------------------------------------
@@ -237,10 +237,10 @@ Partial Public Class MainForm
     End Sub
     '*** MainForm.MnuFGrp -----------------------------------------------------------------------------------------------------
     Private Sub MnuFGrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupMenuItem.Click
-        ' Focus goes straight to SplashWindow.GridSheet here instead of through
+        ' Focus goes straight to ListWindow.GridSheet here instead of through
         ' FocusActiveControl.
         aZzc_SelGrp()
-        SplashWindow.GridSheet.Focus()
+        ListWindow.GridSheet.Focus()
 
     End Sub
     '*** MainForm.MnuFFmv -----------------------------------------------------------------------------------------------------

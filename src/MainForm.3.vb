@@ -171,31 +171,31 @@ Partial Public Class MainForm
                 ' run before the first mode change. Each mode hides the other two fill-docked
                 ' children before showing its own, leaving one visible.
                 Me.Text = q1TtlBar & "－「一覧選択」"
-                If (AboutWindow.Visible) Then
-                    AboutWindow.Visible = False
+                If (EntryWindow.Visible) Then
+                    EntryWindow.Visible = False
                 End If
-                If (HelpWindow.Visible) Then
-                    HelpWindow.Visible = False
+                If (HistoryWindow.Visible) Then
+                    HistoryWindow.Visible = False
                 End If
-                SplashWindow.Visible = True
+                ListWindow.Visible = True
             Case "aab"
                 Me.Text = q1TtlBar & "－「基本入力」"
-                If (SplashWindow.Visible) Then
-                    SplashWindow.Visible = False
+                If (ListWindow.Visible) Then
+                    ListWindow.Visible = False
                 End If
-                If (HelpWindow.Visible) Then
-                    HelpWindow.Visible = False
+                If (HistoryWindow.Visible) Then
+                    HistoryWindow.Visible = False
                 End If
-                AboutWindow.Visible = True
+                EntryWindow.Visible = True
             Case "aah"
                 Me.Text = q1TtlBar & "－「履歴入力」"
-                If (SplashWindow.Visible) Then
-                    SplashWindow.Visible = False
+                If (ListWindow.Visible) Then
+                    ListWindow.Visible = False
                 End If
-                If (AboutWindow.Visible) Then
-                    AboutWindow.Visible = False
+                If (EntryWindow.Visible) Then
+                    EntryWindow.Visible = False
                 End If
-                HelpWindow.Visible = True
+                HistoryWindow.Visible = True
                 Call aZzc_AahRow(5)
         End Select
         '
@@ -219,9 +219,9 @@ Partial Public Class MainForm
         '
         ' 表示した子ウインドウの表にフォーカスを移す
         Select Case qKnd
-            Case "aas" : SplashWindow.GridSheet.Focus()
-            Case "aab" : AboutWindow.XtaAab1.Focus()
-            Case "aah" : HelpWindow.Grid.Focus()
+            Case "aas" : ListWindow.GridSheet.Focus()
+            Case "aab" : EntryWindow.XtaAab1.Focus()
+            Case "aah" : HistoryWindow.Grid.Focus()
         End Select
         '
     End Sub
@@ -238,21 +238,21 @@ Partial Public Class MainForm
     Private Sub InitChildForms()
         ' Each child is parented to this form and starts hidden. ChangeMode decides which one is
         ' shown.
-        With SplashWindow
+        With ListWindow
             .MdiParent = Me
             .Visible = False
             .BackColor = Color.MintCream
             .Dock = DockStyle.Fill
         End With
         '
-        With AboutWindow
+        With EntryWindow
             .MdiParent = Me
             .Visible = False
             .BackColor = Color.MintCream
             .Dock = DockStyle.Fill
         End With
         '
-        With HelpWindow
+        With HistoryWindow
             .MdiParent = Me
             .Visible = False
             .BackColor = Color.MintCream
@@ -449,7 +449,7 @@ Partial Public Class MainForm
         '==========================================================================
         Select Case q1AaaKnd
             Case "aab"
-                With AboutWindow
+                With EntryWindow
 
                     Select Case .ActiveControl.Name
                         Case "XtaAab1"
@@ -487,7 +487,7 @@ Partial Public Class MainForm
                 '
             Case "aah"
                 '
-                With HelpWindow
+                With HistoryWindow
                     Select Case .ActiveControl.Name
                         Case "XtaAah1"
                             '----------------------------------------------------------
@@ -710,7 +710,7 @@ Partial Public Class MainForm
             End Try
         End If
 
-        With AboutWindow
+        With EntryWindow
             ' The new record starts with a tab and holds nine fields from column 2, rows 3 to 9,
             ' 12 and 15, ending in CRLF. It goes before the old text so it becomes the first line
             ' of the customer file.
@@ -782,7 +782,7 @@ sSkipLabel_MergeIntoMibFile:
     Private Sub UpdateCustomButton(ByVal qKnd As String)
         '
         Select Case qKnd
-            ' The button is shown and labelled only in basic entry, where AboutWindow holds the
+            ' The button is shown and labelled only in basic entry, where EntryWindow holds the
             ' record that MergeIntoMibFile reads.
             Case "aab"
                 With BtnCst1

@@ -90,7 +90,7 @@ Public Class MapForm
 
         Dim xieAdd As String = "", xieUrl As String = ""
 
-        Dim xyhAab1 As Aab1Form = DialogLauncher.AboutWindow
+        Dim xyhAab1 As Aab1Form = DialogLauncher.EntryWindow
 
         ' An index of zero or less means that address field is not in use; each used field is
         ' followed by a space.

@@ -97,7 +97,7 @@ Public Class MemoInputForm
         'コントロールに値を設定
         EventsEnabled = False
 
-        With AboutWindow
+        With EntryWindow
             TxtObo1.Text = .TxtObo1.Text
             TxtObo2.Text = .TxtObo2.Text
         End With
@@ -107,7 +107,7 @@ Public Class MemoInputForm
 
     Private Sub aObo_SetDat()
         '値をオブジェクトに設定
-        With AboutWindow
+        With EntryWindow
             .TxtObo1.Text = TxtObo1.Text
             .TxtObo2.Text = TxtObo2.Text
         End With

@@ -243,7 +243,7 @@ Public Class MultiCustomerFileForm
         CurrentSettings.nScrBar = 5                         '垂直スクロールバーのみ
         CurrentSettings.BorderStyleIndex = 2                         'グレー細実線
         ' The row count follows the main list, so q1AasA rows and sheet rows line up one to one.
-        CurrentSettings.nRowS = SplashWindow.GridSheet.MaxRows   '行の状態（アサの行数に合わせる）
+        CurrentSettings.nRowS = ListWindow.GridSheet.MaxRows   '行の状態（アサの行数に合わせる）
 
         '**********************************'
         '★フォーマットの初期処理
@@ -362,7 +362,7 @@ Public Class MultiCustomerFileForm
         Dim b0HidA(87) As Boolean
         Dim bwHidA(87) As Integer
         Dim u0TxtA(87) As String
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             ' Hidden state, width and caption are copied from the main list, so this sheet shows
             ' the same columns as that list.
             For nCol = 1 To 86

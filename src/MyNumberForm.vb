@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Buttons
 
 ''' <summary>
 ''' Dialog that edits several numbers for one record. The grid is filled from
-''' DialogLauncher.AboutWindow.TxtMyn1 when the form is shown and written back to it when the form
+''' DialogLauncher.EntryWindow.TxtMyn1 when the form is shown and written back to it when the form
 ''' closes. Row 1 holds the base number and is shut out of all row buttons.
 ''' </summary>
 Public Class MyNumberForm
@@ -375,7 +375,7 @@ Public Class MyNumberForm
         EventsEnabled = False
         ' Columns 1 to MaxColumns and rows 1 to o1Max.nMynRowS. This must match the range in
         ' aMyn_SetDat, or the round trip loses or shifts rows.
-        Call aXta_SetClpFlx(Me.EditSheet, 1, 1, Me.EditSheet.MaxColumns, o1Max.nMynRowS, DialogLauncher.AboutWindow.TxtMyn1.Text, 1, False)
+        Call aXta_SetClpFlx(Me.EditSheet, 1, 1, Me.EditSheet.MaxColumns, o1Max.nMynRowS, DialogLauncher.EntryWindow.TxtMyn1.Text, 1, False)
         EventsEnabled = True
 
     End Sub '△ aMyn_SetCon
@@ -386,7 +386,7 @@ Public Class MyNumberForm
     Private Sub aMyn_SetDat()
 
         '見て埋め部にセット（マイナンバー）
-        DialogLauncher.AboutWindow.TxtMyn1.Text = GetClipboardText(Me.EditSheet, 1, 1, Me.EditSheet.MaxColumns, o1Max.nMynRowS, 1)
+        DialogLauncher.EntryWindow.TxtMyn1.Text = GetClipboardText(Me.EditSheet, 1, 1, Me.EditSheet.MaxColumns, o1Max.nMynRowS, 1)
 
     End Sub '△ aMyn_SetDat
 

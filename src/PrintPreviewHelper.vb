@@ -3228,7 +3228,7 @@ Module PrintPreviewHelper
         nSttL = n_Cchg(s_FromMmToPix(AppData.s1DpiX, s2SttLft).ToString)
 
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
 
             ' タイトル（行ヘッダー）の幅
             nTitW = .RowHeaders.GetColumn(0).Width
@@ -3403,7 +3403,7 @@ Module PrintPreviewHelper
         Dim qWrk As String = ""
         Dim qPst As String = ""
 
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             ' Fields with a header index of 0 stay empty. The three address parts are always
             ' joined with single spaces.
             If HeaderState.nHedZip > 0 Then qPst = qAasA(HeaderState.nHedZip)

@@ -794,7 +794,7 @@ Public Class PrintSettingsForm
     '
     ' 変数設定
     '
-    nMaxPrfS = DialogLauncher.SplashWindow.GridSheet.MaxRows
+    nMaxPrfS = DialogLauncher.ListWindow.GridSheet.MaxRows
     '
     ' Ｆｏｒｍ設定
     '
@@ -974,7 +974,7 @@ Public Class PrintSettingsForm
     '
     ' 変数クリア
     '
-    nPrfS = DialogLauncher.SplashWindow.GridSheet.MaxRows
+    nPrfS = DialogLauncher.ListWindow.GridSheet.MaxRows
     '
     ' データ設定
     '
@@ -1092,7 +1092,7 @@ Public Class PrintSettingsForm
     '
     ' 現在行（Big）と最大行数（Big）設定
     '
-    With DialogLauncher.SplashWindow.GridSheet
+    With DialogLauncher.ListWindow.GridSheet
       ' Despite its name, col holds the 1-based active row of the main list. It becomes both the
       ' start and the end of the preview range, so by default the preview covers the current row
       ' only.

@@ -172,9 +172,9 @@ Public Class RangeSelectionForm
         Dim N_RowNum As Integer = 0
         Dim S_Msg As String = ""
 
-        ' The allowed range is 1 to the row count of SplashWindow.XtaAas1, read each time the
+        ' The allowed range is 1 to the row count of ListWindow.XtaAas1, read each time the
         ' dialog is shown.
-        N_RowNum = SplashWindow.GridSheet.MaxRows
+        N_RowNum = ListWindow.GridSheet.MaxRows
         ' Digit count of the row count, e.g. 12345 rows gives 5. It is passed with N_RowNum to the
         ' numeric format below, so the entry width follows the list size.
         N_len = N_RowNum.ToString.Length

@@ -14,7 +14,7 @@ Partial Module SheetHelpers
         Dim qBir, qBir8d, qAge, qYearS, qStr As String
 
         'オブジェクト定義
-        oFrm = DialogLauncher.AboutWindow
+        oFrm = DialogLauncher.EntryWindow
 
         '変数初期化
         qBir = ""
@@ -46,7 +46,7 @@ Partial Module SheetHelpers
         SheetHelpers.aZzc_GetAgeYearS(qBir8d, qBir, qAge, qYearS)
 
         '《 画面表示 》
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
 
             qStr = "年齢： " & qAge & "歳"
             SheetHelper.aXta_SetTxt(.XtaAab1, .XtaAab1.MaxColumns, 13, qStr, 1)
@@ -484,7 +484,7 @@ Msg:
         DialogLauncher.RunCommand("bcf1", "")
         If Barcode.Entered = False Then Return
 
-        oFrm = DialogLauncher.SplashWindow
+        oFrm = DialogLauncher.ListWindow
         With oFrm
             oXta = .GridSheet
             nMaxRow = oXta.MaxRows
@@ -536,8 +536,8 @@ Msg:
         ChangeRange.Entered = False
         ' The default range runs from the active row to the last row, in the same + 1 numbering as
         ' the barcode search.
-        ChangeRange.nRowStt = CInt(DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row) + 1
-        ChangeRange.nRowEnd = CInt(DialogLauncher.SplashWindow.GridSheet.MaxRows)
+        ChangeRange.nRowStt = CInt(DialogLauncher.ListWindow.GridSheet.ActivePosition.Row) + 1
+        ChangeRange.nRowEnd = CInt(DialogLauncher.ListWindow.GridSheet.MaxRows)
         DialogLauncher.RunCommand("rge1", "")
         If ChangeRange.Entered = False Then Exit Sub
         ' A start or end below 1 cancels without opening the change dialog.
@@ -549,7 +549,7 @@ Msg:
         DialogLauncher.RunCommand("chg1", "")
         If ChangeRange.Entered = False Then Exit Sub
 
-        DialogLauncher.SplashWindow.GridSheet.Refresh()
+        DialogLauncher.ListWindow.GridSheet.Refresh()
     End Sub
 
 End Module

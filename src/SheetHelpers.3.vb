@@ -331,22 +331,22 @@ Partial Friend Module SheetHelpers
         Dim oTxt As TextBox
         Select Case qNme
             Case "XtaAab1"                                  'ＡＡＢ
-                oFrmAab1 = DialogLauncher.AboutWindow       'フォームオブジェクト
+                oFrmAab1 = DialogLauncher.EntryWindow       'フォームオブジェクト
                 oSheet = oFrmAab1.XtaAab1                   'シートオブジェクト
                 SheetHelper.HandleEditCommand(oSheet, qKnd) 'コンボボックス編集
                 oFrmAab1.XtaAab1 = oSheet                   'シートオブジェクト
             Case "XtaAah1"                                  'ＡＡＨ
-                oFrmAah1 = DialogLauncher.HelpWindow        'フォームオブジェクト
+                oFrmAah1 = DialogLauncher.HistoryWindow        'フォームオブジェクト
                 oSheet = oFrmAah1.Grid                      'シートオブジェクト
                 SheetHelper.HandleEditCommand(oSheet, qKnd) 'コンボボックス編集
                 oFrmAah1.Grid = oSheet                      'シートオブジェクト
             Case "TxtZ011"                                  'Ｚ０１１コメント
-                oFrmAab1 = DialogLauncher.AboutWindow       'フォームオブジェクト
+                oFrmAab1 = DialogLauncher.EntryWindow       'フォームオブジェクト
                 oTxt = oFrmAab1.TxtZ011                     'テキストボックス
                 aZzc_EdtCBTxt(oTxt, qKnd)                   'コンボボックス編集
                 oFrmAab1.TxtZ011 = oTxt                     'テキストボックス
             Case "TxtZ012"                                  'Ｚ０１２コメント
-                oFrmAab1 = DialogLauncher.AboutWindow       'フォームオブジェクト
+                oFrmAab1 = DialogLauncher.EntryWindow       'フォームオブジェクト
                 oTxt = oFrmAab1.TxtZ012                     'テキストボックス
                 aZzc_EdtCBTxt(oTxt, qKnd)                   'コンボボックス編集
                 oFrmAab1.TxtZ012 = oTxt                     'テキストボックス
@@ -498,7 +498,7 @@ Partial Friend Module SheetHelpers
         Dim qY As Long = 0
         qRetAge = "－"
         qRetYearS = "－"
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             '年齢の計算
             Select Case AppUtilities.q_Trim(3, qDteAge)
                 ' Blank input and the empty date mask leave the result as "－". An unparsable date
@@ -537,7 +537,7 @@ Partial Friend Module SheetHelpers
         ' The three sections are separate Select blocks, so "all" runs every one of them in order.
         Select Case qKnd
             Case "all", "aas"                       'ＡＡＳ
-                With DialogLauncher.SplashWindow.GridSheet
+                With DialogLauncher.ListWindow.GridSheet
                     ' Repainting is switched off while many cells change, and must be turned back
                     ' on at the end of each block.
                     .Redraw = False
@@ -562,16 +562,16 @@ Partial Friend Module SheetHelpers
                         nRow = nRow + 1
                     Loop
                     'ＡＡＳ小数点表示
-                    aZzc_HedFmtAasNum(DialogLauncher.SplashWindow.GridSheet, HeaderState.bNumZero, False)
+                    aZzc_HedFmtAasNum(DialogLauncher.ListWindow.GridSheet, HeaderState.bNumZero, False)
                     ' Column 80 is formatted with the comma and decimal settings of AAH field 8,
                     ' limited to plus or minus j1KtaNum.
-                    SheetHelper.aXta_FmtNum(DialogLauncher.SplashWindow.GridSheet, 80, -1, HeaderState.bNumZero, HeaderState.AahCommaEnabled(8), AppData.n1KtaNum, HeaderState.AahKetaCounts(8), AppData.j1KtaNum * -1, AppData.j1KtaNum, False, True, False, 1)
+                    SheetHelper.aXta_FmtNum(DialogLauncher.ListWindow.GridSheet, 80, -1, HeaderState.bNumZero, HeaderState.AahCommaEnabled(8), AppData.n1KtaNum, HeaderState.AahKetaCounts(8), AppData.j1KtaNum * -1, AppData.j1KtaNum, False, True, False, 1)
                     .Redraw = True
                 End With
         End Select
         Select Case qKnd
             Case "all", "aab"                       'ＡＡＢ
-                With DialogLauncher.AboutWindow.XtaAab1
+                With DialogLauncher.EntryWindow.XtaAab1
                     .Redraw = False
                     nRow = 1
                     ' Sheet column 0 takes the first 36 header names and column 1 takes their IME
@@ -595,7 +595,7 @@ Partial Friend Module SheetHelpers
                         .CellText = HeaderState.HeaderNames(nClm + nRow)
                         nRow = nRow + 1
                     Loop
-                    With DialogLauncher.AboutWindow
+                    With DialogLauncher.EntryWindow
                         ' Numeric fields 1 to 12 are rows 13 to 24 of column 8, each with its own
                         ' comma and decimal settings.
                         For nRow = 1 To 12
@@ -609,7 +609,7 @@ Partial Friend Module SheetHelpers
         End Select
         Select Case qKnd
             Case "all", "aah"                       'ＡＡＨ
-                With DialogLauncher.HelpWindow.Grid
+                With DialogLauncher.HistoryWindow.Grid
                     .Redraw = False
                     nRow = 1
                     Do While nRow <= 8
@@ -622,9 +622,9 @@ Partial Friend Module SheetHelpers
                         ' numeric. Columns 1 and 2 get only their visibility and caption.
                         Select Case nRow
                             Case 3, 4, 5, 6
-                                SheetHelper.aXta_FmtTxt(DialogLauncher.HelpWindow.Grid, nRow, -1, HeaderState.AahImeEnabled(nRow), 60, False)
+                                SheetHelper.aXta_FmtTxt(DialogLauncher.HistoryWindow.Grid, nRow, -1, HeaderState.AahImeEnabled(nRow), 60, False)
                             Case 7, 8
-                                SheetHelper.aXta_FmtNum(DialogLauncher.HelpWindow.Grid, nRow, -1, HeaderState.bNumZero, HeaderState.AahCommaEnabled(nRow), AppData.n1KtaNum, HeaderState.AahKetaCounts(nRow), AppData.j1KtaNum * -1, AppData.j1KtaNum, False, True, False, 1)
+                                SheetHelper.aXta_FmtNum(DialogLauncher.HistoryWindow.Grid, nRow, -1, HeaderState.bNumZero, HeaderState.AahCommaEnabled(nRow), AppData.n1KtaNum, HeaderState.AahKetaCounts(nRow), AppData.j1KtaNum * -1, AppData.j1KtaNum, False, True, False, 1)
                         End Select
                         nRow = nRow + 1
                     Loop

@@ -134,7 +134,7 @@ Partial Module SheetHelpers
         If (HeaderState.nHedAge > 0) Then qAry(36 + HeaderState.nHedAge) = qAry(36 + HeaderState.nHedAge) & "[歳]"
         If (HeaderState.nHedYearS > 0) Then qAry(36 + HeaderState.nHedYearS) = qAry(36 + HeaderState.nHedYearS) & "[年]"
 
-        oXta = DialogLauncher.AboutWindow.XtaAab1
+        oXta = DialogLauncher.EntryWindow.XtaAab1
         For nCol = 1 To 72
             Select Case nCol
                 Case 1 To 36
@@ -385,7 +385,7 @@ Partial Module SheetHelpers
             End If
         End If
 
-        oAas1 = DialogLauncher.SplashWindow
+        oAas1 = DialogLauncher.ListWindow
         With oAas1.GridSheet
             nCnt = .MaxRows
             ' ActivePosition.Row starts at 0; adding 1 gives the row number used by q1AasA, which
@@ -466,7 +466,7 @@ Proc_E:
             Exit Sub
         End If
 
-        nMax = DialogLauncher.SplashWindow.GridSheet.MaxRows
+        nMax = DialogLauncher.ListWindow.GridSheet.MaxRows
 
         ' The array is rebuilt on every call. Entries are filled from index 1, and only the first
         ' LinkCount are valid; the rest stay empty.

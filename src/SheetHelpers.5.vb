@@ -13,7 +13,7 @@ Partial Module SheetHelpers
 
     ''' <summary>
     ''' nKnd 2 finds the zip code from the address; every other value finds the address from the zip
-    ''' code. Row 2 of the AboutWindow sheet is read and written.
+    ''' code. Row 2 of the EntryWindow sheet is read and written.
     ''' </summary>
     Public Sub aZzc_ZipAdr(ByVal nKnd As Integer)
         '
@@ -68,7 +68,7 @@ Partial Module SheetHelpers
         End If
 
         '検索キー取得
-        qSrcCch = SheetHelper.qXta_Get(DialogLauncher.AboutWindow.XtaAab1, 2, nSrcCol, 1, False)
+        qSrcCch = SheetHelper.qXta_Get(DialogLauncher.EntryWindow.XtaAab1, 2, nSrcCol, 1, False)
         qSrcCch = Trim(qSrcCch)
 
 
@@ -77,7 +77,7 @@ Partial Module SheetHelpers
             q0Msg = qSrcHed & "がありません。"
             q0Ttl = "■ 郵便番号住所変換機能 ■"
             DummyCount = n_MsgBox(3, q0Msg, q0Ttl, 10, True)
-            SheetHelper.MoveActive(DialogLauncher.AboutWindow.XtaAab1, 1, nSrcCol)
+            SheetHelper.MoveActive(DialogLauncher.EntryWindow.XtaAab1, 1, nSrcCol)
             Exit Sub
         End If
 
@@ -117,9 +117,9 @@ Partial Module SheetHelpers
                         ' In the address-to-zip direction the hit goes through q_StrLft(…, 8, 0)
                         ' before it is written; the other direction writes the whole hit line.
                         ' Hits start at index 1 of LinkStringArray.
-                        SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, nZipCol, q_StrLft(LinkStringArray(1), 8, 0), 1)
+                        SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, nZipCol, q_StrLft(LinkStringArray(1), 8, 0), 1)
                     Case Else
-                        SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, nZipCol, LinkStringArray(1), 1)
+                        SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, nZipCol, LinkStringArray(1), 1)
                 End Select
             Case Else
                 '複数行：選択-->置換-->抜け
@@ -141,9 +141,9 @@ Partial Module SheetHelpers
 
                 Select Case nKnd
                     Case 2
-                        SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, nZipCol, q_StrLft(SelectionState.SelectedText, 8, 0), 1)
+                        SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, nZipCol, q_StrLft(SelectionState.SelectedText, 8, 0), 1)
                     Case Else
-                        SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, nZipCol, SelectionState.SelectedText, 1)
+                        SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, nZipCol, SelectionState.SelectedText, 1)
                 End Select
 
         End Select
@@ -152,8 +152,8 @@ Partial Module SheetHelpers
 ' and leaves b1Chg as it was.
 L_Exit:
 
-        SheetHelper.MoveActive(DialogLauncher.AboutWindow.XtaAab1, 2, nZipCol) 'Rowはダミー
-        DialogLauncher.AboutWindow.XtaAab1.Focus()
+        SheetHelper.MoveActive(DialogLauncher.EntryWindow.XtaAab1, 2, nZipCol) 'Rowはダミー
+        DialogLauncher.EntryWindow.XtaAab1.Focus()
         b1Chg = True
 
     End Sub
@@ -180,7 +180,7 @@ L_Exit:
 
             '今のグループ
             Case o1App.nGrpNow
-                nAasRow = DialogLauncher.SplashWindow.GridSheet.MaxRows
+                nAasRow = DialogLauncher.ListWindow.GridSheet.MaxRows
 
                 '別のグループ
             Case Else
@@ -340,7 +340,7 @@ L_Exit:
         Dim qAasOri__(2) As String  '顧客ファイルコピー元キー情報格納用
         ' ActivePosition.Row is zero-based; adding 1 gives the row number shown in the messages
         ' and passed to RunFileOperation, so the first sheet row is row 1.
-        nAasOriRow__(1) = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1 '順番号整合
+        nAasOriRow__(1) = DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1 '順番号整合
 
         qAasOri__(1) = GetCurrentId()      'コピー元商品コード
 
@@ -496,14 +496,14 @@ L_Exit:
 
         '削除アクティブ顧客キー
         '下から削除と上からの削除方法が異なる為(アクティブの見た目は同じにする。
-        nAasDelGrp(1) = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1
+        nAasDelGrp(1) = DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1
 
-        qAasDelKey(1) = SheetHelper.GetRowId(DialogLauncher.SplashWindow.GridSheet, nAasDelGrp(1))
+        qAasDelKey(1) = SheetHelper.GetRowId(DialogLauncher.ListWindow.GridSheet, nAasDelGrp(1))
 
         ' The 1-based position is kept so the cursor returns to the same slot: with 10 rows,
         ' deleting row 4 leaves it on row 4, which held row 5; deleting row 10 clamps it to the
         ' new last row, 9.
-        nFocusRow = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1  '順番号保持
+        nFocusRow = DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1  '順番号保持
 
         If bCnfDel = True Then
             q0Msg = "現在の顧客ファイル（" & nAasDelGrp(1).ToString & "行目）を削除します。" & vbCrLf & vbCrLf & "顧客ファイルを削除してよろしいですか？"
@@ -519,7 +519,7 @@ L_Fnc:
 
         ' The sheet is hidden while rows are removed and shown again at L_Exit on every path,
         ' including a cancelled confirm where it was never hidden.
-        DialogLauncher.SplashWindow.GridSheet.Visible = False
+        DialogLauncher.ListWindow.GridSheet.Visible = False
 
         If DataLoader.RunFileOperation("del", o1App.nGrpNow, 0, 1, nAasDelGrp, qAasDelKey) = False Then
             GoTo L_Exit
@@ -530,17 +530,17 @@ L_Fnc:
 L_Exit:
 
         '全行削除後の行位置補正
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
 
             If nFocusRow > .MaxRows Then '最大行数より大きい場合は、最大行数とする。
                 nFocusRow = .MaxRows
             End If
-            SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nFocusRow)
+            SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nFocusRow)
 
         End With
 
 
-        DialogLauncher.SplashWindow.GridSheet.Visible = True
+        DialogLauncher.ListWindow.GridSheet.Visible = True
 
         'タブの挙動
         SendKeys.Send("{Tab}")
@@ -578,7 +578,7 @@ L_Exit:
         Dim qOriMsg As String = ""    '顧客コピー先グループ顧客クラス差 メッセージ情報格(顧客コピー元)
         Dim qCopyMsg As String = ""   '顧客コピー先グループ顧客クラス差 メッセージ情報格(顧客コピー先)
 
-        nAasOriRow__(1) = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1 '順番号整合
+        nAasOriRow__(1) = DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1 '順番号整合
 
         qAasKey__(1) = GetCurrentId()      'コピー元商品コード
 
@@ -719,7 +719,7 @@ L_Exit:
         Dim qExtRow As String = "" '最終ファイル行
 
         'ファイルの最大行数(bveta.650)以上は追加できない
-        If DialogLauncher.SplashWindow.GridSheet.MaxRows >= o1Max.nAasRowS Then
+        If DialogLauncher.ListWindow.GridSheet.MaxRows >= o1Max.nAasRowS Then
 
             q0Msg = "１グループ保存数（" & Format(o1Max.nAasRowS, "###,###,##0") & "）をこえるため、これ以上新規作成できません。"
             q0Ttl = "■ １グループ保存数オーバー ■"
@@ -743,7 +743,7 @@ L_Exit:
 
             'Add対するヘッダーデータ作成
             '　マスタ１行目（データ）を新規追加
-            With DialogLauncher.SplashWindow.GridSheet
+            With DialogLauncher.ListWindow.GridSheet
                 .Redraw = False
 
                 '必要ファイル追加(sveta顧客情報・リンク用キー)
@@ -765,7 +765,7 @@ L_Exit:
                 ' After MaxRows grows, nRowCnt again equals the new entry's index (6 in the
                 ' example), so the status writes below go to the same entry.
                 nRowCnt = .MaxRows
-                SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRowCnt)
+                SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nRowCnt)
 
                 '滞留ランク
                 If SearchState.FollowMode = 1 Then
@@ -961,7 +961,7 @@ L_Exit:
 
 
         '選択行№・キー格納
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
 
             For ncopyrow = 1 To nlnk
                 nFlxOriRow(ncopyrow) = LinkIntArray(ncopyrow)
@@ -1038,7 +1038,7 @@ L_Exit:
         Call aZzc_Msg(True, "しばらくお待ちください…")
 
         '選択行№・キー格納
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
 
             For nRow = 1 To nlnk
                 nFlxOriRow(nRow) = LinkIntArray(nRow) '選択行№

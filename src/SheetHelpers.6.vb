@@ -107,7 +107,7 @@ Partial Friend Module SheetHelpers
 PostSection:
         Call aZzc_Msg(True, "しばらくお待ちください…")
 
-        XtaAas1 = SplashWindow.GridSheet
+        XtaAas1 = ListWindow.GridSheet
 
         ' LinkIntArray holds 1-based row numbers, while Position takes a zero-based column and
         ' row. Column 85 is therefore the 86th column, and row nRow - 1 is sheet row nRow.
@@ -345,7 +345,7 @@ EndSection:
             GoTo EndSection
         End If
 
-        With SplashWindow
+        With ListWindow
             ' The grid stays hidden while loading and is only made visible after a successful
             ' load.
             .GridSheet.Visible = False
@@ -691,7 +691,7 @@ EndSection:
         ' Collects the first nCpyS matches in sheet order. For example, with nCpyS = 3 and matches
         ' in rows 2, 5, 9 and 12, nRow(1..3) becomes 2, 5, 9, and the loop stops when it reaches
         ' row 12.
-        For lRow = 1 To SplashWindow.GridSheet.MaxRows
+        For lRow = 1 To ListWindow.GridSheet.MaxRows
             If AppData.q1AasA(1, lRow) = qRslCpy Then
                 nRowS_Cpy = nRowS_Cpy + 1
                 If nRowS_Cpy > nCpyS Then
@@ -711,7 +711,7 @@ EndSection:
             ' The grid holds the current group's rows, so colours are reapplied only when the copy
             ' went into that group.
             If nSelGrp = o1App.nGrpNow Then
-                With SplashWindow.GridSheet
+                With ListWindow.GridSheet
                     .Redraw = False
                     Call ApplyScreenColors(0)
                     .Redraw = True
@@ -796,7 +796,7 @@ EndSection:
             End If
 
             ' ActivePosition is zero-based, while q1AasA rows are 1-based, hence the + 1.
-            Cur = SplashWindow.GridSheet.ActivePosition  'カレントセル位置
+            Cur = ListWindow.GridSheet.ActivePosition  'カレントセル位置
             nRow = Cur.Row + 1
 
             ' Marks the current row with the result of Screens(2) or of Screens(3), depending on
@@ -898,11 +898,11 @@ EndSection:
 
         nChkS = 0
 
-        With HelpWindow
+        With HistoryWindow
             Call aXta_DoEvents(.Grid)
         End With
 
-        With HelpWindow.Grid
+        With HistoryWindow.Grid
             ' LastDataPosition.Row is zero-based, so + 1 gives the row count, and the cell row is
             ' lRow - 1.
             For lRow = 1 To .LastDataPosition.Row + 1

@@ -23,9 +23,9 @@ Partial Module SheetHelpers
 
         iRowSousa = 0
 
-        aXta_DoEvents(DialogLauncher.HelpWindow.Grid)
+        aXta_DoEvents(DialogLauncher.HistoryWindow.Grid)
 
-        With DialogLauncher.HelpWindow.Grid
+        With DialogLauncher.HistoryWindow.Grid
 
             '----------------------------------------------------------------------------
             '　最終行取得
@@ -166,7 +166,7 @@ Partial Module SheetHelpers
         Try
             ' Grid rows are 0-based and q1AasA rows 1-based, hence + 1. Any exception here returns
             ' "".
-            GetCurrentId = AppData.q1AasA(86, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1)
+            GetCurrentId = AppData.q1AasA(86, DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1)
         Catch ex As Exception
 
         End Try
@@ -259,7 +259,7 @@ Partial Module SheetHelpers
             Dim sb As New System.Text.StringBuilder()
 
             Try
-                With DialogLauncher.HelpWindow.Grid
+                With DialogLauncher.HistoryWindow.Grid
 
                     For iRowSou = DialogState.nRowStt To DialogState.nRowEnd
 
@@ -453,7 +453,7 @@ ReadFile:
         '　データを書込み
         '------------------------------------------------------------------------------------
         iRowSou = nZzc_AahRowS(0, 0)
-        With DialogLauncher.HelpWindow.Grid
+        With DialogLauncher.HistoryWindow.Grid
             ' Redraw is off during the bulk cell writes and is turned back on after column 7 is
             ' formatted.
             .Redraw = False
@@ -482,7 +482,7 @@ ReadFile:
                 End If
             Next iColSou
 
-            With DialogLauncher.HelpWindow
+            With DialogLauncher.HistoryWindow
                 ' Formats column 7 only over the new rows, iRowSou + 1 to iRowSou + iHedMax.
                 Call aXta_FmtNumRef(.Grid, HeaderState.AahCommaEnabled(7), HeaderState.bNumZero, AppData.n1KtaNum, HeaderState.AahKetaCounts(7), 7, 7, iRowSou + 1, iRowSou + iHedMax)
             End With

@@ -709,8 +709,8 @@ ExitSub__:
         nRowLst = nZzc_AahRowS(0, 0.0)
 
         ' ActivePosition is zero-based, while the scan counts from 1.
-        Dim nColNow As Integer = DialogLauncher.HelpWindow.Grid.ActivePosition.Column + 1
-        Dim nRowNow As Integer = DialogLauncher.HelpWindow.Grid.ActivePosition.Row + 1
+        Dim nColNow As Integer = DialogLauncher.HistoryWindow.Grid.ActivePosition.Column + 1
+        Dim nRowNow As Integer = DialogLauncher.HistoryWindow.Grid.ActivePosition.Row + 1
 
         '数値が逆転（現在位置が検索長さを超える）
         If nRowLst < 1 Then : Return bFnd : End If
@@ -740,7 +740,7 @@ ExitSub__:
                 If nRow = nRowNow And nCg = nColNow Then : Exit Do : End If
 
                 '<検索>
-                With DialogLauncher.HelpWindow
+                With DialogLauncher.HistoryWindow
                     ' CellText reads the cell at CellPosition, so the position is moved onto each
                     ' cell tested. Position takes column first, then row, both zero-based.
                     .Grid.CellPosition = New GrapeCity.Win.ElTabelleSheet.Position(nCg - 1, nRow - 1)  '現在のセルの値
@@ -775,7 +775,7 @@ ExitSub__:
         Dim qVal As String = ""
 
         '*全対象フィールドを含む
-        With DialogLauncher.SplashWindow
+        With DialogLauncher.ListWindow
             nRowLst = .GridSheet.MaxRows
             With .GridSheet
                 nColNow = .ActivePosition.Column + 1
@@ -794,7 +794,7 @@ ExitSub__:
 
             'あふたーデータ数ループ
             For nCg = 3 To 85
-                With DialogLauncher.SplashWindow
+                With DialogLauncher.ListWindow
                     ' q1AasA columns 3 to 85 are tested, not the sheet cells, for rows up to the
                     ' sheet's MaxRows. On a match the cursor keeps its current column and only
                     ' changes row, whichever field matched.
@@ -856,7 +856,7 @@ Exi__:
 
         '現在の顧客
         qIdz = GetCurrentId()
-        nRow = DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1
+        nRow = DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1
 
         If LoadDataFile() = False Then
             AppData.q1Flw = "abt" : DialogLauncher.MainWindow.Close()
@@ -864,14 +864,14 @@ Exi__:
         End If
 
         ' The same customer is found by its key. If it is gone, the same row number is kept.
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             nRowS = .MaxRows
             For n As Integer = 1 To nRowS
                 If AppData.q1AasA(86, n) = qIdz Then : nRow = n : Exit For : End If
             Next
             If nRow > nRowS Then nRow = nRowS
             If nRow < 1 Then nRow = 1
-            SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow)
+            SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nRow)
         End With
         aZzc_NavDsp()
     End Sub
@@ -925,8 +925,8 @@ Exi__:
     Public Sub aZzc_KeyCelMve(ByVal nKnd As Integer)
         Dim oXtaA As New List(Of GrapeCity.Win.ElTabelleSheet.Sheet)
 
-        If nKnd = 0 Or nKnd = 1 Then oXtaA.Add(DialogLauncher.AboutWindow.XtaAab1)
-        If nKnd = 0 Or nKnd = 2 Then oXtaA.Add(DialogLauncher.HelpWindow.Grid)
+        If nKnd = 0 Or nKnd = 1 Then oXtaA.Add(DialogLauncher.EntryWindow.XtaAab1)
+        If nKnd = 0 Or nKnd = 2 Then oXtaA.Add(DialogLauncher.HistoryWindow.Grid)
 
         ' The local settings Tab キーでセル移動 / Enter キーでセル移動 are applied the way
         ' SheetHelper.InitializeSheet applies bCelTab / CellEnterKey in mode 11.
@@ -1042,7 +1042,7 @@ Exi__:
         Dim nUse As Integer = 0
         Dim qKnd As String = AppData.q1AaaKnd
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             nRowS = .MaxRows
             nRowNow = .ActivePosition.Row + 1
         End With
@@ -1075,8 +1075,8 @@ Exi__:
             AppUtilities.DummyFlag = DataLoader.HandleUniqueUsage(3, "aax", 0)     '排他解除
         End If
 
-        With DialogLauncher.SplashWindow.GridSheet
-            SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, .ActivePosition.Column + 1, nRow)
+        With DialogLauncher.ListWindow.GridSheet
+            SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, .ActivePosition.Column + 1, nRow)
         End With
         aZzc_NavDsp()
 
@@ -1124,7 +1124,7 @@ Exi__:
 
                 Case 32
                     qKnd = "後"
-                    nRowS = DialogLauncher.SplashWindow.GridSheet.MaxRows
+                    nRowS = DialogLauncher.ListWindow.GridSheet.MaxRows
                     For nRow = nRowNow + 1 To nRowS
                         If AppData.q1AasA(1, nRow) = Screens(2).Result Then
                             nRet = nRow : Exit For

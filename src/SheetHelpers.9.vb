@@ -88,7 +88,7 @@ Partial Module SheetHelpers
         Dim nRow As Integer = 0
         Dim nRowS As Integer = 0
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             nRowS = .MaxRows
             If nRowS > 0 Then
                 nRow = .ActivePosition.Row + 1
@@ -178,7 +178,7 @@ Partial Module SheetHelpers
             qIdzA.Add(AppUtilities.LinkStringArray(nRow))
         Next nRow
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             For nRow = 1 To .MaxRows
                 If qIdzA.Contains(AppData.q1AasA(86, nRow)) Then     '86＝顧客キー
                     AppData.q1AasA(1, nRow) = Screens(2).Result
@@ -210,7 +210,7 @@ L_Exit:
 
         Dim nRow As Integer = 0
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             For nRow = 1 To .MaxRows
                 AppData.q1AasA(1, nRow) = Screens(1).Result
             Next nRow
@@ -237,7 +237,7 @@ L_Exit:
         Dim oClr As Color = Color.Transparent
 
         If SearchState.FollowMode = 1 Then
-            With DialogLauncher.SplashWindow.GridSheet
+            With DialogLauncher.ListWindow.GridSheet
                 nRow = .ActivePosition.Row + 1
                 If nRow >= 1 AndAlso nRow <= .MaxRows Then
                     If AppData.q1AasA(1, nRow) = Screens(2).Result Then
@@ -251,7 +251,7 @@ L_Exit:
 
         ' 「基本入力」が破棄後のときは、表示を省く
         Try
-            DialogLauncher.AboutWindow.PnlTop1.BackColor = oClr
+            DialogLauncher.EntryWindow.PnlTop1.BackColor = oClr
         Catch ex As Exception
         End Try
 
@@ -282,7 +282,7 @@ L_Exit:
             Exit Sub
         End If
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             For nRow = 1 To .MaxRows
                 If AppData.q1AasA(1, nRow) = Screens(2).Result Then nHit += 1
             Next nRow

@@ -49,7 +49,7 @@ Partial Module SheetHelpers
             Exit Sub
         End If
 
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             qAab1Url = SheetHelper.qXta_Get(.XtaAab1, 2, HeaderState.nHedUrl, 1, False).Trim           'ＵＲＬ
         End With
 
@@ -110,7 +110,7 @@ Partial Module SheetHelpers
         Dim m1Num As Decimal = 0
         Dim i1Col As Integer = 0
 
-        With DialogLauncher.AboutWindow.XtaAab1
+        With DialogLauncher.EntryWindow.XtaAab1
             ' Redraw stays off while the cells change so the sheet repaints once at the end.
             .Redraw = False
 
@@ -169,7 +169,7 @@ Partial Module SheetHelpers
                             .Dispose()
                         End With
                     End Using
-                    With DialogLauncher.AboutWindow
+                    With DialogLauncher.EntryWindow
                         SheetHelper.aXta_SetImgFil(.XtaAab1, 11, 1, q1Fil, 2)     'ＸＸマジック:画像データ入力列
                     End With
                 Catch Ex As Exception
@@ -186,7 +186,7 @@ Partial Module SheetHelpers
                 AppUtilities.q0Ttl = "■ 画像消去 ■"
                 If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then Exit Sub
 
-                With DialogLauncher.AboutWindow
+                With DialogLauncher.EntryWindow
                     SheetHelper.aXta_SetImgObj(.XtaAab1, 11, 1, Nothing, 2)       'ＸＸマジック
                 End With
 
@@ -217,7 +217,7 @@ Partial Module SheetHelpers
             Exit Sub
         End If
 
-        With DialogLauncher.AboutWindow
+        With DialogLauncher.EntryWindow
             qAab1Mal = SheetHelper.qXta_Get(.XtaAab1, 2, HeaderState.MailColumn, 1, False)         'ＸＸマジック
         End With
 
@@ -239,7 +239,7 @@ Partial Module SheetHelpers
                 '確認付メール起動
                 MailItems(1).MailAddress = qAab1Mal                             'メールアドレス
 
-                With DialogLauncher.AboutWindow.XtaAab1
+                With DialogLauncher.EntryWindow.XtaAab1
                     If HeaderState.SirColumn1 <> 0 Then
                         ' The honorific column settings are one-based, and the grid column is
                         ' zero-based. A setting of 0 leaves that name field at its default value.
@@ -293,7 +293,7 @@ Partial Module SheetHelpers
                 n1ChkS = nChkS
         End Select
 
-        With DialogLauncher.HelpWindow
+        With DialogLauncher.HistoryWindow
             .Grid.ColumnHeaders(0).Caption =
                 HeaderState.AahHeaderNames(1) & vbCrLf & "（計：" & n1ChkS.ToString & "）"
         End With
@@ -317,7 +317,7 @@ Partial Module SheetHelpers
         Dim q1ClpSav As String = ""
         Dim q1ClpUed As String = ""
 
-        With DialogLauncher.HelpWindow
+        With DialogLauncher.HistoryWindow
             ' Lets pending grid processing finish before the row operation changes the grid.
             SheetHelper.aXta_DoEvents(.Grid)                        'イベント発生の前にＡＰを処理する('09.7.23)不要の可能性あり
 
@@ -386,7 +386,7 @@ Partial Module SheetHelpers
 
                 Case 3  '-------------------------------------------------------------------
                     '行上移動
-                    With DialogLauncher.HelpWindow.Grid
+                    With DialogLauncher.HistoryWindow.Grid
                         n1Col = .ActivePosition.Column + 1
                         n1Gyo = .ActivePosition.Row + 1
                         ' The first row cannot move up.
@@ -394,7 +394,7 @@ Partial Module SheetHelpers
 
                         .Redraw = False
                         AppUtilities.EventsEnabled = False
-                        With DialogLauncher.HelpWindow
+                        With DialogLauncher.HistoryWindow
                             ' A row moves up by swapping the clipboard text of the active row and
                             ' the row above. Both texts are read before either is written, so
                             ' neither row is overwritten before it is saved.
@@ -415,14 +415,14 @@ Partial Module SheetHelpers
 
                 Case 4  '-------------------------------------------------------------------
                     '行下移動
-                    With DialogLauncher.HelpWindow.Grid
+                    With DialogLauncher.HistoryWindow.Grid
                         n1Col = .ActivePosition.Column + 1
                         n1Gyo = .ActivePosition.Row + 1
                         If n1Gyo >= o1Max.nAahRowS Then Exit Sub
 
                         .Redraw = False
                         AppUtilities.EventsEnabled = False
-                        With DialogLauncher.HelpWindow
+                        With DialogLauncher.HistoryWindow
                             ' Same swap as the move up, with the row below. The row maximum check
                             ' above keeps the target row inside the history limit.
                             q1ClpSav = SheetHelper.GetClipboardText(.Grid, 1, n1Gyo, 8, n1Gyo, 1)         '選択されてる行のクリップボードを保存
@@ -453,13 +453,13 @@ Partial Module SheetHelpers
                         Case Else
                             n1Rec = o1Max.nAahRowS
                     End Select
-                    With DialogLauncher.HelpWindow
+                    With DialogLauncher.HistoryWindow
                         SheetHelper.MoveActive(.Grid, 1, n1Rec)                               'カーソル移動処理
                     End With
 
                 Case 11 '-------------------------------------------------------------------------------------
                     '行切り取り（削除）
-                    With DialogLauncher.HelpWindow.Grid
+                    With DialogLauncher.HistoryWindow.Grid
                         n1Gyo = .ActivePosition.Row + 1 '1Jig
                         If DialogLauncher.MainWindow.DeleteHeaderCheckBox.Checked = True Then
                             AppUtilities.q0Msg = "現在の履歴行（" & n1Gyo.ToString & "行目）を切り取り、行クリップボードにコピーします。" & vbCrLf & vbCrLf &
@@ -474,7 +474,7 @@ Partial Module SheetHelpers
                         ' Cut and copy capture columns 1 to 7 of the active row as clipboard text
                         ' in o1Row, and nRowS = 1 marks that a row is held. The move cases use
                         ' columns 1 to 8.
-                        o1Row.ClipText = SheetHelper.GetClipboardText(DialogLauncher.HelpWindow.Grid, 1, n1Gyo, 7, n1Gyo, 1)  '行クリップボードをセット
+                        o1Row.ClipText = SheetHelper.GetClipboardText(DialogLauncher.HistoryWindow.Grid, 1, n1Gyo, 7, n1Gyo, 1)  '行クリップボードをセット
                         .RemoveRow(n1Gyo - 1)                           '0Jig
 
                         aZzc_AahSum()
@@ -487,11 +487,11 @@ Partial Module SheetHelpers
 
                 Case 12 '-------------------------------------------------------------------------------------
                     '行コピー
-                    With DialogLauncher.HelpWindow.Grid
+                    With DialogLauncher.HistoryWindow.Grid
                         n1Gyo = .ActivePosition.Row + 1     '1Jig
                     End With
                     o1Row.nRowS = 1                                         '行クリップボード有り
-                    o1Row.ClipText = SheetHelper.GetClipboardText(DialogLauncher.HelpWindow.Grid, 1, n1Gyo, 7, n1Gyo, 1)  '行クリップボードをセット
+                    o1Row.ClipText = SheetHelper.GetClipboardText(DialogLauncher.HistoryWindow.Grid, 1, n1Gyo, 7, n1Gyo, 1)  '行クリップボードをセット
 
                 Case 13 '-------------------------------------------------------------------------------------
                     '行貼り付け
@@ -515,7 +515,7 @@ Partial Module SheetHelpers
                         If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then Exit Sub
                     End If
 
-                    With DialogLauncher.HelpWindow.Grid
+                    With DialogLauncher.HistoryWindow.Grid
                         .Redraw = False
                         AppUtilities.EventsEnabled = False
                         n1Gyo = .ActivePosition.Row + 1
@@ -523,7 +523,7 @@ Partial Module SheetHelpers
                         ' saved text into it. Existing rows shift down rather than being
                         ' overwritten.
                         .InsertRow(n1Gyo - 1)                                           'Ｘマジック
-                        SheetHelper.aXta_SetClpFlx(DialogLauncher.HelpWindow.Grid, 1, n1Gyo, 7, n1Gyo, o1Row.ClipText, 1, False)    '貼り付け
+                        SheetHelper.aXta_SetClpFlx(DialogLauncher.HistoryWindow.Grid, 1, n1Gyo, 7, n1Gyo, o1Row.ClipText, 1, False)    '貼り付け
                         aZzc_AahSum()
 
                         .KeyAction(KeyAction.ColHome)             '移動
@@ -560,12 +560,12 @@ Partial Module SheetHelpers
         Dim m1Row As Double = 0.0   '1行金額
         ' The editor of cell (7, 0) must be a NumberEditor, or CType throws before any total is
         ' computed.
-        Dim b1Num As NumberEditor = CType(DialogLauncher.HelpWindow.Grid(7, 0).Editor, NumberEditor) '金額               'Xマジック
+        Dim b1Num As NumberEditor = CType(DialogLauncher.HistoryWindow.Grid(7, 0).Editor, NumberEditor) '金額               'Xマジック
 
-        With DialogLauncher.HelpWindow
+        With DialogLauncher.HistoryWindow
             SheetHelper.aXta_DoEvents(.Grid)                        'イベント発生の前にＡＰを処理する
         End With
-        With DialogLauncher.HelpWindow.Grid
+        With DialogLauncher.HistoryWindow.Grid
             .Redraw = False
 
             n1Ttl = .LastDataPosition.Row + 1
@@ -649,7 +649,7 @@ Partial Module SheetHelpers
         Dim q1Rsl1 As String = ""
         Dim q1Rsl2 As String = ""
 
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             .Redraw = False
 
             n1Rows = .MaxRows

@@ -294,7 +294,7 @@ Public Class ShippingPrintForm
         ' With scanned data, the range covers only the q1AasA rows whose first column equals the
         ' current qRsl. Otherwise it runs from the active row of XtaAas1 to its last row. Example:
         ' active row index 4 with 250 rows gives a range of 5 to 250.
-        With DialogLauncher.SplashWindow.GridSheet
+        With DialogLauncher.ListWindow.GridSheet
             If PrintPreviewHelper.Settings.UseScannedData Then
                 For nAasRow = 1 To .MaxRows
                     If q1AasA(1, nAasRow) = qRsl Then

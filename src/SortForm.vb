@@ -88,7 +88,7 @@ Public Class SortForm
         ' is subtracted. An order of 2 becomes sort-order value 0; any other value becomes 1.
         Dim srtItm As New GrapeCity.Win.ElTabelleSheet.SortItem(LocalSettings.AahFieldIndex - 1, False, CType(nSort, GrapeCity.Win.ElTabelleSheet.SortOrder))
         srtCriteria(0) = srtItm
-        HelpWindow.Grid.Sort(srtCriteria)
+        HistoryWindow.Grid.Sort(srtCriteria)
         aZzc_AahSum()
         b1Chg = True
     End Sub
@@ -371,7 +371,7 @@ Public Class SortForm
         Dim nColMax As Integer = 0
         Dim nColIdx As Integer = 0
 
-        With HelpWindow.Grid
+        With HistoryWindow.Grid
             ' Sized from MaxColumns so that every possible entry fits. Only columns 1–8 are ever
             ' offered.
             nColMax = .MaxColumns + 1 + 1
@@ -404,7 +404,7 @@ Public Class SortForm
         Dim nColMax As Integer = 0
         Dim nColIdx As Integer = 0
 
-        With SplashWindow.GridSheet
+        With ListWindow.GridSheet
             nColMax = 1 + 1 + .MaxColumns + 1
             ReDim nRetColA(nColMax)
             ReDim qRetHedA(nColMax)

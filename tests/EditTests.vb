@@ -24,13 +24,13 @@ Public Class EditTests
 
     Private Shared ReadOnly Property Aab As Sheet
         Get
-            Return DialogLauncher.AboutWindow.XtaAab1
+            Return DialogLauncher.EntryWindow.XtaAab1
         End Get
     End Property
 
     Private Shared ReadOnly Property Aah As Sheet
         Get
-            Return DialogLauncher.HelpWindow.Grid
+            Return DialogLauncher.HistoryWindow.Grid
         End Get
     End Property
 
@@ -138,7 +138,7 @@ Public Class EditTests
 
     ''' <summary>The list screen's cell in the current customer's row.</summary>
     Private Function ListCell(ByVal nCol As Integer) As String
-        Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet(nCol, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row).Text)
+        Return P.OnUi(Function() DialogLauncher.ListWindow.GridSheet(nCol, DialogLauncher.ListWindow.GridSheet.ActivePosition.Row).Text)
     End Function
 
     ''' <summary>拡張>一覧変更 from the current customer (or every customer) to the last: writes one list column and saves.</summary>
@@ -504,8 +504,8 @@ Public Class EditTests
                    f.BtnClo1.PerformClick()
                End Sub)
         Finish(t)
-        Assert.Equal("3", P.OnUi(Function() DialogLauncher.AboutWindow.TxtXpd0.Text))
-        Assert.StartsWith("spare key" & vbCrLf, P.OnUi(Function() DialogLauncher.AboutWindow.TxtXpd1.Text))
+        Assert.Equal("3", P.OnUi(Function() DialogLauncher.EntryWindow.TxtXpd0.Text))
+        Assert.StartsWith("spare key" & vbCrLf, P.OnUi(Function() DialogLauncher.EntryWindow.TxtXpd1.Text))
         ToList()
     End Sub
 
@@ -536,7 +536,7 @@ Public Class EditTests
     <Fact>
     Public Sub ListChangeShowsInTheCellTheListCursorLeft()
         ChangeList(2, "Sapporo")
-        Dim oAas = DialogLauncher.SplashWindow.GridSheet
+        Dim oAas = DialogLauncher.ListWindow.GridSheet
         P.OnUi(Sub()
                    oAas.ActivePosition = New Position(2, oAas.ActivePosition.Row)
                    oAas.ActivePosition = New Position(3, oAas.ActivePosition.Row)
@@ -632,11 +632,11 @@ Public Class EditTests
     Public Sub UpdateDateAndTimeStayWhenSavedWithoutUpdating()
         P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
         SaveAndReload(W.AnalysisItemTwo)
-        Dim qUpd = P.OnUi(Function() DialogLauncher.AboutWindow.LblDtx1.Text)
-        P.OnUi(Sub() DialogLauncher.AboutWindow.ChkUpd1.Checked = False)    '保存時に更新日時を更新する: off
+        Dim qUpd = P.OnUi(Function() DialogLauncher.EntryWindow.LblDtx1.Text)
+        P.OnUi(Sub() DialogLauncher.EntryWindow.ChkUpd1.Checked = False)    '保存時に更新日時を更新する: off
         SaveAndReload(W.AnalysisItemTwo)
-        P.OnUi(Sub() DialogLauncher.AboutWindow.ChkUpd1.Checked = True)
-        Assert.Equal(qUpd, P.OnUi(Function() DialogLauncher.AboutWindow.LblDtx1.Text))
+        P.OnUi(Sub() DialogLauncher.EntryWindow.ChkUpd1.Checked = True)
+        Assert.Equal(qUpd, P.OnUi(Function() DialogLauncher.EntryWindow.LblDtx1.Text))
         ToList()
     End Sub
 
@@ -645,7 +645,7 @@ Public Class EditTests
         ' the 入金 windows belong to this customer build
         Dim qCst = P.OnUi(Function() AppData.q1Cst)
         P.OnUi(Sub() AppData.q1Cst = "サンプル商事-1代理店")
-        Dim qIdz = ListCell(P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxColumns) - 1)
+        Dim qIdz = ListCell(P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxColumns) - 1)
         Dim nYer = Now.Year - 2016                          'mark columns and rows start at 2016
         Dim Marks = Sub(q2016 As String, qNow As String)
                         Dim t = Begin(Sub() DialogLauncher.RunCommand("z161", ""))      '入金一覧
@@ -759,7 +759,7 @@ Public Class EditTests
         Finish(t)
         ToList()
         ' the customers are numbered in list order
-        Dim qBcd = Format(7 + P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row), "0000")
+        Dim qBcd = Format(7 + P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row), "0000")
         Assert.Equal(qBcd, ListCell(3))
         P.OnUi(Sub() W.AnalysisItemTwo.PerformClick())
         Assert.Equal(qBcd, P.OnUi(Function() Aab(1, 1).Text))
@@ -788,7 +788,7 @@ Public Class EditTests
         P.Answer()
         P.Answer()
         Finish(t)
-        Dim qBcd = Format(501 + P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row), "0000")
+        Dim qBcd = Format(501 + P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row), "0000")
         Assert.Equal(qBcd & " unsaved", P.OnUi(Function() Aab(1, 1).Text & " " & Aab(1, 7).Text))
         P.OnUi(Sub()
                    Aab(1, 7).Text = ""

@@ -53,7 +53,7 @@ Public Class FileTests
 
     Private ReadOnly Property ListSheet As Sheet
         Get
-            Return DialogLauncher.SplashWindow.GridSheet
+            Return DialogLauncher.ListWindow.GridSheet
         End Get
     End Property
 
@@ -110,7 +110,7 @@ Public Class FileTests
     Private Function NewCustomer(ByVal qNme As String) As String
         Click(P.MainWindow.NewFileMenuItem)
         Run(P.MainWindow.AnalysisItemTwo)
-        TypeInto(DialogLauncher.AboutWindow.XtaAab1, 2, 1, qNme)
+        TypeInto(DialogLauncher.EntryWindow.XtaAab1, 2, 1, qNme)
         Run(P.MainWindow.SaveFileMenuItem)
         Run(P.MainWindow.AnalysisItemOne)
         Return CurrentId()
@@ -154,7 +154,7 @@ Public Class FileTests
         Dim qIdz = NewCustomer("保存前")
         Run(P.MainWindow.AnalysisItemTwo)               ' 画面>基本入力
         Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
-        TypeInto(DialogLauncher.AboutWindow.XtaAab1, 2, 1, "山田太郎")
+        TypeInto(DialogLauncher.EntryWindow.XtaAab1, 2, 1, "山田太郎")
         Assert.True(P.OnUi(Function() AppData.b1Chg))
         Run(P.MainWindow.SaveFileMenuItem)              ' ファイル>保存
         Assert.False(P.OnUi(Function() AppData.b1Chg))
@@ -176,7 +176,7 @@ Public Class FileTests
                End Sub)
         Try
             Run(P.MainWindow.AnalysisItemTwo)
-            TypeInto(DialogLauncher.AboutWindow.XtaAab1, 2, 1, "重複太郎")
+            TypeInto(DialogLauncher.EntryWindow.XtaAab1, 2, 1, "重複太郎")
             Click(P.MainWindow.SaveFileMenuItem)
             Dim qMsg = P.Answer()
             Assert.Contains("重複禁止項目に、すでに同一データがあります", qMsg)
@@ -429,7 +429,7 @@ Public Class FileTests
         Dim qIdz = NewCustomer("終了")
         ' 画面>終了 with an unsaved change: Cancel keeps the program open
         Run(P.MainWindow.AnalysisItemTwo)
-        TypeInto(DialogLauncher.AboutWindow.XtaAab1, 2, 1, "未保存")
+        TypeInto(DialogLauncher.EntryWindow.XtaAab1, 2, 1, "未保存")
         Click(P.MainWindow.MnuAEnd)
         Dim oMsg = P.WaitForm(Of MessageDialog)()
         Assert.Contains("保存しますか", P.OnUi(Function() oMsg.MessageLabel.Text))

@@ -99,7 +99,7 @@ Public Class PrintTests
     <Fact>
     Public Sub PreviewPutsTheRangeFromTheStartSlotAndItsPdfButtonWritesThePages()
         NameCustomer(1, "田中一夫", "東京都千代田区")
-        Dim nRow0 = P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
+        Dim nRow0 = P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows)
         Try
             For Each q In {"佐藤良子", "鈴木一郎", "小林次郎"}
                 P.OnUi(Sub() P.MainWindow.NewFileMenuItem.PerformClick())
@@ -144,7 +144,7 @@ Public Class PrintTests
     <Fact>
     Public Sub PdfOutputWritesTheDetailSheetOfTheCustomer()
         NameCustomer(1, "田中一夫", "東京都千代田区")
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, 1))
         Dim qPdf = Path.Combine(Dir, "jho_out.pdf")
         File.Delete(qPdf)
         P.Post(Sub() P.MainWindow.ExportPdfMenuItem.PerformClick())
@@ -193,7 +193,7 @@ Public Class PrintTests
     <Fact>
     Public Sub PrintSettingsPreviewShowsTheUnsavedFormatWithoutPrintOrPdf()
         NameCustomer(1, "田中一夫", "東京都千代田区")
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, 1))
         Dim fPrs = OpenPrintSettings()
         P.OnUi(Sub() SheetHelper.aXta_SetNum(fPrs.FormatSheet, 5, 18, "30"))      ' 文字１ 上: 8 -> 30 mm
         P.Post(Sub() fPrs.PreviewButton.PerformClick())
@@ -292,7 +292,7 @@ Public Class PrintTests
     Public Sub PdfAttachmentIsSetOpenedAndCleared()
         Dim qSrc = Path.Combine(Dir, "attach_src.pdf")
         File.WriteAllText(qSrc, "%PDF-1.4" & vbLf & "%%EOF" & vbLf)
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, 1))
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         P.WaitForm(Of Aab1Form)(Function(f) AppData.q1AaaKnd = "aab")
         Try
@@ -322,7 +322,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub ImagePrintWithoutImagesSaysThereIsNothingToPrint()
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, 1))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, 1))
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         P.WaitForm(Of Aab1Form)(Function(f) AppData.q1AaaKnd = "aab")
         Try
@@ -343,13 +343,13 @@ Public Class PrintTests
     Private Sub NameCustomer(ByVal nRow As Integer, ByVal qNme As String, ByVal qAdr As String)
         If nRow > 0 Then
             If P.OnUi(Function() AppData.q1AasA(3, nRow) = qNme AndAlso AppData.q1AasA(4, nRow) = qAdr) Then Exit Sub
-            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, nRow))
+            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, nRow))
         End If
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         P.WaitForm(Of Aab1Form)(Function(f) AppData.q1AaaKnd = "aab")
         P.OnUi(Sub()
-                   SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, 1, qNme)
-                   SheetHelper.aXta_SetTxt(DialogLauncher.AboutWindow.XtaAab1, 2, 2, qAdr)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, 1, qNme)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.EntryWindow.XtaAab1, 2, 2, qAdr)
                    AppData.b1Chg = True
                    P.MainWindow.SaveFileMenuItem.PerformClick()
                    P.MainWindow.AnalysisItemOne.PerformClick()
@@ -359,12 +359,12 @@ Public Class PrintTests
 
     ''' <summary>Deletes the list rows from nFrom on (ファイル>顧客ファイル削除), answering its question if asked.</summary>
     Private Sub RemoveCustomersFrom(ByVal nFrom As Integer)
-        Do While P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows) >= nFrom
-            Dim nRows = P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
-            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 2, nRows))
+        Do While P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows) >= nFrom
+            Dim nRows = P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows)
+            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, nRows))
             P.Post(Sub() P.MainWindow.FileDownloadMenuItem.PerformClick())
             Dim dEnd = DateTime.Now.AddSeconds(20)
-            Do While P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows) = nRows AndAlso DateTime.Now < dEnd
+            Do While P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows) = nRows AndAlso DateTime.Now < dEnd
                 If P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog)().Any(Function(f) f.Visible)) Then P.Answer()
                 Thread.Sleep(100)
             Loop

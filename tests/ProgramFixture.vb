@@ -31,10 +31,10 @@ Public Class ProgramFixture
         ' an empty group gets its first customer file, with a message
         StartMessage = Answer()
         Dim dEnd = DateTime.Now.AddSeconds(30)
-        Do While OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows) = 0 AndAlso DateTime.Now < dEnd
+        Do While OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows) = 0 AndAlso DateTime.Now < dEnd
             Thread.Sleep(200)
         Loop
-        StartRows = OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
+        StartRows = OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows)
     End Sub
 
     Public ReadOnly StartMessage As String

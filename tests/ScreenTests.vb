@@ -20,13 +20,13 @@ Public Class ScreenTests
         ' 画面>基本入力 (F12)
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         Screen("aab")
-        Assert.True(P.OnUi(Function() DialogLauncher.AboutWindow.Visible AndAlso Not DialogLauncher.SplashWindow.Visible))
+        Assert.True(P.OnUi(Function() DialogLauncher.EntryWindow.Visible AndAlso Not DialogLauncher.ListWindow.Visible))
         Assert.True(P.OnUi(Function() P.MainWindow.SaveFileMenuItem.Enabled AndAlso Not P.MainWindow.GroupMenuItem.Enabled))
         Assert.EndsWith("「基本入力」", P.OnUi(Function() P.MainWindow.Text))
         ' 画面>履歴入力 (Shift+F12)
         P.Post(Sub() P.MainWindow.AnalysisItemThree.PerformClick())
         Screen("aah")
-        Assert.True(P.OnUi(Function() DialogLauncher.HelpWindow.Visible AndAlso P.MainWindow.ReportMenu.Enabled))
+        Assert.True(P.OnUi(Function() DialogLauncher.HistoryWindow.Visible AndAlso P.MainWindow.ReportMenu.Enabled))
         ' the side bar: 一覧選択 / 基本入力 / 履歴入力 buttons (rows 2 / 4 / 6)
         P.Post(Sub() ClickCell(P.MainWindow.MainSheet, 0, 3))
         Screen("aab")
@@ -34,13 +34,13 @@ Public Class ScreenTests
         Screen("aas")
         Assert.True(P.OnUi(Function() P.MainWindow.GroupMenuItem.Enabled AndAlso Not P.MainWindow.SaveFileMenuItem.Enabled))
         ' Enter on a list row opens the screen set in 初期値設定 (一覧選択から開く画面: 基本入力)
-        P.Post(Sub() KeyDown(DialogLauncher.SplashWindow.GridSheet, Keys.Enter))
+        P.Post(Sub() KeyDown(DialogLauncher.ListWindow.GridSheet, Keys.Enter))
         Screen("aab")
         ' 画面>一覧選択 (F11)
         P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
         Screen("aas")
         ' a double click on a list row does the same
-        P.Post(Sub() DoubleClickCell(DialogLauncher.SplashWindow.GridSheet, 2, 0))
+        P.Post(Sub() DoubleClickCell(DialogLauncher.ListWindow.GridSheet, 2, 0))
         Screen("aab")
         P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
         Screen("aas")
@@ -51,7 +51,7 @@ Public Class ScreenTests
         P.OnUi(Sub() Clipboard.SetText("clipboard text"))
         Refresh()
         ' the load ends with SendKeys("^{Down}") to the active window: Xvfb without a window manager has none, so the list gets it here
-        Dim oAas = DialogLauncher.SplashWindow.GridSheet
+        Dim oAas = DialogLauncher.ListWindow.GridSheet
         P.OnUi(Sub() GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oAas.Controls.OfType(Of DataGridView)().First(), {New KeyEventArgs(Keys.Down Or Keys.Control)}))
         Dim a = P.OnUi(Function() {oAas(oAas.ActivePosition.Column, oAas.ActivePosition.Row).Text, AppData.q1AasA(oAas.ActivePosition.Column + 1, oAas.ActivePosition.Row + 1)})
         Assert.Equal(a(1), a(0))
@@ -424,11 +424,11 @@ Public Class ScreenTests
     End Sub
 
     Private Function ListRows() As Integer
-        Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
+        Return P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows)
     End Function
 
     Private Function ActiveRow() As Integer
-        Return P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1)
+        Return P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1)
     End Function
 
     ''' <summary>Runs a move on the program's thread and waits for the list's active row nRow (1-based).</summary>
@@ -455,7 +455,7 @@ Public Class ScreenTests
         P.OnUi(Sub() P.MainWindow.DeleteSheetCheckBox.Checked = False)
         For i = 1 To n
             Dim nRowS = ListRows()
-            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRowS))
+            P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nRowS))
             P.Post(Sub() P.MainWindow.FileDownloadMenuItem.PerformClick())
             Until(Function() ListRows() = nRowS - 1, "delete customer")
         Next

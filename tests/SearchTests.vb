@@ -26,7 +26,7 @@ Public Class SearchTests
         Assert.Equal(" WHERE [qStr01] LIKE'%山田%'", P.OnUi(Function() SheetHelpers.SearchState.Sql))
         Assert.Equal("○", ListCell(1, RowOf("山田太郎")))
         Assert.Equal("×", ListCell(1, RowOf("鈴木花子")))
-        Assert.True(P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.Columns(0).Width > 0 AndAlso Not DialogLauncher.SplashWindow.GridSheet.Columns(0).Hidden))
+        Assert.True(P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.Columns(0).Width > 0 AndAlso Not DialogLauncher.ListWindow.GridSheet.Columns(0).Hidden))
         ' the conditions come back when the window opens again while the search is on
         Dim oSch = Open(Of ConditionSearchForm)(Sub() P.MainWindow.SearchUpdateMenuItem.PerformClick())
         Assert.Equal("「山田」を含む文字", P.OnUi(Function() SheetHelper.qXta_Get(oSch.DataSheet, 4, 1, 1, False)))
@@ -62,7 +62,7 @@ Public Class SearchTests
         ' Yes: released, then reloaded
         P.Post(Sub() P.MainWindow.ViewRefreshMenuItem.PerformClick())
         Assert.Contains("条件検索を解除してよろしいですか？", P.Answer())
-        WaitFor(Function() SheetHelpers.SearchState.Sql = "" AndAlso DialogLauncher.SplashWindow.GridSheet.Visible)
+        WaitFor(Function() SheetHelpers.SearchState.Sql = "" AndAlso DialogLauncher.ListWindow.GridSheet.Visible)
         Assert.Equal("", ListCell(1, RowOf("山田太郎")))
         Assert.Equal("", ListCell(1, RowOf("鈴木花子")))
     End Sub
@@ -102,8 +102,8 @@ Public Class SearchTests
     Public Sub ConditionSearchOnTheHistoryDateFindsTheCustomerWithThatHistoryRow()
         OpenHistory("山田太郎")
         P.OnUi(Sub()
-                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 2, 1, Today.ToString("yyyy/MM/dd"), 1)
-                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 1, "来店", 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 2, 1, Today.ToString("yyyy/MM/dd"), 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 3, 1, "来店", 1)
                    AppData.b1Chg = True
                    P.MainWindow.SaveFileMenuItem.PerformClick()
                    P.MainWindow.AnalysisItemOne.PerformClick()
@@ -186,7 +186,7 @@ Public Class SearchTests
         Assert.Contains("コピーしました", P.Answer())
         P.OnUi(Sub() oScf.BtnClo1.PerformClick())
         WaitGone(oScf)
-        Assert.Equal(2, P.OnUi(Function() Enumerable.Range(1, DialogLauncher.SplashWindow.GridSheet.MaxRows).Count(Function(n) AppData.q1AasA(3, n) = "複写元商店")))
+        Assert.Equal(2, P.OnUi(Function() Enumerable.Range(1, DialogLauncher.ListWindow.GridSheet.MaxRows).Count(Function(n) AppData.q1AasA(3, n) = "複写元商店")))
         Release()
     End Sub
 
@@ -211,17 +211,17 @@ Public Class SearchTests
     <Fact>
     Public Sub FindAndFindNextMoveToTheRowsHoldingTheText()
         Dim nYmd = RowOf("山田太郎"), nSzk = RowOf("鈴木花子")
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nYmd))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nYmd))
         Dim oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
         CloseWith(oFnd, Sub()
                             SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "花子", 1)
                             oFnd.BtnEnt1.PerformClick()
                         End Sub)
-        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         ' 次を検索 (F3) goes on with the same text without the dialog: the only other hit is itself, so it stays
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nYmd))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nYmd))
         P.OnUi(Sub() P.MainWindow.EditFindNextMenuItem.PerformClick())
-        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         ' no hit
         oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
         P.Post(Sub()
@@ -232,14 +232,14 @@ Public Class SearchTests
         WaitGone(oFnd)
         ' in 履歴入力 the find runs over the history rows
         OpenHistory("山田太郎")
-        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 4, 2, "電話連絡", 1))
+        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 4, 2, "電話連絡", 1))
         oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
         CloseWith(oFnd, Sub()
                             SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "電話", 1)
                             oFnd.BtnEnt1.PerformClick()
                         End Sub)
-        Assert.Equal(New Drawing.Point(3, 1), P.OnUi(Function() New Drawing.Point(DialogLauncher.HelpWindow.Grid.ActivePosition.Column, DialogLauncher.HelpWindow.Grid.ActivePosition.Row)))
-        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 4, 2, "", 1))
+        Assert.Equal(New Drawing.Point(3, 1), P.OnUi(Function() New Drawing.Point(DialogLauncher.HistoryWindow.Grid.ActivePosition.Column, DialogLauncher.HistoryWindow.Grid.ActivePosition.Row)))
+        P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 4, 2, "", 1))
         ToList()
         ' a customer without history rows: no hit, the find ends
         OpenHistory("鈴木花子")
@@ -256,7 +256,7 @@ Public Class SearchTests
     <Fact>
     Public Sub QuickSearchMovesToTheHitAndOpensBasicEntryWhenAsked()
         Dim nYmd = RowOf("山田太郎")
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("鈴木花子")))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, RowOf("鈴木花子")))
         Dim oIpf = Open(Of OneShotSearchForm)(Sub() P.MainWindow.DIpfMenuItem.PerformClick())
         CloseWith(oIpf, Sub()
                             SheetHelper.MoveActive(oIpf.SelectionSheet, 1, 1)
@@ -265,9 +265,9 @@ Public Class SearchTests
                             oIpf.BtnEnt1.PerformClick()
                         End Sub)
         Assert.Equal("aab", P.OnUi(Function() AppData.q1AaaKnd))
-        Assert.Equal("山田太郎", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.AboutWindow.XtaAab1, 2, 1, 1, False)))
+        Assert.Equal("山田太郎", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.EntryWindow.XtaAab1, 2, 1, 1, False)))
         ToList()
-        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         ' the basic-entry choice is kept; turn it off again
         oIpf = Open(Of OneShotSearchForm)(Sub() P.MainWindow.DIpfMenuItem.PerformClick())
         Assert.True(P.OnUi(Function() SheetHelper.bXta_Get(oIpf.SearchSheet, 1, 3)))
@@ -277,20 +277,20 @@ Public Class SearchTests
                         End Sub)
         Assert.Equal("aas", P.OnUi(Function() AppData.q1AaaKnd))
         ' 次を一発検索 goes on with the same text, without the window
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("鈴木花子")))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, RowOf("鈴木花子")))
         P.OnUi(Sub() P.MainWindow.DIpgMenuItem.PerformClick())
-        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Assert.Equal(nYmd, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
     End Sub
 
     <Fact>
     Public Sub BarcodeMatchMovesToTheCustomerWithTheCode()
         SetHeaderItems(2, 0)
         EditCustomer("鈴木花子", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 2, "4901234567894", 1))
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, RowOf("山田太郎")))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, RowOf("山田太郎")))
         Dim oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())
         ' the code is taken as soon as the set length (a JAN code's, from the start) is read
         CloseWith(oBcf, Sub() oBcf.BarcodeTextBox.Text = "4901234567894")
-        Assert.Equal(RowOf("鈴木花子"), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
+        Assert.Equal(RowOf("鈴木花子"), P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         ' a code no customer has: the message, then the window again
         oBcf = Open(Of BarcodeVerificationForm)(Sub() P.MainWindow.DBcfMenuItem.PerformClick())
         P.Post(Sub() oBcf.BarcodeTextBox.Text = "4900000000000")
@@ -327,16 +327,16 @@ Public Class SearchTests
     Public Sub SortInHistorySortsTheRowsInPlace()
         OpenHistory("鈴木花子")
         P.OnUi(Sub()
-                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 1, "あ", 1)
-                   SheetHelper.aXta_SetTxt(DialogLauncher.HelpWindow.Grid, 3, 2, "い", 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 3, 1, "あ", 1)
+                   SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 3, 2, "い", 1)
                End Sub)
         ' 文字１ of the history columns (after チェック and 日付), descending
         Sort(Sub(x)
                  SheetHelper.aXta_SetCbo(x, 1, 1, 3)
                  SheetHelper.aXta_SetCbo(x, 2, 1, 2)
              End Sub)
-        Assert.Equal("い", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HelpWindow.Grid, 3, 1, 1, False)))
-        Assert.Equal("あ", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HelpWindow.Grid, 3, 2, 1, False)))
+        Assert.Equal("い", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HistoryWindow.Grid, 3, 1, 1, False)))
+        Assert.Equal("あ", P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.HistoryWindow.Grid, 3, 2, 1, False)))
         Assert.True(P.OnUi(Function() AppData.b1Chg))
         ' leave without saving
         P.Post(Sub() P.MainWindow.AnalysisItemOne.PerformClick())
@@ -396,7 +396,7 @@ Public Class SearchTests
     <Fact>
     Public Sub QuickSearchOrBarcodeMatchStartsWhenTheListComesUp()
         ' the list's last coming up (its timer) is over before the setting changes
-        WaitFor(Function() P.MainWindow.ActiveMdiChild Is DialogLauncher.SplashWindow AndAlso Not CType(GetType(DepositSelectionForm).GetProperty("ConfigTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(DialogLauncher.SplashWindow), Timer).Enabled)
+        WaitFor(Function() P.MainWindow.ActiveMdiChild Is DialogLauncher.ListWindow AndAlso Not CType(GetType(DepositSelectionForm).GetProperty("ConfigTimer", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(DialogLauncher.ListWindow), Timer).Enabled)
         SetLocal(Sub(x) SheetHelper.aXta_SetCbo(x, 1, 7, 2))
         OpenHistory("山田太郎")
         ToList()
@@ -442,7 +442,7 @@ Public Class SearchTests
     ''' <summary>Opens basic entry for a customer, lets fill change its grid, 保存, back to the list.</summary>
     Private Sub EditCustomer(ByVal qStr1 As String, ByVal fill As Action(Of Sheet))
         Dim nRow = RowOf(qStr1)
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nRow))
         EnterBasic(fill)
     End Sub
 
@@ -451,7 +451,7 @@ Public Class SearchTests
         P.Post(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
         WaitFor(Function() AppData.q1AaaKnd = "aab")
         P.OnUi(Sub()
-                   fill(DialogLauncher.AboutWindow.XtaAab1)
+                   fill(DialogLauncher.EntryWindow.XtaAab1)
                    AppData.b1Chg = True
                    P.MainWindow.SaveFileMenuItem.PerformClick()
                    P.MainWindow.AnalysisItemOne.PerformClick()
@@ -461,7 +461,7 @@ Public Class SearchTests
     ''' <summary>Opens 履歴入力 for the customer whose 文字1 is qStr1.</summary>
     Private Sub OpenHistory(ByVal qStr1 As String)
         Dim nRow = RowOf(qStr1)
-        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.SplashWindow.GridSheet, 3, nRow))
+        P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 3, nRow))
         P.Post(Sub() P.MainWindow.AnalysisItemThree.PerformClick())
         WaitFor(Function() AppData.q1AaaKnd = "aah")
     End Sub
@@ -485,7 +485,7 @@ Public Class SearchTests
     Private Function RowOf(ByVal qStr1 As String) As Integer
         Return P.OnUi(Function()
                           Dim nRow = 0
-                          For n = 1 To DialogLauncher.SplashWindow.GridSheet.MaxRows
+                          For n = 1 To DialogLauncher.ListWindow.GridSheet.MaxRows
                               If AppData.q1AasA(3, n) = qStr1 Then nRow = n
                           Next
                           Return nRow
@@ -494,7 +494,7 @@ Public Class SearchTests
 
     ''' <summary>The text the list shows in a cell (1-based column and row).</summary>
     Private Function ListCell(ByVal nCol As Integer, ByVal nRow As Integer) As String
-        Return P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.SplashWindow.GridSheet, nCol, nRow, 1, False))
+        Return P.OnUi(Function() SheetHelper.qXta_Get(DialogLauncher.ListWindow.GridSheet, nCol, nRow, 1, False))
     End Function
 
     Private Sub WaitFor(ByVal fits As Func(Of Boolean))

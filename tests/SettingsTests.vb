@@ -58,7 +58,7 @@ Public Class SettingsTests
         WaitUntil(Function() AppData.q1AaaKnd = "aab", "基本入力")
         P.OnUi(Sub()
                    For i = 0 To aFld.Length - 1 Step 2
-                       TypeCell(DialogLauncher.AboutWindow.XtaAab1, 2, CInt(aFld(i)), aFld(i + 1))
+                       TypeCell(DialogLauncher.EntryWindow.XtaAab1, 2, CInt(aFld(i)), aFld(i + 1))
                    Next
                    P.MainWindow.SaveFileMenuItem.PerformClick()
                    P.MainWindow.AnalysisItemOne.PerformClick()
@@ -178,7 +178,7 @@ Public Class SettingsTests
                    TypeCell(f.BasicSheet, 4, 10, "担当者")
                    f.BtnSve1.PerformClick()
                End Sub)
-        Assert.Equal("担当者", P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ColumnHeaders(11).Caption))
+        Assert.Equal("担当者", P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ColumnHeaders(11).Caption))
         ' コピー, 変更 to class 2, 貼付, 保存
         P.Post(Sub() f.CopyButton.PerformClick())
         Assert.Contains("コピーしました", P.Answer())
@@ -212,8 +212,8 @@ Public Class SettingsTests
     Public Sub MovingAFieldDownMovesItsHeadingAndTheCustomersData()
         EditCustomer(1, "甲", 2, "乙")
         ' the customer edited is the list's current row; after the move it is found by its id
-        Dim qIdz = P.OnUi(Function() AppData.q1AasA(86, DialogLauncher.SplashWindow.GridSheet.ActivePosition.Row + 1))
-        Dim fnRow = Function() Enumerable.Range(1, DialogLauncher.SplashWindow.GridSheet.MaxRows).First(Function(r) AppData.q1AasA(86, r) = qIdz)
+        Dim qIdz = P.OnUi(Function() AppData.q1AasA(86, DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
+        Dim fnRow = Function() Enumerable.Range(1, DialogLauncher.ListWindow.GridSheet.MaxRows).First(Function(r) AppData.q1AasA(86, r) = qIdz)
         Dim qHed = P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1.Split({vbCrLf}, StringSplitOptions.None))
         For Each qFst In {"乙", "甲"}
             Dim f = Open(Of ItemMoveForm)(Function(m) m.SHdmMenuItem)
@@ -226,7 +226,7 @@ Public Class SettingsTests
             WaitUntil(Function() f.IsDisposed, "項目移動")
             Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, fnRow())))
             ' the list's column for 文字１ carries the heading that moved up with the data
-            Assert.Equal(If(qFst = "乙", qHed(1), qHed(0)), P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.ColumnHeaders(2).Caption))
+            Assert.Equal(If(qFst = "乙", qHed(1), qHed(0)), P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ColumnHeaders(2).Caption))
         Next
     End Sub
 
@@ -520,7 +520,7 @@ Public Class SettingsTests
         P.Post(Sub() P.MainWindow.VbisMenuItem.PerformClick())
         ChooseFile(qPic)
         WaitUntil(Function() File.Exists(qImg), "photo")
-        P.Post(Sub() DialogLauncher.AboutWindow.XtaAab1.RaiseCellDoubleClick(10, 0))
+        P.Post(Sub() DialogLauncher.EntryWindow.XtaAab1.RaiseCellDoubleClick(10, 0))
         Dim z = P.WaitForm(Of ImageZoomForm)()
         Assert.Equal(qImg, P.OnUi(Function() z.PicImg1.ImageLocation))
         CloseForm(z, Function() z.BtnClo1)

@@ -145,13 +145,13 @@ Public Class TransferTests
 
     <Fact>
     Public Sub ImportOfAMissingFileOffersARetryAndChangesNothing()
-        Dim nRows = P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows)
+        Dim nRows = P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows)
         P.Post(Sub() P.MainWindow.AssignFileMenuItem.PerformClick())
         FillDio(P.WaitForm(Of DataIoForm)(), Path.Combine(qDir, "missing.txt"), 1, 1)
         Assert.Contains("顧客データをインポートします", P.Answer())
         Assert.Contains("再試行しますか？", P.Answer())                 'ファイルエラー: retry
         Assert.Contains("再試行しますか？", P.Answer(False))            'and give up
-        Assert.Equal(nRows, P.OnUi(Function() DialogLauncher.SplashWindow.GridSheet.MaxRows))
+        Assert.Equal(nRows, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.MaxRows))
         Assert.Equal(0, P.OnUi(Function() Application.OpenForms.OfType(Of MessageDialog)().Count(Function(f) f.Visible)))
     End Sub
 
@@ -220,8 +220,8 @@ Public Class TransferTests
         Try
             ' マスタ編集 on the history screen's text column 1, all classes
             P.OnUi(Sub()
-                       DialogLauncher.HelpWindow.Grid.Focus()
-                       DialogLauncher.HelpWindow.Grid.ActivePosition = New Position(2, 0)
+                       DialogLauncher.HistoryWindow.Grid.Focus()
+                       DialogLauncher.HistoryWindow.Grid.ActivePosition = New Position(2, 0)
                    End Sub)
             P.Post(Sub() P.MainWindow.ToolsMseMenuItem.PerformClick())
             Dim oSel = P.WaitForm(Of SelectionForm)()
@@ -354,12 +354,12 @@ Public Class TransferTests
         P.Post(Sub() P.MainWindow.AssignFileMenuItem.PerformClick())
         FillDio(P.WaitForm(Of DataIoForm)(), qFil, nFld, nDat, aIoh)
         Assert.Contains("顧客データをインポートします", P.Answer())
-        WaitFor(Function() DialogLauncher.SplashWindow.GridSheet.Visible AndAlso DialogLauncher.SplashWindow.GridSheet.MaxRows = oOld.Count + nLin)
+        WaitFor(Function() DialogLauncher.ListWindow.GridSheet.Visible AndAlso DialogLauncher.ListWindow.GridSheet.MaxRows = oOld.Count + nLin)
         Return ListKeys().Where(Function(q) Not oOld.Contains(q)).OrderBy(Function(q) Decimal.Parse(q)).ToArray()
     End Function
 
     Private Function ListKeys() As String()
-        Return P.OnUi(Function() Enumerable.Range(1, DialogLauncher.SplashWindow.GridSheet.MaxRows).Select(Function(n) AppData.q1AasA(86, n)).ToArray())
+        Return P.OnUi(Function() Enumerable.Range(1, DialogLauncher.ListWindow.GridSheet.MaxRows).Select(Function(n) AppData.q1AasA(86, n)).ToArray())
     End Function
 
     Private Function RowOf(ByVal qIdz As String) As Integer
@@ -368,7 +368,7 @@ Public Class TransferTests
 
     ''' <summary>The text the customer list shows in q1AasA column nCol of row nRow.</summary>
     Private Function ListText(ByVal nCol As Integer, ByVal nRow As Integer) As String
-        Return CellText(DialogLauncher.SplashWindow.GridSheet, nCol - 1, nRow - 1)
+        Return CellText(DialogLauncher.ListWindow.GridSheet, nCol - 1, nRow - 1)
     End Function
 
     Private Function CellText(ByVal oXta As Sheet, ByVal nCol As Integer, ByVal nRow As Integer) As String
@@ -379,7 +379,7 @@ Public Class TransferTests
     End Function
 
     Private Function HistoryRow(ByVal nRow As Integer) As String()
-        Return Enumerable.Range(0, 8).Select(Function(c) CellText(DialogLauncher.HelpWindow.Grid, c, nRow - 1)).ToArray()
+        Return Enumerable.Range(0, 8).Select(Function(c) CellText(DialogLauncher.HistoryWindow.Grid, c, nRow - 1)).ToArray()
     End Function
 
     ''' <summary>Removes the customers a test imported (as 顧客ファイル削除 does); the list reloads.</summary>
@@ -397,9 +397,9 @@ Public Class TransferTests
         File.WriteAllText(qFil, "履歴太郎" & vbCrLf, oSjis)
         Dim qIdz = ImportList(qFil, 1, 1, Sub(f) f.BtnAll1.PerformClick())
         Dim nRow = RowOf(qIdz(0))
-        P.OnUi(Sub() DialogLauncher.SplashWindow.GridSheet.ActivePosition = New Position(2, nRow - 1))
+        P.OnUi(Sub() DialogLauncher.ListWindow.GridSheet.ActivePosition = New Position(2, nRow - 1))
         P.Post(Sub() P.MainWindow.AnalysisItemThree.PerformClick())
-        WaitFor(Function() AppData.q1AaaKnd = "aah" AndAlso DialogLauncher.HelpWindow.Visible)
+        WaitFor(Function() AppData.q1AaaKnd = "aah" AndAlso DialogLauncher.HistoryWindow.Visible)
         Assert.Equal(0, P.OnUi(Function() SheetHelpers.nZzc_AahRowS(0, 0)))
         Return qIdz
     End Function
