@@ -436,7 +436,7 @@ Module DialogLauncher
     End Sub
 
     Private Sub aZzb_Mlx1()
-        Dim l2mlx1 As New FormType26
+        Dim l2mlx1 As New MailerForm
 
         SheetHelpers.aZzc_Msg(True, "しばらくお待ちください…")
 

@@ -197,7 +197,7 @@ Public Class SearchTests
         EditCustomer("鈴木花子", Sub(x) SheetHelper.aXta_SetTxt(x, 2, 3, "hanako@example.jp", 1))
         RunSearch(TextCondition(1, "山田"))
         Dim oScf = Open(Of ExtractionForm)(Sub() P.MainWindow.SearchFilterUpdateMenuItem.PerformClick())
-        Dim oMlx = Open(Of FormType26)(Sub() oScf.MailButton.PerformClick())
+        Dim oMlx = Open(Of MailerForm)(Sub() oScf.MailButton.PerformClick())
         Assert.Equal(1, P.OnUi(Function() oMlx.AddressSheet.MaxRows))
         Assert.Equal("taro@example.jp", P.OnUi(Function() SheetHelper.qXta_Get(oMlx.AddressSheet, 1, 1, 1, False)))
         P.OnUi(Sub() oMlx.BtnClo1.PerformClick())

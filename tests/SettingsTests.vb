@@ -295,7 +295,7 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>Sends what the own mailer shows and closes it.</summary>
-    Private Sub SendFromOwnMailer(ByVal x As FormType26)
+    Private Sub SendFromOwnMailer(ByVal x As MailerForm)
         P.OnUi(Sub() x.BodyTextBox.Text = "本文です")
         P.Post(Sub() x.BtnSnd1.PerformClick())
         Assert.Contains("件の宛先に、メールを送信します", P.Answer())
@@ -310,10 +310,10 @@ Public Class SettingsTests
             EditCustomer(5, "taro@example.com")
             SetMailer(oSmtp.Port, 2)
             ' 拡張>一発メール: every customer of the list with an address
-            SendFromOwnMailer(Open(Of FormType26)(Function(m) m.DIpmMenuItem))
+            SendFromOwnMailer(Open(Of MailerForm)(Function(m) m.DIpmMenuItem))
             ' 機能>メーラ起動 in 基本入力: this customer, through the own mailer
             P.OnUi(Sub() P.MainWindow.AnalysisItemTwo.PerformClick())
-            Dim x = Open(Of FormType26)(Function(m) m.SendMailMenuItem)
+            Dim x = Open(Of MailerForm)(Function(m) m.SendMailMenuItem)
             Assert.Equal("taro@example.com", P.OnUi(Function() SheetHelper.qXta_Get(x.AddressSheet, 1, 1)))
             SendFromOwnMailer(x)
             P.OnUi(Sub() P.MainWindow.AnalysisItemOne.PerformClick())

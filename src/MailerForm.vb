@@ -5,7 +5,7 @@
 ''' 宛先は BuildMailRecipients（一発メール）、ExtractionForm.aScf_Mlx（条件抽出）、
 ''' SendMail（メーラ起動：LinkCount = 1）が設定してから開く。
 ''' </summary>
-Public Class FormType26
+Public Class MailerForm
 
 #Region "定数定義"
     '==========================================================================================

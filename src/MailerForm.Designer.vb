@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FormType26
+Partial Class MailerForm
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
@@ -184,7 +184,7 @@ Partial Class FormType26
         Me.BottomLabel.TextHAlign = GrapeCity.Win.Common.TextHAlign.Right
         Me.BottomLabel.TextVAlign = GrapeCity.Win.Common.TextVAlign.Bottom
         '
-        'FormType26
+        'MailerForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -193,7 +193,7 @@ Partial Class FormType26
         Me.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "FormType26"
+        Me.Name = "MailerForm"
         Me.ShowInTaskbar = False
         Me.MainContainer.ResumeLayout(False)
         Me.MainContainer.PerformLayout()
