@@ -2753,7 +2753,7 @@ Module SheetHelper
         ' The scan goes from nRowNow toward MaxRows, or toward row 1 when bDec is True, and skips
         ' hidden rows. nRowNow is returned when no row is accepted. GetCellType moves CellPosition
         ' to each row it tests.
-        Dim dmyString As Boolean = False
+        Dim bFoc As Boolean = False
         Dim nRtn As Integer = nRowNow
 
         With oXta
@@ -2773,9 +2773,9 @@ Module SheetHelper
             End If
             For nRow = nRowS To nRowF Step nRowP
                 If Not .Rows(nRow - 1).Hidden Then
-                    dmyString = True
-                    AppUtilities.DummyText = GetCellType(oXta, nColNow, nRow, dmyString)
-                    If dmyString Then
+                    bFoc = True
+                    AppUtilities.DummyText = GetCellType(oXta, nColNow, nRow, bFoc)
+                    If bFoc Then
                         nRtn = nRow
                         Exit For
                     End If
