@@ -437,7 +437,7 @@ Namespace GrapeCity.Win.ElTabelleSheet
 End Namespace
 
 Namespace GrapeCity.Win.ElTabelleSheet.InputMan
-    ' Only imported by the program (SheetHelpers.5.vb); this type lets the Imports bind.
+    ' Only imported by the program (SheetHelpers.CustomerFiles.vb); this type lets the Imports bind.
     Public NotInheritable Class InputManNamespace
     End Class
 End Namespace
