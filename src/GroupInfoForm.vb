@@ -204,7 +204,7 @@ Public Class GroupInfoForm
         Dim q2Tmp As String = ""
 
         ' Every row shows the same total text. For example, 1234 gives "／1,234".
-        q2Tmp = "／" & Format(o1Max.nAasRowS, "###,###,##0").ToString
+        q2Tmp = "／" & Format(o1Max.nAasRowS, "###,###,##0")
         ' b2Suc is the only link between this load and LoadTimer_Tick. When it is False, the sheet
         ' stays hidden and the window closes with an error notice.
         b2Suc = RunDataOperation("grj", 0, 0)
