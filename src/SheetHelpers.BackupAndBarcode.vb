@@ -185,7 +185,7 @@ Rtr:
                 AppUtilities.q0Ttl = "■ 自動リストア ■"
                 If AppUtilities.n_MsgBox(2, AppUtilities.q0Msg, AppUtilities.q0Ttl, 30, True) <> 1 Then Exit Sub
 
-                For nGrp = 0 To o1Max.MaxGroups
+                For nGrp = 1 To o1Max.MaxGroups
                     qGrp = AppUtilities.q_StrRit("000" & nGrp.ToString, 3, 0)
                     qFil = o1App.NotifyDatabase & "kob5x" & qGrp & ".bak"
                     AppUtilities.DummyFlag = AppUtilities.b_Dir1(qFil, blExi, 0, "")

@@ -223,13 +223,16 @@ Public Class SearchTests
         P.OnUi(Sub() P.MainWindow.EditFindNextMenuItem.PerformClick())
         Assert.Equal(nSzk, P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         ' no hit
-        oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
-        P.Post(Sub()
-                   SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "該当なし文字", 1)
-                   oFnd.BtnEnt1.PerformClick()
-               End Sub)
-        Assert.Contains("検索文字が見つかりません。", P.Answer())
-        WaitGone(oFnd)
+        Dim FindNothing = Sub(qTxt As String)
+                              Dim oNon = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
+                              P.Post(Sub()
+                                         SheetHelper.aXta_SetTxt(oNon.DataSheet, 1, 1, qTxt, 1)
+                                         oNon.BtnEnt1.PerformClick()
+                                     End Sub)
+                              Assert.Contains("検索文字が見つかりません。", P.Answer())
+                              WaitGone(oNon)
+                          End Sub
+        FindNothing("該当なし文字")
         ' in 履歴入力 the find runs over the history rows
         OpenHistory("山田太郎")
         P.OnUi(Sub() SheetHelper.aXta_SetTxt(DialogLauncher.HistoryWindow.Grid, 4, 2, "電話連絡", 1))
@@ -243,13 +246,7 @@ Public Class SearchTests
         ToList()
         ' a customer without history rows: no hit, the find ends
         OpenHistory("鈴木花子")
-        oFnd = Open(Of FindDialog)(Sub() P.MainWindow.EditFindMenuItem.PerformClick())
-        P.Post(Sub()
-                   SheetHelper.aXta_SetTxt(oFnd.DataSheet, 1, 1, "電話", 1)
-                   oFnd.BtnEnt1.PerformClick()
-               End Sub)
-        Assert.Contains("検索文字が見つかりません。", P.Answer())
-        WaitGone(oFnd)
+        FindNothing("電話")
         ToList()
     End Sub
 
