@@ -788,7 +788,7 @@ Partial Module AppUtilities
         End If
 
         'ファイル名に使用不可
-        Dim achrA() As Char = System.IO.Path.GetInvalidPathChars()
+        Dim achrA() As Char = System.IO.Path.GetInvalidFileNameChars()
 
         '<, >, ", 改行, |, 半角空白 、スラッシュを除く
         For Each chrX As Char In achrA

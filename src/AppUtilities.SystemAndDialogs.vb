@@ -22,13 +22,14 @@ Partial Module AppUtilities
         Select Case nKnd
             Case 0
                 '　再起動
-                IntKnd = 4
+                IntKnd = 6
             Case 1
-                '　システムスリープ
-                IntKnd = 5
+                '　システムスリープ（Win32Shutdown にスリープはない）
+                Call a_OsSuspend(1)
+                Exit Sub
             Case 2
                 '　シャットダウン
-                IntKnd = 6
+                IntKnd = 5
             Case Else
                 Exit Sub
         End Select

@@ -225,7 +225,7 @@ Public Class ClassSettingsForm
     End Sub
 
     Private Sub ExtendedSheet_CellNotify(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelleSheet.CellNotifyEventArgs) Handles ExtendedSheet.CellNotify
-        SheetHelper.OnCellNotify(ExtendedSheet, e, 1, False, False, False) : Return
+        SheetHelper.OnCellNotify(ExtendedSheet, e, 1, b2Chg, False, False) : Return
     End Sub
 
     Private Sub ExtendedSheet_ColumnWidthChanged(ByVal sender As System.Object, ByVal e As GrapeCity.Win.ElTabelleSheet.ResizedEventArgs) Handles ExtendedSheet.ColumnWidthChanged
@@ -241,7 +241,7 @@ Public Class ClassSettingsForm
     End Sub
 
     Private Sub ExtendedSheet_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ExtendedSheet.KeyPress
-        SheetHelper.aXta_KeyPrs(e, False) : Return
+        SheetHelper.aXta_KeyPrs(e, b2Chg) : Return
     End Sub
 
     Private Sub ExtendedSheet_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ExtendedSheet.KeyUp

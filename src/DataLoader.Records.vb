@@ -45,8 +45,9 @@ Partial Module DataLoader
                 Do While .Read
 
                     nRecS = nRecS + 1
-                    ' Records past the grid's row limit are not loaded.
+                    ' Records past the grid's row limit are neither loaded nor counted.
                     If nRecS > SheetHelpers.o1Max.nAasRowS Then
+                        nRecS = nRecS - 1
                         Exit Do
                     End If
 
@@ -312,16 +313,8 @@ EXT:
                         .Close()
                         .Dispose()
                     End With
-
-                    ' A failed delete is ignored and does not stop the export.
-                    Try '一時ファイル削除
-                        File.Delete(qMasFilA(nRowL))
-                    Catch ex As Exception
-
-                    End Try
                 Catch ex As Exception
-                    ' A read failure ends the export at that file. Files already read have been
-                    ' deleted, and nothing is written back.
+                    ' A read failure ends the export at that file, before any file is changed.
                     With Err()
                         nRetErr = .Number
                         qRetErr = .Description
@@ -338,10 +331,10 @@ EXT:
             ' Slot nRowL is rewritten with the text read from file LinkIntArray(nRowL) - 1000. For
             ' example, a value of 1007 at slot 3 puts the old contents of file 1007 into the file
             ' for 1003. Values must lie between 1000 and 1037 to stay inside qMasA, and 1000 or
-            ' 1037 pick an empty slot that is skipped.
+            ' 1037 pick an empty slot, whose target file is deleted.
             nCnt = AppUtilities.LinkIntArray(nRowL) - 1000
             ' A file that was absent leaves its slot Nothing, which compares equal to "", so its
-            ' target file is not written.
+            ' target file is deleted instead of written.
             If qMasA(nCnt) <> "" Then
                 Try
                     ' False overwrites the whole file. WriteLine adds a line break after the
@@ -357,6 +350,13 @@ EXT:
                         qRetErr = .Description
                     End With
                     Exit Function
+                End Try
+            Else
+                ' A failed delete is ignored and does not stop the export.
+                Try '一時ファイル削除
+                    File.Delete(qMasFilA(nRowL))
+                Catch ex As Exception
+
                 End Try
             End If
             nRowL = nRowL + 1
@@ -403,8 +403,9 @@ EXT:
             With dr
                 Do While .Read 'レコードを一行づつ読み込む
                     nCnt = nCnt + 1
-                    ' IDs past the grid's row limit are not stored.
+                    ' IDs past the grid's row limit are neither stored nor counted.
                     If nCnt > SheetHelpers.o1Max.nAasRowS Then
+                        nCnt = nCnt - 1
                         Exit Do
                     End If
                     AppUtilities.LinkStringArray(nCnt) = .Item("qIdz")

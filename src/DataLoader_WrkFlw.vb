@@ -582,7 +582,7 @@ Partial Module DataLoader
                 nImgD = 0
                 qStr = ""
                 ' The result goes to DummyFlag and does not change what this function returns.
-                DummyFlag = b_FilDelWil(q1FolImg, qIdzA(nFldS) & "*.*", nImgD, qStr)
+                DummyFlag = b_FilDelWil(q1FolImg, qIdzA(nFldS) & "_*.*", nImgD, qStr)
             Next nFldS
             bRetNav = LoadDataFile()
             If bRetNav = False Then

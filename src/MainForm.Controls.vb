@@ -639,6 +639,9 @@ Partial Public Class MainForm
                     ' When maximized only the state is saved, so the stored normal bounds keep
                     ' their last values.
                     o1App.nMdiWin = 2
+                Case FormWindowState.Minimized
+                    ' When minimized the window lies off the screen, so the stored state and
+                    ' bounds all keep their last values.
                 Case Else
                     '通常サイズ時のサイズを保存する
                     o1App.nMdiWin = 1
@@ -731,19 +734,22 @@ Partial Public Class MainForm
             Dim sw As System.IO.StreamWriter
 
             Try
-                ' False means overwrite: the file is rewritten in full with the encrypted merged
-                ' text, not appended to.
-                sw = New System.IO.StreamWriter(q_Fil, False)
-                With sw
-                    .WriteLine(EncryptPassword(q_Dat, b_Err))
-                    .Close()
-                    .Dispose()
-                End With
-
+                ' The text is encrypted before the file is opened, so an encryption error leaves
+                ' the file as it was.
+                q_Dat = EncryptPassword(q_Dat, b_Err)
                 If (b_Err) Then
                     q_Err = "独自セキュリティエラーが発生しました。"
                     GoTo sSkipLabel_MergeIntoMibFile
                 End If
+
+                ' False means overwrite: the file is rewritten in full with the encrypted merged
+                ' text, not appended to.
+                sw = New System.IO.StreamWriter(q_Fil, False)
+                With sw
+                    .WriteLine(q_Dat)
+                    .Close()
+                    .Dispose()
+                End With
 
             Catch ex As Exception
                 b_Err = True

@@ -3406,10 +3406,10 @@ Module PrintPreviewHelper
         With DialogLauncher.EntryWindow
             ' Fields with a header index of 0 stay empty. The three address parts are always
             ' joined with single spaces.
-            If HeaderState.nHedZip > 0 Then qPst = qAasA(HeaderState.nHedZip)
-            If HeaderState.AddressColumn1 > 0 Then qSir1 = qAasA(HeaderState.AddressColumn1)
-            If HeaderState.AddressColumn2 > 0 Then qSir2 = qAasA(HeaderState.AddressColumn2)
-            If HeaderState.AddressColumn3 > 0 Then qSir3 = qAasA(HeaderState.AddressColumn3)
+            If HeaderState.nHedZip > 0 Then qPst = qAasA(2 + HeaderState.nHedZip)
+            If HeaderState.AddressColumn1 > 0 Then qSir1 = qAasA(2 + HeaderState.AddressColumn1)
+            If HeaderState.AddressColumn2 > 0 Then qSir2 = qAasA(2 + HeaderState.AddressColumn2)
+            If HeaderState.AddressColumn3 > 0 Then qSir3 = qAasA(2 + HeaderState.AddressColumn3)
             ' 住所１＋住所２＋住所３
             qWrk = qSir1 & " " & qSir2 & " " & qSir3
 

@@ -206,6 +206,12 @@ Public Class SettingsTests
         Assert.Contains("保存しますか", P.Answer(False))
         WaitUntil(Function() f.IsDisposed, "closed")
         Assert.Equal(qOld, P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1))
+        ' an edit of the extended sheet alone is asked about too
+        f = Open(Of ClassSettingsForm)(Function(m) m.SettingsHeaderMenuItem)
+        P.OnUi(Sub() TypeCell(f.ExtendedSheet, 1, 1, "未保存"))
+        P.Post(Sub() f.BtnClo1.PerformClick())
+        Assert.Contains("保存しますか", P.Answer(False))
+        WaitUntil(Function() f.IsDisposed, "closed")
     End Sub
 
     <Fact>
@@ -215,7 +221,13 @@ Public Class SettingsTests
         Dim qIdz = P.OnUi(Function() AppData.q1AasA(86, DialogLauncher.ListWindow.GridSheet.ActivePosition.Row + 1))
         Dim fnRow = Function() Enumerable.Range(1, DialogLauncher.ListWindow.GridSheet.MaxRows).First(Function(r) AppData.q1AasA(86, r) = qIdz)
         Dim qHed = P.OnUi(Function() DataLoader.Headers(1).ClipboardHed1.Split({vbCrLf}, StringSplitOptions.None))
+        ' both fields' master lists; on the first move the second one is held open elsewhere until the retry
+        Dim oSjis = Text.Encoding.GetEncoding("shift_jis")
+        Dim fnMas = Function(n As Integer) Path.Combine(P.DataFolder, "kob5xm100" & n & "01.msx")
+        File.WriteAllText(fnMas(1), "甲リスト", oSjis)
+        File.WriteAllText(fnMas(2), "乙リスト", oSjis)
         For Each qFst In {"乙", "甲"}
+            Dim oLck = If(qFst = "乙", New FileStream(fnMas(2), FileMode.Open, FileAccess.Read, FileShare.None), Nothing)
             Dim f = Open(Of ItemMoveForm)(Function(m) m.SHdmMenuItem)
             P.OnUi(Sub()
                        ClickCell(f.ItemSheet, 6, 1)
@@ -223,11 +235,19 @@ Public Class SettingsTests
                    End Sub)
             P.Post(Sub() f.BtnEnt1.PerformClick())
             Assert.Contains("項目移動を実行します", P.Answer())
+            If oLck IsNot Nothing Then
+                P.WaitForm(Of MessageDialog)(Function(m) m.MessageLabel.Text.Contains("再試行しますか"))
+                oLck.Dispose()
+                P.Answer()
+            End If
             WaitUntil(Function() f.IsDisposed, "項目移動")
             Assert.Equal(qFst, P.OnUi(Function() AppData.q1AasA(3, fnRow())))
             ' the list's column for 文字１ carries the heading that moved up with the data
             Assert.Equal(If(qFst = "乙", qHed(1), qHed(0)), P.OnUi(Function() DialogLauncher.ListWindow.GridSheet.ColumnHeaders(2).Caption))
+            Assert.Equal(qFst & "リスト", File.ReadAllText(fnMas(1), oSjis).TrimEnd())
         Next
+        File.Delete(fnMas(1))
+        File.Delete(fnMas(2))
     End Sub
 
     ''' <summary>Enough of an SMTP server on 127.0.0.1 to take messages; keeps what the client sent.</summary>
