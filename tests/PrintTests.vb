@@ -142,6 +142,52 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub LabelPostalBarcodeIsMadeFromThePostcodeAndAddressFields()
+        NameCustomer(1, "田中一夫", "1000001")
+        ' 項目設定 一般: 郵便番号 and 住所１ = 文字２; 書式１'s 郵便バーコード on, below the three texts
+        Dim SetZipFields = Sub(n As Integer)
+                               P.Post(Sub() P.MainWindow.SettingsHeaderMenuItem.PerformClick())
+                               Dim h = Opened(Of ClassSettingsForm)()
+                               P.OnUi(Sub()
+                                          h.XtaGen1.UserSetValue(0, 8, n)
+                                          h.XtaGen1.UserSetValue(0, 17, n)
+                                          h.BtnSve1.PerformClick()
+                                          h.Close()
+                                      End Sub)
+                           End Sub
+        SetZipFields(2)
+        Dim fPrs = OpenPrintSettings()
+        P.OnUi(Sub()
+                   SheetHelper.aXta_SetBol(fPrs.FormatSheet, 1, 91, True)
+                   For Each c In {4, 5, 6, 7}
+                       SheetHelper.aXta_SetNum(fPrs.FormatSheet, c, 91, {8, 35, 85, 40}(c - 4).ToString)
+                   Next
+                   fPrs.BtnSve1.PerformClick()
+               End Sub)
+        P.Post(Sub() P.MainWindow.PrintPreviewFileMenuItem.PerformClick())
+        Dim fPra = Opened(Of ShippingPrintForm)()
+        P.OnUi(Sub()
+                   SheetHelper.MoveActive(fPra.KindSheet, 1, 1)
+                   SheetHelper.aXta_SetNum(fPra.XtaNum1, 1, 1, "1")
+                   SheetHelper.aXta_SetNum(fPra.XtaNum1, 1, 2, "1")
+               End Sub)
+        P.Post(Sub() fPra.PreviewButton.PerformClick())
+        Dim fPrv = Opened(Of PrintPreviewForm)()
+        Dim nImg = P.OnUi(Function() fPrv.PreviewDocument.Pages(0).Items.OfType(Of ImageItem)().Count())
+        P.OnUi(Sub() fPrv.Close())
+        WaitClosed(Of PrintPreviewForm)()
+        ' the settings as they were
+        SetZipFields(0)
+        P.Post(Sub() fPrs.BtnRst1.PerformClick())
+        P.Answer()
+        P.Answer()
+        P.Post(Sub() fPrs.BtnSve1.PerformClick())
+        P.Post(Sub() fPrs.Close())
+        WaitClosed(Of PrintSettingsForm)()
+        Assert.Equal(1, nImg)
+    End Sub
+
+    <Fact>
     Public Sub PdfOutputWritesTheDetailSheetOfTheCustomer()
         NameCustomer(1, "田中一夫", "東京都千代田区")
         P.OnUi(Sub() SheetHelper.MoveActive(DialogLauncher.ListWindow.GridSheet, 2, 1))
